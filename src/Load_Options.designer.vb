@@ -1,0 +1,4 @@
+Partial Class Load_Options
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class PDColourChooser
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class ShadowProcessing
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class T4_Preprocessor
+    Inherits System.Windows.Forms.Form
+
+End Class

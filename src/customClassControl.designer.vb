@@ -1,0 +1,4 @@
+Partial Class customClassControl
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class data_view
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class debugLevelForm
+    Inherits System.Windows.Forms.Form
+
+End Class

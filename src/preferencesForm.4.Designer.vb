@@ -1,0 +1,4 @@
+Partial Class preferencesForm
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class shadowwarning
+    Inherits System.Windows.Forms.Form
+
+End Class

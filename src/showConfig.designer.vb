@@ -1,0 +1,4 @@
+Partial Class showConfig
+    Inherits System.Windows.Forms.Form
+
+End Class

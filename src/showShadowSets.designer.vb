@@ -1,0 +1,5 @@
+Partial Class showShadowSets
+    Inherits System.Windows.Forms.Form
+
+
+End Class
