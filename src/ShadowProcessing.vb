@@ -195,10 +195,10 @@ Public Class ShadowProcessing
                                     ' Read I/O and read transfer are added only together, so one
                                     ' is never counted without the other.
                                     If Not IsDBNull(drRow(fcmMon & "Read Xfer rate (MB/sec) " & vName)) Then
-                                        ' Under utilizationGiven the read figures take the largest
+                                        ' Under ReadBoth the read figures take the largest
                                         ' member value instead of the sum. For example, members at
                                         ' 100 and 60 give 100 here and 160 otherwise.
-                                        If shadowReadPolicy = policyTypes.utilizationGiven Then
+                                        If shadowReadPolicy = shadowReadPolicies.ReadBoth Then
                                             cumIORate = Math.Max(CDbl(drRow(fcmMon & "Read I/O rate " & vName)), cumIORate)
                                             cumXferRate = Math.Max(CDbl(drRow(fcmMon & "Read Xfer rate (MB/sec) " & vName)), cumXferRate)
                                         Else
@@ -266,7 +266,7 @@ Public Class ShadowProcessing
                                 currentStage += 1
                                 If Not IsDBNull(drRow(fcmMon & "Read I/O rate " & vName)) Then
                                     If Not IsDBNull(drRow(fcmMon & "Read Xfer rate (MB/sec) " & vName)) Then
-                                        If shadowReadPolicy = policyTypes.utilizationGiven Then
+                                        If shadowReadPolicy = shadowReadPolicies.ReadBoth Then
                                             cumIORate = Math.Max(CDbl(drRow(fcmMon & "Read I/O rate " & vName)), cumIORate)
                                             cumXferRate = Math.Max(CDbl(drRow(fcmMon & "Read Xfer rate (MB/sec) " & vName)), cumXferRate)
                                         Else

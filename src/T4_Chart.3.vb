@@ -494,7 +494,7 @@ Partial Public Class T4_Chart
     End Sub
     Private Sub checkgranularity(Optional fullrange As Boolean = True)
         ' The first granularity menu item selects sampled data.
-        If granularityToolStripMenuItem.DropDownItems(0).Checked = True Then               'data is sampled
+        If CType(granularityToolStripMenuItem.DropDownItems(0), ToolStripMenuItem).Checked = True Then               'data is sampled
             sampleGranularity = 0
             ' Above 2000 samples, the granularity grows with the total span of the selected time
             ' ranges.

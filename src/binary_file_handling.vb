@@ -1,4 +1,3 @@
-Imports System.Deployment
 Imports System.Globalization
 Imports System.IO
 Imports System.IO.Compression
