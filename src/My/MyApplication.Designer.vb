@@ -15,7 +15,7 @@ Namespace My
         End Sub
         
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = Global.T4_Viewer.showConfig
+            Me.MainForm = Global.T4_Viewer.T4_Chart
         End Sub
     End Class
 End Namespace
