@@ -390,7 +390,7 @@ Partial Public Class T4_Chart
         If menuItemStruck.Name = "processShadowSetsToolStripMenuItem" Then
             processShadowSetsOnLoading = menuItemStruck.Checked
         Else
-            smoothSampleIntervalsOnLoading = menuItemStruck.Checked
+            smoothSampleTimes = menuItemStruck.Checked
         End If
 
         preferencesToolStripMenuItem.HideDropDown()

@@ -556,7 +556,7 @@ Partial Public Class T4_Chart
 
         hideEmptyLegendsToolStripMenuItem.Checked = hideEmptyLegends
         processShadowSetsToolStripMenuItem.Checked = processShadowSetsOnLoading
-        smoothSampleIntervalsToolStripMenuItem.Checked = smoothSampleIntervalsOnLoading
+        smoothSampleIntervalsToolStripMenuItem.Checked = smoothSampleTimes
 
         'check if the recipes folder folder exists
         checkDir = checkRootFolder() & "\T4_Recipes"

@@ -67,10 +67,10 @@ Partial Public Class T4_Chart
 
         ' configure the width of the Colour Column
         If showSeriesColourAsTextColourToolStripMenuItem.Checked Then
-            ' In text-colour mode the colour column takes no width, so the text column starts at
-            ' the grid edge.
+            ' In text-colour mode the colour column is hidden at its minimum width, so the text
+            ' column starts at the grid edge.
             legendDataGridView.Columns(0).Visible = False
-            legendDataGridView.Columns(0).Width = 0
+            legendDataGridView.Columns(0).Width = legendDataGridView.Columns(0).MinimumWidth
         Else
             legendDataGridView.Columns(0).Visible = True
             legendDataGridView.Columns(0).Width = 30

@@ -1570,7 +1570,7 @@ Public Class T4_Preprocessor
             .Columns(1).Width = 220
             .Columns(1).Visible = False
             .Columns(2).HeaderText = "Samples"
-            .Columns(2).Width = 0
+            .Columns(2).Width = .Columns(2).MinimumWidth
             .Columns(2).Visible = False
 
             .Columns(3).HeaderText = "Data (Node, Date and Component)"
@@ -1580,10 +1580,10 @@ Public Class T4_Preprocessor
             .Columns(5).HeaderText = "End Time"
             .Columns(5).Width = 120
             .Columns(6).HeaderText = "Files"
-            .Columns(6).Width = 0
+            .Columns(6).Width = .Columns(6).MinimumWidth
             .Columns(6).Visible = False
             .Columns(7).HeaderText = "Final Count"
-            .Columns(7).Width = 0
+            .Columns(7).Width = .Columns(7).MinimumWidth
             .Columns(7).Visible = False
             .Columns(8).HeaderText = "Fixed Start"
             .Columns(8).Width = 120
