@@ -168,22 +168,10 @@ Namespace System.Windows.Forms.DataVisualization.Charting
     ''' <summary>3D settings are stored only; drawing stays 2D.</summary>
     Public Class ChartArea3DStyle
         Public Property Enable3D As Boolean
-        Public WriteOnly Property Perspective As Integer
-            Set(value As Integer)
-            End Set
-        End Property
-        Public WriteOnly Property Inclination As Integer
-            Set(value As Integer)
-            End Set
-        End Property
-        Public WriteOnly Property Rotation As Integer
-            Set(value As Integer)
-            End Set
-        End Property
-        Public WriteOnly Property LightStyle As LightStyle
-            Set(value As LightStyle)
-            End Set
-        End Property
+        Public Property Perspective As Integer ' stored only
+        Public Property Inclination As Integer ' stored only
+        Public Property Rotation As Integer ' stored only
+        Public Property LightStyle As LightStyle ' stored only
     End Class
 
     Public Class ChartArea
@@ -242,14 +230,8 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 Return _position
             End Get
         End Property
-        Public WriteOnly Property AlignmentOrientation As AreaAlignmentOrientations
-            Set(value As AreaAlignmentOrientations)
-            End Set
-        End Property
-        Public WriteOnly Property AlignWithChartArea As String
-            Set(value As String)
-            End Set
-        End Property
+        Public Property AlignmentOrientation As AreaAlignmentOrientations ' stored only
+        Public Property AlignWithChartArea As String ' stored only
 
         Public Sub RecalculateAxesScale()
             Changed()
@@ -389,18 +371,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 SetValue(TitleColorValue, value)
             End Set
         End Property
-        Public WriteOnly Property IsMarginVisible As Boolean
-            Set(value As Boolean)
-            End Set
-        End Property
-        Public WriteOnly Property IsLabelAutoFit As Boolean
-            Set(value As Boolean)
-            End Set
-        End Property
-        Public WriteOnly Property IntervalAutoMode As IntervalAutoMode
-            Set(value As IntervalAutoMode)
-            End Set
-        End Property
+        Public Property IsMarginVisible As Boolean ' stored only
+        Public Property IsLabelAutoFit As Boolean ' stored only
+        Public Property IntervalAutoMode As IntervalAutoMode ' stored only
         Public WriteOnly Property LineWidth As Integer
             Set(value As Integer)
                 SetValue(LineWidthValue, value)
@@ -541,10 +514,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 SetValue(_area, If(value, ""))
             End Set
         End Property
-        Public WriteOnly Property Legend As String
-            Set(value As String)
-            End Set
-        End Property
+        Public Property Legend As String ' stored only
         Public WriteOnly Property IsVisibleInLegend As Boolean
             Set(value As Boolean)
                 SetValue(InLegend, value)
@@ -564,9 +534,11 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 SetValue(BorderWidthValue, value)
             End Set
         End Property
+        ''' <summary>The set value, else the colour the series is drawn with (the program colours its own legend from it).</summary>
         Public Property BorderColor As Color
             Get
-                Return _borderColor
+                If _borderColor <> Global.System.Drawing.Color.Empty OrElse Owner Is Nothing Then Return _borderColor
+                Return Owner.SeriesColor(Me)
             End Get
             Set(value As Color)
                 SetValue(_borderColor, value)
@@ -577,14 +549,8 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 SetValue(ColorValue, value)
             End Set
         End Property
-        Public WriteOnly Property XValueType As ChartValueType
-            Set(value As ChartValueType)
-            End Set
-        End Property
-        Public WriteOnly Property XAxisType As AxisType
-            Set(value As AxisType)
-            End Set
-        End Property
+        Public Property XValueType As ChartValueType ' stored only
+        Public Property XAxisType As AxisType ' stored only
         ''' <summary>Secondary scales the series on AxisY2.</summary>
         Public WriteOnly Property YAxisType As AxisType
             Set(value As AxisType)
@@ -612,14 +578,8 @@ Namespace System.Windows.Forms.DataVisualization.Charting
     Public Class Legend
         Inherits ChartElement
         Friend MaxSizeValue As Single = 30.0F
-        Public WriteOnly Property Name As String
-            Set(value As String)
-            End Set
-        End Property
-        Public WriteOnly Property LegendStyle As LegendStyle
-            Set(value As LegendStyle)
-            End Set
-        End Property
+        Public Property Name As String ' stored only
+        Public Property LegendStyle As LegendStyle ' stored only
         ''' <summary>Largest legend width, in percent of the chart.</summary>
         Public WriteOnly Property MaximumAutoSize As Single
             Set(value As Single)
@@ -633,10 +593,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Private _text As String = ""
         Private _font As Font = New Font(FontFamily.GenericSansSerif, 8.0F)
         Friend ForeColorValue As Color = Color.Black
-        Public WriteOnly Property Name As String
-            Set(value As String)
-            End Set
-        End Property
+        Public Property Name As String ' stored only
         Public Property Text As String
             Get
                 Return _text
@@ -659,10 +616,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             End Set
         End Property
         ''' <summary>Stored only.</summary>
-        Public WriteOnly Property DockingOffset As Integer
-            Set(value As Integer)
-            End Set
-        End Property
+        Public Property DockingOffset As Integer ' stored only
     End Class
 
 End Namespace
