@@ -96,6 +96,7 @@ Partial Public Class T4_Chart
             ' The in-progress flag is cleared before the preprocessor dialog, so the flag tested
             ' below reflects only this load.
             shadowProcessingInProgress = False
+            Dim titleBeforeLoading As String = pChart.Titles(0).Text
             pChart.Titles(0).Text = "Loading...."
             ' DoEvents lets the "Loading...." title paint before the blocking dialog.
             Application.DoEvents()
@@ -151,6 +152,9 @@ Partial Public Class T4_Chart
                                 enableDisableDataTools(False)
                             End If
                         End If
+                    ElseIf T4_Preprocessor.DialogResult = DialogResult.Cancel AndAlso t4Dataset.Tables.Count > 1 AndAlso t4Dataset.Tables(1).Rows.Count > 0 Then
+                        ' No file was picked: the data already loaded stays charted.
+                        pChart.Titles(0).Text = titleBeforeLoading
                     Else
                         enableDisableDataTools(False)
                         pChart.Titles(0).Text = "Nothing Loaded"

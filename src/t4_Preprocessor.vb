@@ -166,6 +166,8 @@ Public Class T4_Preprocessor
         ' Reset before every load so the interval check starts again from unknown.
         commonSampleInterval = 0
         If Load_Options.ShowDialog() = DialogResult.OK AndAlso Load_Options.FileNames.Count > 0 Then
+            ' Clears only once files are picked, so a rerun after "" starts from empty lists.
+            clearAll("Create")
             If Load_Options.selectedType = "CSV Files from Multiple Folders" Then
                 sourceDataDescription = "CSV Files from Multiple Folders"
             ElseIf Load_Options.selectedType = "CSV Files from Folder" Then
@@ -378,12 +380,8 @@ Public Class T4_Preprocessor
         Dim dataReadSucceeded As Boolean = False
         Dim result As String = ""
 
-        listOfFilesToProcess.Clear()
-
         Try
             rowBeingProcessedLab.Text = "Preparing to open files"
-            ' Clears before the dialogs, so a rerun after "" starts from empty lists.
-            clearAll(coreAction)
 
             ' If setting is to run with selected shadow set parameters - do a shadow set selection to limit data to that for given shadow sets
             ' Otherwise all files in the folder will be read and will be processed based on their shadow set assignments.
@@ -391,9 +389,11 @@ Public Class T4_Preprocessor
                 activeShadowSetSelection.ShowDialog()
             End If
 
-            ' Builds open file dialog and returns with a list of files selected.
-            listOfFilesToProcess = getFilesToOpen()
-            If listOfFilesToProcess.Count > 0 Then
+            ' Builds open file dialog and returns with a list of files selected. Picking no file
+            ' leaves the lists of the data already loaded as they are.
+            Dim filesPicked As List(Of String) = getFilesToOpen()
+            If filesPicked.Count > 0 Then
+                listOfFilesToProcess = filesPicked
                 Dim processedFiles As Integer = 0
                 Cursor = Cursors.WaitCursor
                 fileProgressLab.Text = "Opening files"
@@ -682,8 +682,8 @@ Public Class T4_Preprocessor
                             End If
                             ' Days is inclusive, so a node with samples on 19 and 20 Jul has 2.
                             t4Dataset.Tables("Control_Data").Rows(nodeList(nodeName))("Days") = DateDiff(DateInterval.Day,
-                            CType(t4Dataset.Tables("Control_Data").Rows(activeRow).Item("Start"), Date),
-                            CType(t4Dataset.Tables("Control_Data").Rows(activeRow).Item("End"), Date)) + 1
+                            CType(t4Dataset.Tables("Control_Data").Rows(activeRow).Item("Start"), Date).Date,
+                            CType(t4Dataset.Tables("Control_Data").Rows(activeRow).Item("End"), Date).Date) + 1
 
                             ' Add to the total sample count for this day of data/this node
                             If IsDBNull(t4Dataset.Tables("Control_Data").Rows(activeRow).Item("Samples")) Then
@@ -722,11 +722,11 @@ Public Class T4_Preprocessor
                 For index As Integer = 0 To nodeList.Count - 1
 
                     If (CInt(DateDiff(DateInterval.Day,
-                            CType(t4Dataset.Tables("Control_Data").Rows(index + 1)("Start"), Date),
-                            CType(t4Dataset.Tables("Control_Data").Rows(index + 1)("End"), Date))) + 1) > maxDays Then
+                            CType(t4Dataset.Tables("Control_Data").Rows(index + 1)("Start"), Date).Date,
+                            CType(t4Dataset.Tables("Control_Data").Rows(index + 1)("End"), Date).Date)) + 1) > maxDays Then
                         maxDays = (CInt(DateDiff(DateInterval.Day,
-                            CType(t4Dataset.Tables("Control_Data").Rows(index + 1)("Start"), Date),
-                            CType(t4Dataset.Tables("Control_Data").Rows(index + 1)("End"), Date))) + 1)
+                            CType(t4Dataset.Tables("Control_Data").Rows(index + 1)("Start"), Date).Date,
+                            CType(t4Dataset.Tables("Control_Data").Rows(index + 1)("End"), Date).Date)) + 1)
                         maxDate = CType(t4Dataset.Tables("Control_Data").Rows(index + 1)("End"), Date)
                         maxDateTime = timeAsString(maxDate)
                     End If
@@ -743,7 +743,7 @@ Public Class T4_Preprocessor
                     If dataTableName.TableName.Contains(tableNameDateString) Or dataTableName.TableName.Contains(tableNameDateString.ToUpper) Or dataTableName.TableName.Contains(tableNameDateString.ToLower) Then endTimeFound = True
                 Next
                 If endTimeFound Then
-                    If t4Dataset.Tables("Control_Data").Columns.Count - 5 < maxDays Then
+                    If t4Dataset.Tables("Control_Data").Columns.Count - 6 < maxDays Then
                         Dim dayNumberText As String = "Day-" & maxDays.ToString
                         If Not listOfDays.ContainsKey(maxTime(0)) Then
                             listOfDays.Add(maxTime(0), New dayDescription("00:00", maxTimeComponents(0) & ":" & maxTimeComponents(1)))
@@ -761,14 +761,14 @@ Public Class T4_Preprocessor
                             t4Dataset.Tables("Control_Data").Rows(index).Item("End") = maxDayLastMoment
                         End If
                         t4Dataset.Tables("Control_Data").Rows(index)("Days") = DateDiff(DateInterval.Day,
-                            CType(t4Dataset.Tables("Control_Data").Rows(index)("Start"), Date),
-                            CType(t4Dataset.Tables("Control_Data").Rows(index)("End"), Date)) + 1
+                            CType(t4Dataset.Tables("Control_Data").Rows(index)("Start"), Date).Date,
+                            CType(t4Dataset.Tables("Control_Data").Rows(index)("End"), Date).Date) + 1
                     Next
                 End If
                 processStatus = 70
                 fileProgressLab.Text = ""
             Else
-                result = "OK"
+                result = "Cancel"
                 ' Return leaves at once, so neither the status pass nor completion runs.
                 Return result
             End If
@@ -1623,8 +1623,12 @@ Public Class T4_Preprocessor
             Next
         End If
         If result <> "OK" Then
-            DialogResult = DialogResult.Abort
-            Me.Close()
+            ' Under Mono a dialog closed inside its own Shown event never raises Shown again, so
+            ' the close waits until Shown has returned.
+            BeginInvoke(Sub()
+                            DialogResult = If(result = "Cancel", DialogResult.Cancel, DialogResult.Abort)
+                            Me.Close()
+                        End Sub)
         End If
     End Sub
     ''' <summary>

@@ -1,13 +1,56 @@
-' File > Open > CSV File: the preprocessor's load of the sample files.
+' File > Open > CSV File: the preprocessor's load of the sample files, as the main window runs it.
 Public Class LoadTests
+    Private Shared Function WriteCsv(name As String, ParamArray lines As String()) As String
+        Dim csv = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName, name)
+        File.WriteAllLines(csv, lines)
+        Return csv
+    End Function
+
     <Fact>
     Public Sub SampleFilesGiveTheirNodesClassesFieldsAndItems()
         Assert.Equal(DialogResult.OK, LoadCsv())
-        Assert.Equal({"NODEA", "NODEB"}, nodeList.Keys.Cast(Of String).OrderBy(Function(n) n).ToArray())
-        Dim tables = t4Dataset.Tables.Cast(Of DataTable).Select(Function(t) t.TableName).ToList()
-        Assert.Contains("Control_Data", tables)
-        For Each t In tables
-            Console.WriteLine(t & ": " & String.Join(" | ", t4Dataset.Tables(t).Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName)))
+        Dim main = OpenMainWindow()
+        Assert.Equal({"NODEA", "NODEB"}, main.nodesListBox.Items.Cast(Of String).ToArray())
+        Assert.Equal({"Disk Detail", "Paging", "System Overview"}, main.classesListBox.Items.Cast(Of String).ToArray())
+        Assert.Equal({"[NODEA]Cpu Busy", "[NODEB]Cpu Busy"}, main.pChart.Series.Cast(Of Object).Select(Function(s) s.Name).ToArray())
+        Assert.Equal(11, main.pChart.Series(0).Points.Count)
+        main.classesListBox.SelectedItem = "Disk Detail"
+        Assert.Equal({"OpRt", "Queue"}, main.fieldsListBox.Items.Cast(Of String).ToArray())
+        Assert.Equal({"DKA100", "DKA200"}, main.availableFieldItemsListBox.Items.Cast(Of String).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub SamplesAcrossMidnightGiveTwoDays()
+        Dim lines As New List(Of String) From {"Monitor comment: NODEC,Sampling interval: 600 seconds", "[MON.SYST]Sample Time,[MON.SYST]Cpu Busy"}
+        For i = 0 To 24
+            lines.Add(CDate("2015-07-19 22:00").AddMinutes(10 * i).ToString("dd-MMM-yyyy HH:mm:ss").ToUpper() & "," & i)
         Next
+        Assert.Equal(DialogResult.OK, LoadCsv({WriteCsv("T4_NODEC_19jul2015_2200_0200_comp.csv", lines.ToArray())}))
+        Assert.Equal(2, numberOfSampleDays)
+        Dim controlRow = t4Dataset.Tables("Control_Data").Rows(0)
+        Assert.Equal(2, CInt(controlRow("Days")))
+        Assert.Equal(CDate("2015-07-20"), CDate(controlRow("Day-2")))
+        Assert.True(OpenMainWindow().singleDayRB.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub HeaderFieldWithoutBracketIsReportedAndEndsTheLoad()
+        Dim broken = WriteCsv("T4_NODEC_19jul2015_1000_1010_comp.csv", "Sampling interval: 60 seconds", "[MON.SYST]Sample Time,Cpu Busy", "19-JUL-2015 10:00:00,5")
+        Assert.Equal(DialogResult.Abort, LoadCsv(SampleFiles().Concat({broken})))
+        Dim log = String.Join("", Directory.GetFiles(Path.Combine(rootFolder, "Logs")).Select(Function(f) File.ReadAllText(f)))
+        Assert.Contains("File processing failed on file " & broken, log)
+        ' The next load starts afresh.
+        Assert.Equal(DialogResult.OK, LoadCsv())
+    End Sub
+
+    <Fact>
+    Public Sub CancelInLoadOptionsLeavesTheLoadedData()
+        LoadCsv()
+        Dim tables = t4Dataset.Tables.Count
+        AnswerLoadOptions(Nothing)
+        OpenMainWindow().CSVFileToolStripMenuItem.PerformClick()
+        Application.DoEvents()
+        Assert.Equal(tables, t4Dataset.Tables.Count)
+        Assert.Equal(2, OpenMainWindow().pChart.Series.Count)
     End Sub
 End Class
