@@ -472,9 +472,9 @@ Partial Public Class T4_Chart
         ' lastSelectedCategoryItems must hold at least one entry; only the first is used to pick
         ' the class.
         If systemMaxFields.ContainsKey(classNameReverseHash(classesListBox.Items(lastSelectedCategoryItems(0)))) Then       'Check to see if we already established a systemMax for this item
-            ' The part before the first "^" lists the fields allowed for system max; "*" allows
-            ' all of them.
-            systemMaxItems = systemMaxFields(classNameReverseHash(classesListBox.Items(lastSelectedCategoryItems(0)))).ToString.Split("^")(0)
+            ' The entry is a comma list of "field^type" items; the fields before each "^" are the
+            ' ones allowed for system max, and "*" allows all of them.
+            systemMaxItems = String.Join(",", systemMaxFields(classNameReverseHash(classesListBox.Items(lastSelectedCategoryItems(0)))).ToString.Split(",").Select(Function(t) t.Split("^")(0)))
             Dim tooManyFields As Boolean = False
             For Each field As String In sel(catIndex).SelectedItems
                 ' This is a substring test, so a field passes when its name appears anywhere in

@@ -758,7 +758,6 @@ Module common_code
     End Function
     Public Function checkFolders() As Boolean
         checkFolders = False
-        MsgBox(rootFolder)
         If Not Directory.Exists(rootFolder) Then
             ' This is outside the Try, so a failure to create the root itself reaches the caller.
             Directory.CreateDirectory(rootFolder)
@@ -767,7 +766,7 @@ Module common_code
             ' CreateDirectory does nothing for a folder that already exists.
             Directory.CreateDirectory(rootFolder & "\Logs")
             Directory.CreateDirectory(rootFolder & "\T4_Recipes")
-            Directory.CreateDirectory(rootFolder & "\T4_ShadowsSetRules")
+            Directory.CreateDirectory(rootFolder & "\T4_ShadowSetRules")
             checkFolders = True
         Catch ex As Exception
             MsgBox("Cannot create root folder tree - " & ex.Message, , "Error creating root folders")

@@ -18,6 +18,10 @@ Public Class customClassControl
     ''' Either "All" or the short name of the rules file whose rules are loaded in the grid.
     ''' </summary>
     Dim currentFolderView As String = "All"
+    ''' <summary>
+    ''' Short names of the files that a rule was deleted from since the last load.
+    ''' </summary>
+    Dim filesWithDeletions As New List(Of String)
 
     Private Function newDefinitionsCheck() As Boolean
         ' Build a list of rows containing a newly added class
@@ -44,7 +48,7 @@ Public Class customClassControl
         ' Returns TRUE if any line has Changed set to Yes and filename = this filename
         ' ie the file contains changes tht must be saved
 
-        Dim changedLines As Boolean = False
+        Dim changedLines As Boolean = filesWithDeletions.Contains(thisfileName)
 
         For Each changedLine As DataGridViewRow In Me.customControlsDGV.Rows
             ' Stops at the first changed row of the file.
@@ -209,9 +213,8 @@ Public Class customClassControl
 
                 nextLineOfDGV(0) = "[" & thisClass.t4Classname & If(subClass <> "", "." & subClass, "") & "]" & thisItemElement1 & If(thisItemElement2 <> "", thisItemElement2, "")
                 nextLineOfDGV(1) = lineClass.Trim ' given class name
-                ' subClass is lowercase here ("field", "item"), so it is uppercased for display.
-                ' buildFileDescriptorEntry receives the lowercase form and uppercases it itself.
-                nextLineOfDGV(2) = subClass.ToUpper.Trim
+                ' Shown as the extension combo holds it: "<FIELD>", "<ITEM>" or "SUBCLASS".
+                nextLineOfDGV(2) = If(subClass = "field" Or subClass = "item", "<" & subClass.ToUpper & ">", subClass)
                 nextLineOfDGV(3) = thisItemElement1.Trim
                 nextLineOfDGV(4) = thisItemElement2.Trim
                 nextLineOfDGV(5) = lineClassElement.Trim
@@ -379,6 +382,7 @@ Public Class customClassControl
         localCustomClassDescriptions.Clear()
         localCustomClassList.Clear()
         localClassFileLookup.Clear()
+        filesWithDeletions.Clear()
 
         ' Get all installed Rules files from the T4_Custom folder
         If IO.Directory.Exists(customClassFolder) Then
@@ -456,7 +460,7 @@ Public Class customClassControl
     ''' <summary>
     ''' Builds one file line, classname|extension|element1^element2|title. For example ("DISK", "",
     ''' "&lt;ITEM&gt;", "&lt;FIELD&gt;", "Disks") gives "DISK|NULL|item^field|Disks", and ("CPU",
-    ''' "&lt;FIELD&gt;", "&lt;ITEM&gt;", "", "Cpu") gives "CPU|FIELD|item|Cpu". The title is not
+    ''' "&lt;FIELD&gt;", "&lt;ITEM&gt;", "", "Cpu") gives "CPU|field|item^|Cpu". The title is not
     ''' stripped.
     ''' </summary>
     Private Function buildFileDescriptorEntry(className As String, classExtension As String, element1 As String, element2 As String, titleText As String) As String
@@ -470,14 +474,15 @@ Public Class customClassControl
         ' class name
         ' extension      if extension is blank then NULL
         ' element1
-        '    ^element2   if element2 is blank then do not write it
+        '    ^element2   the "^" is written even when element2 is blank, as the reader needs it
         ' titleText
+        ' t4ClassDescriptor matches "SUBCLASS" in upper case and "field" / "item" in lower case.
         returnString = className _
                     & "|" _
-                    & If(classExtension = "", "NULL", stripElement(classExtension).ToUpper) _
+                    & If(classExtension = "", "NULL", If(stripElement(classExtension) = "subclass", "SUBCLASS", stripElement(classExtension))) _
                     & "|" _
                     & stripElement(element1) _
-                    & If(element2 <> "", "^" & stripElement(element2), "") _
+                    & "^" & stripElement(element2) _
                     & "|" _
                     & titleText
 
@@ -928,8 +933,9 @@ Public Class customClassControl
     Private Sub delButton_Click(sender As Object, e As EventArgs) Handles delButton.Click
         ' delete the selected item
         If customControlsDGV.SelectedRows.Count > 0 Then
-            ' Only the grid row is removed. definitionsSaved and the Changed cells stay as they
-            ' are.
+            ' The row's file is marked changed, so saving rewrites it without the rule.
+            filesWithDeletions.Add(customControlsDGV.SelectedRows(0).Cells(7).Value.ToString)
+            definitionsSaved = False
             customControlsDGV.Rows.Remove(customControlsDGV.SelectedRows(0))
         End If
     End Sub

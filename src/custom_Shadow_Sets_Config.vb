@@ -219,16 +219,12 @@ Public Class custom_Shadow_Sets_Config
     End Sub
 
     Private Sub exitButton_Click(sender As Object, e As EventArgs) Handles exitButton.Click
-        ' Saving is only offered when shadowRules is "MatchCustom", which is then switched to
-        ' "Custom".
-        If shadowRules = "MatchCustom" Then
-            shadowRules = "Custom"
-            If customShadowSetsList.Count > 0 And tableChanged() Then
-                If MsgBox("Save Custom Rules?", MsgBoxStyle.YesNo, "Save Custom?") = MsgBoxResult.Yes Then
-                    saveCustomRulesFile()
-                End If
-                tableStateSave()
+        ' Saving is offered when the table has changed since it was loaded or saved.
+        If tableChanged() Then
+            If MsgBox("Save Custom Rules?", MsgBoxStyle.YesNo, "Save Custom?") = MsgBoxResult.Yes Then
+                saveCustomRulesFile()
             End If
+            tableStateSave()
         End If
         Me.Close()
     End Sub
@@ -272,11 +268,11 @@ Public Class custom_Shadow_Sets_Config
         My.Forms.multiLineInputBox.validationRegex.Add("^(\$\d\$)?[D][A-RT-Z][A-Z]\d{1,4}$")
         My.Forms.multiLineInputBox.validationRegex.Add("^(\$\d\$)?[D][A-RT-Z][A-Z]\d{1,4}$")
         My.Forms.multiLineInputBox.validationRegex.Add("^(\$\d\$)?[D][A-RT-Z][A-Z]\d{1,4}$")
-        ' Names and devices already in the table are passed as exclusions, to keep set names and
-        ' device names unique across rows.
+        ' Names and devices already in the other rows are passed as exclusions, to keep set names
+        ' and device names unique across rows; the row being edited may keep its own.
         Dim existingShadowNames As New List(Of String)
         For Each row As DataGridViewRow In customShadowMatcherDGV.Rows
-            If row.Cells(0).Value IsNot Nothing Then
+            If row.Cells(0).Value IsNot Nothing AndAlso row.Index <> dgv_Line Then
                 existingShadowNames.Add(row.Cells(0).Value.ToString)
             End If
         Next
@@ -284,7 +280,7 @@ Public Class custom_Shadow_Sets_Config
         Dim existingDevNames As New List(Of String)
         For Each row As DataGridViewRow In customShadowMatcherDGV.Rows
             For cellNum = 1 To 6
-                If row.Cells(cellNum).Value IsNot Nothing Then
+                If row.Cells(cellNum).Value IsNot Nothing AndAlso row.Index <> dgv_Line Then
                     existingDevNames.Add(row.Cells(cellNum).Value.ToString)
                 End If
             Next

@@ -117,6 +117,7 @@ Module inifileHandler
             sw.WriteLine("menuFontSize = " & menuFontSize)
             sw.WriteLine("controlsFontSize = " & controlsFontSize)
             sw.WriteLine("infoMessagesFontSize = " & infoMessagesFontSize)
+            sw.WriteLine("infoBoxHeadingFontSize = " & infoBoxHeadingFontSize)
             sw.WriteLine("")
 
             'now, write the units entries out
@@ -287,6 +288,7 @@ Module inifileHandler
                                 Case "menuFontSize" : menuFontSize = CInt(s)
                                 Case "controlsFontSize" : controlsFontSize = CInt(s)
                                 Case "infoMessagesFontSize" : infoMessagesFontSize = CInt(s)
+                                Case "infoBoxHeadingFontSize" : infoBoxHeadingFontSize = CInt(s)
                                     'units processing
                                 Case "---Unit Entry" : unitsList.Add(s)
                                 Case "---Category Entry" : categoriesList.Add(s)

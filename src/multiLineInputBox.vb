@@ -382,8 +382,12 @@ Public Class multiLineInputBox
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End If
 
-        ' returnValue, invalidCharacters and inputValueMaximumCharacterCount are not cleared here
-        ' and carry into the next showing.
+        ' returnValue is kept for the caller; every other per-caller setting goes back to its
+        ' default, so the next caller starts afresh.
+        invalidCharacters.Clear()
+        inputValueMaximumCharacterCount.Clear()
+        uniqueTest = uniqueness.Independent
+        requiredValues = requiredInputOptions.All
         promptString.Clear()
         defaultValue.Clear()
         invalidResponse.Clear()

@@ -167,8 +167,8 @@ Partial Public Class preferencesForm
     Private inputBoxLower, inputBoxLimits, inputBoxStep As Hashtable
     Private errProvider As ErrorProvider
     Private panelSelected As Boolean
-    Private colourPanelHeight, colourPanelGap As Integer
-    Private localChartColourList As List(Of Color)
+    Private colourPanelHeight As Integer = 20, colourPanelGap As Integer = 2
+    Private localChartColourList As New List(Of Color)
     Private initialWidth As Integer
     Private textChangeLock As Boolean
 

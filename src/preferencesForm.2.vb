@@ -9,10 +9,10 @@ Partial Public Class preferencesForm
         'Load colours in the customChartColours list into the custom colours panel
         Dim ctr As Integer = 0
         Dim offsetV As Integer = 2
+        ' Swatches and list from an earlier opening or load are removed first.
+        clearToolStripMenuItem_Click(Nothing, EventArgs.Empty)
         For Each col As Color In customChartColours
             addColourPanel("Series_" & ctr.ToString & "_seriesColourPanel", offsetV, col)
-            ' The list is appended to, not cleared. It matches the panel count only when this runs
-            ' on an empty list.
             localChartColourList.Add(col)
             ' Each panel sits one height plus one gap below the last. With a height of 20 and a
             ' gap of 4 the offsets are 2, 26, 50.
@@ -199,7 +199,7 @@ Partial Public Class preferencesForm
         ' early exit added in between would leave the panel unclickable.
         RemoveHandler defaultBGcolP.Click, AddressOf defaultBGCol_Click
 
-        PDColourChooser.initialColourSpace = CStr(256)
+        PDColourChooser.initialColourSpace = PDColourChooser.ColourSet.User.ToString
         PDColourChooser.initialColourColour = defaultBGcolP.BackColor
         PDColourChooser.ColourChooserClass = 1
         PDColourChooser.multiColourSelect = False
@@ -238,6 +238,9 @@ Partial Public Class preferencesForm
                 If cont.GetType.ToString.Contains("Panel") Then
                     Dim panl As Panel = CType(cont, Panel)
                     If panl.Name.ToLower.Contains("colour") Then
+                        ' Load runs on every opening: handlers from an earlier one are removed first.
+                        RemoveHandler panl.Click, AddressOf defaultBGCol_Click
+                        RemoveHandler panl.Paint, AddressOf repaintPanel
                         AddHandler panl.Click, AddressOf defaultBGCol_Click
                         AddHandler panl.Paint, AddressOf repaintPanel
                     End If
@@ -381,7 +384,7 @@ Partial Public Class preferencesForm
     Private Sub addChartColButton_Click(sender As Object, e As EventArgs) Handles customColourAddToolStripMenuItem.Click, addChartColButton.Click
         'Add colour
         RemoveHandler addChartColButton.Click, AddressOf addChartColButton_Click
-        PDColourChooser.initialColourSpace = CStr(1280)
+        PDColourChooser.initialColourSpace = PDColourChooser.ColourSet.All.ToString
         PDColourChooser.ColourChooserClass = 2
         PDColourChooser.initialRangeSet = 256
         PDColourChooser.multiColourSelect = True

@@ -9,7 +9,7 @@ Partial Public Class preferencesForm
                 ' Tag holds the panel's name, not an index, because the delete and move cases
                 ' compare it with Name. The lookup is therefore by key.
                 Dim selectedPanel As Panel = customColoursPanel.Controls.Item(customChartColoursContextMenuStrip.Tag)
-                PDColourChooser.initialColourSpace = 1280
+                PDColourChooser.initialColourSpace = PDColourChooser.ColourSet.All.ToString
                 PDColourChooser.ColourChooserClass = 2
                 PDColourChooser.initialRangeSet = 256
                 PDColourChooser.initialColourColour = selectedPanel.BackColor
@@ -17,9 +17,9 @@ Partial Public Class preferencesForm
                 ' asked for, and only ColourColour(0) is used.
                 PDColourChooser.multiColourSelect = False
                 PDColourChooser.ShowDialog()
-                ' The panel colour changes only when a positive ColourIndex comes back and at
-                ' least one colour is returned. Otherwise the old colour stays.
-                If PDColourChooser.ColourIndex > 0 Then
+                ' The panel colour changes only when a ColourIndex of 0 or more (Cancel gives -1)
+                ' comes back and at least one colour is returned. Otherwise the old colour stays.
+                If PDColourChooser.ColourIndex >= 0 Then
                     Dim newColourName As String = PDColourChooser.ColourName
                     If PDColourChooser.ColourColour.Count > 0 Then
                         selectedPanel.BackColor = PDColourChooser.ColourColour(0)

@@ -11,12 +11,14 @@ Partial Public Class preferencesForm
     Private Sub modifyIntelligentMax(targetLine As Integer)
         Dim catTemp As String
         Dim fieldTemp As String
+        Dim typeTemp As String = "CPU"
         If targetLine = -1 Then 'add new item into blank list
             catTemp = ""
             fieldTemp = ""
         Else
             catTemp = iMaxFieldsDGV.Rows(targetLine).Cells(0).Value.ToString
             fieldTemp = iMaxFieldsDGV.Rows(targetLine).Cells(1).Value.ToString
+            typeTemp = iMaxFieldsDGV.Rows(targetLine).Cells(2).Value.ToString
         End If
         ' The prompt, default, exclusion and regex lists are filled in the same order, one entry
         ' per input field, so entry n of each list belongs to the same field.
@@ -28,7 +30,7 @@ Partial Public Class preferencesForm
         multiLineInputBox.promptString.Add("Field name from CSV file")
         multiLineInputBox.defaultValue.Add(fieldTemp)
         multiLineInputBox.promptString.Add("Type of item (CPU or MEM)")
-        multiLineInputBox.defaultValue.Add("CPU")
+        multiLineInputBox.defaultValue.Add(typeTemp)
         Dim csc As New List(Of String)
         Dim fsc As New List(Of String)
         Dim psc As New List(Of String)
@@ -147,19 +149,19 @@ Partial Public Class preferencesForm
     Private Sub shadowDefToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles shadDefDeleteToolStripMenuItem.Click, shadDefClearToolStripMenuItem.Click
         Dim callSource As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         Select Case callSource.Name
-            Case "deleteRecipeToolStripMenuItem"
+            Case "shadDefDeleteToolStripMenuItem"
                 If MsgBox("Confirm shadow set definition deletion " & shadowDefsDGV.Rows(CInt(callSource.Owner.Tag)).Cells(0).Value & " - this cannot be undone", MsgBoxStyle.YesNo, "Confirm Delete?") = MsgBoxResult.Yes Then
-                    Dim fo As New FileInfo(CStr(recipeDGV.Rows(CInt(callSource.Owner.Tag)).Cells(1).Value))
+                    Dim fo As New FileInfo(CStr(shadowDefsDGV.Rows(CInt(callSource.Owner.Tag)).Cells(1).Value))
                     If fo.Exists Then fo.Delete()
-                    recipeDGV.Rows.Remove(recipeDGV.Rows(CInt(callSource.Owner.Tag)))
+                    shadowDefsDGV.Rows.Remove(shadowDefsDGV.Rows(CInt(callSource.Owner.Tag)))
                 End If
-            Case "clearRecipeToolStripMenuItem"
+            Case "shadDefClearToolStripMenuItem"
                 If MsgBox("Confirm all shadow set definition deletion - this cannot be undone", MsgBoxStyle.YesNo, "Confirm Delete?") = MsgBoxResult.Yes Then
-                    For Each row As DataGridViewRow In recipeDGV.Rows
+                    For Each row As DataGridViewRow In shadowDefsDGV.Rows
                         Dim fo As New FileInfo(CStr(row.Cells(1).Value))
                         If fo.Exists Then fo.Delete()
                     Next
-                    recipeDGV.Rows.Clear()
+                    shadowDefsDGV.Rows.Clear()
                 End If
         End Select
     End Sub
@@ -192,7 +194,7 @@ Partial Public Class preferencesForm
 
     Private Sub rootFolderTB_Validating(sender As Object, e As CancelEventArgs) Handles rootFolderTB.Validating
         If Directory.Exists(rootFolderTB.Text) Then
-            rootFolder = rootFolderBrowserDialog.SelectedPath
+            rootFolder = rootFolderTB.Text
             ' Nothing is reloaded unless the user confirms with OK.
             If MsgBox("Use " & rootFolder & " as the base folder for T4 viewer?", MsgBoxStyle.OkCancel, "Use this?") = MsgBoxResult.Ok Then
                 checkFolders()
@@ -231,7 +233,7 @@ Partial Public Class preferencesForm
                         numPreselectedCB.SelectedIndex = maximumSelectedFields
                     End If
                 Case "maxSeriesCB"
-                    maximumSelectedFields = maxSeriesCB.SelectedIndex
+                    maximumSeriesToPlot = maxSeriesCB.SelectedIndex
             End Select
         End If
 

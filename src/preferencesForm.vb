@@ -90,26 +90,24 @@ Partial Public Class preferencesForm
         Next
 
         iMaxFieldsDGV.Rows.Clear()
-        ' Each value has the form "fields^units", with the fields separated by commas. For
-        ' example, "a,b^u" gives two rows, (key, a, u) and (key, b, u). A value without "^"
-        ' throws. An empty field list still gives one row with an empty field.
+        ' Each value is a comma list of "field^units" items, as setStatics writes it and the
+        ' chart reads it. For example, "a^u,b^v" gives two rows, (key, a, u) and (key, b, v). An
+        ' item without "^" throws.
         For Each classKey As String In systemMaxFields.Keys
-            Dim fieldsList As String = systemMaxFields(classKey).ToString.Split("^"c)(0)
-            Dim fieldsUnits As String = systemMaxFields(classKey).ToString.Split("^"c)(1)
-            For Each field As String In fieldsList.Split(","c)
+            For Each fieldEntry As String In systemMaxFields(classKey).ToString.Split(","c)
                 iMaxFieldsDGV.Rows.Add()
                 iMaxFieldsDGV.Rows(iMaxFieldsDGV.Rows.Count - 1).Cells(0).Value = classKey
-                iMaxFieldsDGV.Rows(iMaxFieldsDGV.Rows.Count - 1).Cells(1).Value = field
-                iMaxFieldsDGV.Rows(iMaxFieldsDGV.Rows.Count - 1).Cells(2).Value = fieldsUnits
+                iMaxFieldsDGV.Rows(iMaxFieldsDGV.Rows.Count - 1).Cells(1).Value = fieldEntry.Split("^"c)(0)
+                iMaxFieldsDGV.Rows(iMaxFieldsDGV.Rows.Count - 1).Cells(2).Value = fieldEntry.Split("^"c)(1)
             Next
         Next
 
         ' The list order fixes the index of each palette name, with "Custom" last. The selection
         ' is set only when preferredColourPalette matches a name exactly, including case.
         For Each itm As String In {"Bright", "Berry", "BrightPastel", "Chocolate", "EarthTones", "Excel", "Fire", "Grayscale", "Light", "Pastel", "SeaGreen", "Custom"}
-            chartColoursCB.Items.Add(itm)
+            If Not chartColoursCB.Items.Contains(itm) Then chartColoursCB.Items.Add(itm)
             If itm = preferredColourPalette Then
-                chartColoursCB.SelectedIndex = chartColoursCB.Items.Count - 1
+                chartColoursCB.SelectedIndex = chartColoursCB.Items.IndexOf(itm)
             End If
         Next
 
