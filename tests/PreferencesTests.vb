@@ -1,0 +1,162 @@
+Imports System.Drawing
+Imports System.Reflection
+
+' Preferences (preferencesForm) and the dialogs it opens: PDColourChooser, customClassControl,
+' custom_Shadow_Sets_Config and multiLineInputBox; t4viewer.ini written by Save and read at start.
+Public Class PreferencesTests
+    Private ReadOnly root As String = Path.Combine(Path.GetTempPath(), "prefs-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        For Each folder As String In {"T4_Recipes", "T4_ShadowSetRules", "T4_Custom_Classes"}
+            Directory.CreateDirectory(Path.Combine(root, folder))
+        Next
+        rootFolder = root
+        customChartColours.Clear()
+        systemMaxFields.Clear()
+        unitsList.Clear()
+        categoriesList.Clear()
+        preferredColourPalette = "Bright"
+    End Sub
+
+    ' Shows a dialog modally; act runs once it is on screen and must close it. Message boxes
+    ' raised meanwhile get the answers given, in order.
+    Private Shared Sub ShowModal(dlg As Form, act As Action, ParamArray answers As DialogResult())
+        Dim onShown As EventHandler = Sub() dlg.BeginInvoke(act)
+        AddHandler dlg.Shown, onShown
+        Try
+            Answering(Sub() dlg.ShowDialog(), answers)
+        Finally
+            RemoveHandler dlg.Shown, onShown
+        End Try
+    End Sub
+
+    ' Closing Preferences validates the base folder box when it holds the focus, which asks
+    ' whether to use that folder: answered Cancel.
+    Private Shared Sub ShowPreferences(prefs As preferencesForm, act As Action, ParamArray answers As DialogResult())
+        ShowModal(prefs, act, answers.Concat({DialogResult.Cancel}).ToArray)
+    End Sub
+
+    ' Runs act while message boxes it raises are answered with the given results, in order.
+    Private Shared Function Answering(act As Action, ParamArray answers As DialogResult()) As Integer
+        Dim queue As New Queue(Of DialogResult)(answers)
+        Dim asked As Integer = 0
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.GetType().Name.Contains("MessageBox") AndAlso f.Visible AndAlso queue.Count > 0 Then
+                                       asked += 1
+                                       f.DialogResult = queue.Dequeue()
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            act()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        Return asked
+    End Function
+
+    Private Shared Sub Invoke(target As Object, name As String, ParamArray args As Object())
+        target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
+    End Sub
+
+    ' As a click does: the focus moves to Cancel first, then Cancel is pressed.
+    Private Shared Sub Cancel(box As multiLineInputBox)
+        box.multiInputCancelButton.Focus()
+        box.multiInputCancelButton.PerformClick()
+    End Sub
+
+    Private Shared Function Swatches(prefs As preferencesForm) As List(Of Panel)
+        Return prefs.customColoursPanel.Controls.OfType(Of Panel)().ToList()
+    End Function
+
+    <Fact>
+    Public Sub SaveWritesTheIniAndTheNextStartReadsTheSameSettings()
+        customChartColours.AddRange({Color.FromArgb(255, 1, 2, 3), Color.FromArgb(255, 4, 5, 6), Color.FromArgb(255, 7, 8, 9)})
+        preferredColourPalette = "Custom"
+        systemMaxFields.Add("MON.X", "a^CPU,b^MEM")
+        unitsList.Add("*Foo*|bars")
+        categoriesList.Add("MON.X|Exes|Ex")
+        File.WriteAllText(Path.Combine(root, "T4_Recipes", "r1.t4r"), "Name:Recipe one" & vbLf)
+        Using prefs As New preferencesForm
+            prefs.Show()
+            Application.DoEvents()
+            Assert.Equal(3, Swatches(prefs).Count)
+            Assert.Equal(1, prefs.recipeDGV.Rows.Count)
+            prefs.infoBoxHeadingFontSizeTB.Value = 15
+            prefs.chartTitleFontSizeTB.Value = 17
+            prefs.defaultBackgroundColourP.BackColor = Color.FromArgb(255, 10, 20, 30)
+            prefs.loadOption_fillGaps_CB.Checked = True
+            prefs.initialClassTB.Text = "MON.X"
+            prefs.numFieldsCB.SelectedIndex = 20
+            prefs.numPreselectedCB.SelectedIndex = 5
+            prefs.maxSeriesCB.SelectedIndex = 9
+            prefs.saveButton.PerformClick()
+        End Using
+        fillGapsOnLoad = False : infoBoxHeadingFontSize = 0 : chartTitleFontSize = 0
+        initialClass = "" : maximumSeriesToPlot = 0 : maximumSelectedFields = 0 : rootFolder = ""
+        defaultBackgroundColour = Color.White : preferredColourPalette = ""
+
+        Assert.True(checkINIFile())
+
+        Assert.Equal({15, 17, 20, 5, 9}, {infoBoxHeadingFontSize, chartTitleFontSize, maximumSelectedFields, maximumPreselectedFields, maximumSeriesToPlot})
+        Assert.Equal(Color.FromArgb(255, 10, 20, 30).ToArgb, defaultBackgroundColour.ToArgb)
+        Assert.True(fillGapsOnLoad)
+        Assert.Equal({"MON.X", "Custom", root}, {initialClass, preferredColourPalette, rootFolder})
+        Assert.Equal({Color.FromArgb(255, 1, 2, 3).ToArgb, Color.FromArgb(255, 4, 5, 6).ToArgb, Color.FromArgb(255, 7, 8, 9).ToArgb}, customChartColours.Select(Function(c) c.ToArgb).ToArray)
+        Assert.Equal("a^CPU,b^MEM", systemMaxFields("MON.X"))
+        Assert.Equal("*Foo*|bars", unitsList(0))
+        Assert.Contains("MON.X|Exes|Ex", categoriesList)
+    End Sub
+    <Fact>
+    Public Sub OpeningPreferencesAgainShowsEachNameAndSwatchOnceAndOneClickOpensOneChooser()
+        customChartColours.AddRange({Color.Red, Color.Green})
+        Dim prefs = T4_Viewer.My.MyProject.Forms.preferencesForm
+        Dim chooser = T4_Viewer.My.MyProject.Forms.PDColourChooser
+        For opening = 1 To 2
+            ShowPreferences(prefs, Sub() prefs.Close())
+        Next
+        Dim chooserOpenings As Integer = 0
+        Dim countAndCancel As EventHandler = Sub()
+                                                 chooserOpenings += 1
+                                                 chooser.BeginInvoke(Sub() chooser.cancelColourButton.PerformClick())
+                                             End Sub
+        AddHandler chooser.Shown, countAndCancel
+        ShowPreferences(prefs, Sub()
+                                   Invoke(prefs.menuBackgroundColourP, "OnClick", EventArgs.Empty)
+                                   prefs.Close()
+                               End Sub)
+        RemoveHandler chooser.Shown, countAndCancel
+
+        Assert.Equal(12, prefs.chartColoursCB.Items.Count)
+        Assert.Equal(2, Swatches(prefs).Count)
+        Assert.Equal(1, chooserOpenings)
+    End Sub
+
+    <Fact>
+    Public Sub SystemMaxEntryWithTwoFieldsComesBackFromPreferencesAsItWent()
+        systemMaxFields.Add("MON.X", "a^CPU,b^MEM")
+        Dim offered As New List(Of String)
+        Dim box = T4_Viewer.My.MyProject.Forms.multiLineInputBox
+        Using prefs As New preferencesForm
+            prefs.Show()
+            Assert.Equal({"a", "CPU", "b", "MEM"}, prefs.iMaxFieldsDGV.Rows.Cast(Of DataGridViewRow).SelectMany(Function(r) {r.Cells(1).Value.ToString, r.Cells(2).Value.ToString}).ToArray)
+            ' Editing the MEM row offers MEM.
+            prefs.iMaxContextMenuStrip.Tag = 1
+            Dim onShown As EventHandler = Sub()
+                                              offered.AddRange(box.defaultValue)
+                                              box.BeginInvoke(Sub() Cancel(box))
+                                          End Sub
+            AddHandler box.Shown, onShown
+            prefs.editIMaxToolStripMenuItem.PerformClick()
+            RemoveHandler box.Shown, onShown
+            Answering(Sub() prefs.exitButton.PerformClick(), DialogResult.Cancel)
+        End Using
+        Assert.Equal({"MON.X", "b", "MEM"}, offered.ToArray)
+        Assert.Equal("a^CPU,b^MEM", systemMaxFields("MON.X"))
+    End Sub
+End Class
