@@ -159,4 +159,77 @@ Public Class PreferencesTests
         Assert.Equal({"MON.X", "b", "MEM"}, offered.ToArray)
         Assert.Equal("a^CPU,b^MEM", systemMaxFields("MON.X"))
     End Sub
+    <Fact>
+    Public Sub ShadowDefinitionDeleteRemovesTheShadowFileAndLeavesTheRecipes()
+        Dim recipe = Path.Combine(root, "T4_Recipes", "r1.t4r")
+        Dim shadow = Path.Combine(root, "T4_ShadowSetRules", "Prod.t4s")
+        File.WriteAllText(recipe, "Name:Recipe one" & vbLf)
+        File.WriteAllText(shadow, "Name:Prod" & vbLf & "---SetMap = DSA1|DKA1,DKB2,,,," & vbLf)
+        Using prefs As New preferencesForm
+            prefs.Show()
+            prefs.shadowDefsContextMenuStrip.Tag = 0
+            Assert.Equal(1, Answering(Sub() prefs.shadDefDeleteToolStripMenuItem.PerformClick(), DialogResult.Yes))
+            Assert.Equal(0, prefs.shadowDefsDGV.Rows.Count)
+            Assert.Equal(1, prefs.recipeDGV.Rows.Count)
+        End Using
+        Assert.False(File.Exists(shadow))
+        Assert.True(File.Exists(recipe))
+    End Sub
+
+    <Fact>
+    Public Sub TypedBaseFolderIsTakenWithTheFoldersTheProgramReads()
+        Dim typed = Path.Combine(root, "typed")
+        Directory.CreateDirectory(typed)
+        Using prefs As New preferencesForm
+            prefs.Show()
+            prefs.rootFolderTB.Text = typed
+            Answering(Sub() Invoke(prefs, "rootFolderTB_Validating", prefs.rootFolderTB, New System.ComponentModel.CancelEventArgs), DialogResult.OK)
+        End Using
+        Assert.Equal(typed, rootFolder)
+        Assert.True(Directory.Exists(Path.Combine(typed, "T4_ShadowSetRules")))
+        Assert.True(Directory.Exists(Path.Combine(typed, "T4_Recipes")))
+    End Sub
+
+    <Fact>
+    Public Sub ColourPanelOpensTheChooserOnUserColoursAndChangeColourTakesTheFirstCell()
+        customChartColours.Add(Color.FromArgb(255, 200, 100, 50))
+        Dim chooser = T4_Viewer.My.MyProject.Forms.PDColourChooser
+        Dim listed As New List(Of String)
+        Dim picked As Color
+        Using prefs As New preferencesForm
+            prefs.Show()
+            Dim pickFirst As EventHandler = Sub()
+                                                If listed.Count = 0 Then listed.AddRange(chooser.colourDGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                                                chooser.BeginInvoke(Sub()
+                                                                        chooser.extendedColoursRB.Checked = True
+                                                                        chooser.extendedColourDGV.CurrentCell = chooser.extendedColourDGV.Rows(0).Cells(0)
+                                                                        picked = chooser.extendedColourDGV.Rows(0).Cells(0).Style.BackColor
+                                                                        chooser.okButton.PerformClick()
+                                                                    End Sub)
+                                            End Sub
+            AddHandler chooser.Shown, pickFirst
+            Invoke(prefs.defaultForegroundColourP, "OnClick", EventArgs.Empty)
+            prefs.customChartColoursContextMenuStrip.Tag = Swatches(prefs)(0).Name
+            prefs.changeColourToolStripMenuItem.PerformClick()
+            RemoveHandler chooser.Shown, pickFirst
+            Assert.Equal(picked.ToArgb, Swatches(prefs)(0).BackColor.ToArgb)
+        End Using
+        Assert.Contains("AliceBlue", listed)
+        Assert.DoesNotContain("ActiveBorder", listed)
+    End Sub
+
+    <Fact>
+    Public Sub InputBoxForgetsTheLastCallersRulesWhenItCloses()
+        Dim box = T4_Viewer.My.MyProject.Forms.multiLineInputBox
+        box.invalidCharacters.Add("*")
+        box.inputValueMaximumCharacterCount.Add(3)
+        box.uniqueTest = multiLineInputBox.uniqueness.Combined
+        box.requiredValues = multiLineInputBox.requiredInputOptions.AnySingle
+        box.promptString.Add("Recipe name")
+        ShowModal(box, Sub() Cancel(box))
+        Assert.Empty(box.invalidCharacters)
+        Assert.Empty(box.inputValueMaximumCharacterCount)
+        Assert.Equal(CInt(multiLineInputBox.uniqueness.Independent), box.uniqueTest)
+        Assert.Equal(CInt(multiLineInputBox.requiredInputOptions.All), box.requiredValues)
+    End Sub
 End Class
