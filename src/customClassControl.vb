@@ -222,7 +222,11 @@ Public Class customClassControl
                 nextLineOfDGV(7) = localClassFileLookup(lineClass)
                 nextLineOfDGV(8) = "No" ' set changed field to NO
 
-                customControlsDGV.Rows.Add(nextLineOfDGV)
+                ' The cells are filled before the row joins the grid (Mono's Rows.Add(values) adds
+                ' the row, and raises SelectionChanged, before it sets the values).
+                Dim newRow As New DataGridViewRow
+                newRow.CreateCells(customControlsDGV, nextLineOfDGV)
+                customControlsDGV.Rows.Add(newRow)
 
             End If
 
@@ -741,7 +745,9 @@ Public Class customClassControl
 
 
             ' add a new row to the grid
-            customControlsDGV.Rows.Add(nextLineOfDGV)
+            Dim newRow As New DataGridViewRow
+            newRow.CreateCells(customControlsDGV, nextLineOfDGV)
+            customControlsDGV.Rows.Add(newRow)
 
             ' and select it
             customControlsDGV.Rows.Item(customControlsDGV.Rows.Count - 1).Selected = True

@@ -232,4 +232,74 @@ Public Class PreferencesTests
         Assert.Equal(CInt(multiLineInputBox.uniqueness.Independent), box.uniqueTest)
         Assert.Equal(CInt(multiLineInputBox.requiredInputOptions.All), box.requiredValues)
     End Sub
+    Private Function CustomClassFile(ParamArray rules As String()) As String
+        Dim file = Path.Combine(root, "T4_Custom_Classes", "mine.t4cc")
+        IO.File.WriteAllLines(file, rules.Select(Function(r) "---Custom Class = " & r))
+        Return file
+    End Function
+
+    ' Opens Manage custom classes, selects the named rule, runs edit, then OK: save, in the original files.
+    Private Shared Sub ManageCustomClasses(className As String, edit As Action(Of customClassControl))
+        Dim manager = T4_Viewer.My.MyProject.Forms.customClassControl
+        ShowModal(manager, Sub()
+                               manager.customControlsDGV.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = className).Selected = True
+                               edit(manager)
+                               manager.okButton.PerformClick()
+                           End Sub, DialogResult.Yes, DialogResult.Yes)
+    End Sub
+
+    <Fact>
+    Public Sub CustomClassEditedInTheManagerIsReadBackAndSortsACsvLoad()
+        Dim file = CustomClassFile("MYCLS|field|item^|Things", "MYDSK|NULL|field^|")
+        ManageCustomClasses("MYDSK", Sub(manager)
+                                         Assert.Equal("<FIELD>", manager.item1ComboBox.Text)
+                                         manager.item2ComboBox.SelectedItem = "<ITEM>"
+                                         manager.itemTypeTB.Text = "Disks"
+                                         manager.updateButton.PerformClick()
+                                     End Sub)
+
+        Dim classes = getCustomClassDefinitions(file)
+        Dim cls = CType(classes("MYCLS"), t4ClassDescriptor)
+        Dim dsk = CType(classes("MYDSK"), t4ClassDescriptor)
+        Assert.Equal({"dc1", "dc2.1", "Things"}, {cls.t4FieldSource, cls.t4ItemSource, cls.itemTitle})
+        Assert.Equal({"dc2.1", "dc2.2", "Disks"}, {dsk.t4FieldSource, dsk.t4ItemSource, dsk.itemTitle})
+
+        saveINIFile()
+        checkINIFile()
+        setDateFormats()
+        Dim csv = Path.Combine(root, "T4_NODEA_19jul2015_1000_1010_disk.csv")
+        IO.File.WriteAllText(csv, IO.File.ReadAllText(SampleFiles().First(Function(f) f.EndsWith("NODEA_19jul2015_1000_1010_disk.csv"))).Replace("[MON.DSK]OpRt", "[MYDSK]Reads"))
+        Assert.Equal(DialogResult.OK, LoadCsv({csv}))
+        buildAvailableItemsLists()
+        Assert.Contains(availableItemsHash.Keys.Cast(Of String), Function(k) k.StartsWith("NODEA\MYDSK\Reads") AndAlso k.EndsWith("\DKA200"))
+    End Sub
+
+    <Fact>
+    Public Sub CustomClassDeletedInTheManagerIsGoneFromItsFile()
+        Dim file = CustomClassFile("MYCLS|NULL|field^item|Things", "MYDSK|NULL|field^item|Disks")
+        ManageCustomClasses("MYCLS", Sub(manager) manager.delButton.PerformClick())
+        Assert.Equal({"MYDSK"}, getCustomClassDefinitions(file).Keys.Cast(Of String).ToArray)
+    End Sub
+    <Fact>
+    Public Sub ShadowRuleEditedWithItsOwnNameIsSavedByOk()
+        File.WriteAllText(Path.Combine(root, "T4_ShadowSetRules", "Prod.t4s"), "Name:Prod" & vbLf & "---SetMap = DSA1|DKA1,DKB2,,,," & vbLf)
+        Dim config = T4_Viewer.My.MyProject.Forms.custom_Shadow_Sets_Config
+        Dim box = T4_Viewer.My.MyProject.Forms.multiLineInputBox
+        Dim editSecondDevice As EventHandler = Sub()
+                                                   box.BeginInvoke(Sub()
+                                                                       box.Controls("inputBox2").Text = "DKC3"
+                                                                       box.ValidateChildren()
+                                                                       box.multiInputOKButton.Focus()
+                                                                       box.multiInputOKButton.PerformClick()
+                                                                   End Sub)
+                                               End Sub
+        AddHandler box.Shown, editSecondDevice
+        ShowModal(config, Sub()
+                              config.customShadowDGVContextMenuStrip.Tag = 0
+                              config.editIShadowToolStripMenuItem.PerformClick()
+                              config.exitButton.PerformClick()
+                          End Sub, DialogResult.Yes, DialogResult.Yes)
+        RemoveHandler box.Shown, editSecondDevice
+        Assert.Equal("DKA1,DKC3,,,,", loadShadowDataFile("Prod").shadowSetList("DSA1"))
+    End Sub
 End Class
