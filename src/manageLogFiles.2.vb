@@ -18,7 +18,11 @@ Public Class manageLogFiles
                 ' Column order must match fName, fDate, fSize, fullFName; the hidden fourth cell
                 ' holds the full path that preview, Notepad and delete read.
                 newRow = {f.Name, f.CreationTime.ToString(), f.Length.ToString(), f.FullName}
-                logFilesDGV.Rows.Add(newRow)
+                ' The row gets its values before it is added: adding the first row selects it, and
+                ' SelectionChanged reads cell 3 (Mono's Rows.Add(values) fills the cells after that).
+                Dim logRow As New DataGridViewRow
+                logRow.CreateCells(logFilesDGV, newRow)
+                logFilesDGV.Rows.Add(logRow)
             Next
         End If
     End Sub
@@ -28,7 +32,9 @@ Public Class manageLogFiles
     Private Sub manageLogFiles_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         resizeInProgress = False
 
-        ' Setting the text raises TextChanged, which fills the grid.
+        ' Setting the text raises TextChanged, which fills the grid, but only when the text changes;
+        ' on a later opening it is already the same, so the grid is filled here.
+        If logFilesFolderTB.Text = common_data.rootFolder + "\Logs" Then getLogFiles()
         logFilesFolderTB.Text = common_data.rootFolder + "\Logs"
     End Sub
 
