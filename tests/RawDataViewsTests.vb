@@ -1,0 +1,69 @@
+' Show Raw Data and Configuration Data: the views of the loaded samples.
+Public Class RawDataViewsTests
+    Private Shared Sub LoadSamples()
+        setDateFormats()
+        Assert.Equal(DialogResult.OK, LoadCsv())
+    End Sub
+
+    ' Shows a form modeless, as the menus do, and lets its Load and Shown handlers run.
+    Private Shared Sub ShowModeless(form As Form)
+        form.Show()
+        For i = 1 To 20
+            Application.DoEvents()
+        Next
+    End Sub
+
+    Private Shared Function GridRows(grid As DataGridView) As List(Of String)
+        Return grid.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).
+            Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) If(c.Value, "").ToString()))).ToList()
+    End Function
+
+    <Fact>
+    Public Sub RawDataTablesShowAFieldsSamplesPerNode()
+        LoadSamples()
+        Dim dv = T4_Viewer.My.MyProject.Forms.data_view
+        ShowModeless(dv)
+        dv.classesListBox.SelectedItem = "MON.SYST"
+        dv.fieldsListBox.SelectedItem = "Cpu Busy"
+        Dim headers = dv.dataListerDGV.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText).ToArray()
+        Dim rows = GridRows(dv.dataListerDGV)
+        dv.Close()
+        Assert.Equal({"Sample Time", "[NODEA][MON.SYST]Cpu Busy", "[NODEB][MON.SYST]Cpu Busy"}, headers)
+        Assert.Equal(11, rows.Count)
+        Assert.Matches("10:00:00\|26.2\|90.9$", rows(0))
+        Assert.Matches("10:10:00\|47.6\|", rows(10))
+    End Sub
+
+    <Fact>
+    Public Sub SampleSummaryShowsEachNodesPeriodAndSampleCount()
+        LoadSamples()
+        Dim dv = T4_Viewer.My.MyProject.Forms.data_view
+        ShowModeless(dv)
+        dv.showControlButton.PerformClick()
+        Dim rows = GridRows(dv.controlDataDGV)
+        dv.Close()
+        Assert.Equal(3, rows.Count)
+        Assert.Matches("^NODEB\|.*10:00:00\|.*10:10:00\|1\|11$", rows(2))
+    End Sub
+
+    <Fact>
+    Public Sub ListOfFilesShowsTheLoadedFiles()
+        LoadSamples()
+        Dim sf = T4_Viewer.My.MyProject.Forms.showFiles
+        ShowModeless(sf)
+        Dim files = sf.listOfFilesOpenedListBox.Items.Cast(Of String).Select(Function(f) Path.GetFileName(f)).ToArray()
+        sf.Close()
+        Assert.Equal(SampleFiles().Select(Function(f) Path.GetFileName(f)).ToArray(), files)
+    End Sub
+
+    <Fact>
+    Public Sub ConfigurationDataShowsEachNodesSystemCpusAndMemory()
+        LoadSamples()
+        Dim sc = T4_Viewer.My.MyProject.Forms.showConfig
+        ShowModeless(sc)
+        Dim rows = GridRows(sc.systemsListDGV)
+        sc.Close()
+        Assert.Equal({"NODEA|NODEA HP rx2660  4 x 1.60GHz) |4 Cpus|16384 Memory",
+                      "NODEB|NODEB HP rx3600  8 x 1.60GHz) |8 Cpus|32768 Memory"}, rows.OrderBy(Function(r) r).ToArray())
+    End Sub
+End Class
