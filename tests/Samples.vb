@@ -1,3 +1,4 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 ' Loads CSV files through the program's own preprocessor, answering its Load_Options dialog as a user would.
 Public Module Samples
     Public ReadOnly Property DataFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
