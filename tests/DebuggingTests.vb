@@ -10,17 +10,6 @@ Public Class DebuggingTests
         Return form.ShowDialog()
     End Function
 
-    ' Answers the next message box with the given button, from a timer.
-    Private Shared Sub AnswerMsgBox(answer As DialogResult)
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.GetType().Name = "MessageBoxForm" Then t.Stop() : f.DialogResult = answer : Exit For
-                               Next
-                           End Sub
-        t.Start()
-    End Sub
-
     <Fact>
     Public Sub DebugLevelFormSetsTheChosenLevel()
         debugLevel = debugLevels.basic
@@ -46,8 +35,7 @@ Public Class DebuggingTests
                           rows = mgr.logFilesDGV.Rows.Count
                           mgr.logFilesDGV.Rows(0).Selected = True
                           preview = mgr.logFileContentRTB.Text
-                          AnswerMsgBox(DialogResult.Yes)
-                          mgr.deleteButton.PerformClick()
+                          Answering(Sub() mgr.deleteButton.PerformClick(), DialogResult.Yes)
                           mgr.Close()
                       End Sub)
         Assert.Equal(1, rows)

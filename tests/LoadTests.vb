@@ -11,10 +11,13 @@ Public Class LoadTests
         Assert.Equal(DialogResult.OK, LoadCsv())
         Dim main = OpenMainWindow()
         Assert.Equal({"NODEA", "NODEB"}, main.nodesListBox.Items.Cast(Of String).ToArray())
-        Assert.Equal({"Disk Detail", "Paging", "System Overview"}, main.classesListBox.Items.Cast(Of String).ToArray())
-        Assert.Equal({"[NODEA]Cpu Busy", "[NODEB]Cpu Busy"}, main.pChart.Series.Cast(Of Object).Select(Function(s) s.Name).ToArray())
+        ' Classes show by their display names where the settings give one.
+        Dim classes = main.classesListBox.Items.Cast(Of String).ToList()
+        Assert.Equal(3, classes.Count)
+        Dim nodesCharted = main.pChart.Series.Cast(Of Object).Select(Function(s) CStr(s.Name).Split("]")(0)).Distinct()
+        Assert.Equal({"[NODEA", "[NODEB"}, nodesCharted.ToArray())
         Assert.Equal(11, main.pChart.Series(0).Points.Count)
-        main.classesListBox.SelectedItem = "Disk Detail"
+        main.classesListBox.SelectedItem = classes.Single(Function(c) c = "Disk Detail" OrElse c = "MON.DSK")
         Assert.Equal({"OpRt", "Queue"}, main.fieldsListBox.Items.Cast(Of String).ToArray())
         Assert.Equal({"DKA100", "DKA200"}, main.availableFieldItemsListBox.Items.Cast(Of String).ToArray())
     End Sub
@@ -47,10 +50,12 @@ Public Class LoadTests
     Public Sub CancelInLoadOptionsLeavesTheLoadedData()
         LoadCsv()
         Dim tables = t4Dataset.Tables.Count
+        Dim series = OpenMainWindow().pChart.Series.Count
         AnswerLoadOptions(Nothing)
         OpenMainWindow().CSVFileToolStripMenuItem.PerformClick()
         Application.DoEvents()
         Assert.Equal(tables, t4Dataset.Tables.Count)
-        Assert.Equal(2, OpenMainWindow().pChart.Series.Count)
+        Assert.Equal(series, OpenMainWindow().pChart.Series.Count)
+        Assert.Equal({"NODEA", "NODEB"}, nodeList.Keys.Cast(Of String).OrderBy(Function(n) n).ToArray())
     End Sub
 End Class

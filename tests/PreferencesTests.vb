@@ -36,30 +36,6 @@ Public Class PreferencesTests
         ShowModal(prefs, act, answers.Concat({DialogResult.Cancel}).ToArray)
     End Sub
 
-    ' Runs act while message boxes it raises are answered with the given results, in order.
-    Private Shared Function Answering(act As Action, ParamArray answers As DialogResult()) As Integer
-        Dim queue As New Queue(Of DialogResult)(answers)
-        Dim asked As Integer = 0
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.GetType().Name.Contains("MessageBox") AndAlso f.Visible AndAlso queue.Count > 0 Then
-                                       asked += 1
-                                       f.DialogResult = queue.Dequeue()
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            act()
-        Finally
-            t.Stop()
-            t.Dispose()
-        End Try
-        Return asked
-    End Function
-
     Private Shared Sub Invoke(target As Object, name As String, ParamArray args As Object())
         target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
     End Sub
@@ -266,7 +242,6 @@ Public Class PreferencesTests
 
         saveINIFile()
         checkINIFile()
-        setDateFormats()
         Dim csv = Path.Combine(root, "T4_NODEA_19jul2015_1000_1010_disk.csv")
         IO.File.WriteAllText(csv, IO.File.ReadAllText(SampleFiles().First(Function(f) f.EndsWith("NODEA_19jul2015_1000_1010_disk.csv"))).Replace("[MON.DSK]OpRt", "[MYDSK]Reads"))
         Assert.Equal(DialogResult.OK, LoadCsv({csv}))

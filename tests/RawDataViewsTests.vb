@@ -1,10 +1,6 @@
 ' Show Raw Data and Configuration Data: the views of the loaded samples.
 Public Class RawDataViewsTests
-    ' Fresh dialogs: under Mono, Shown (which the load helper answers) is raised on a form's first showing only.
     Private Shared Sub LoadSamples()
-        setDateFormats()
-        T4_Viewer.My.MyProject.Forms.T4_Preprocessor = Nothing
-        T4_Viewer.My.MyProject.Forms.Load_Options = Nothing
         Assert.Equal(DialogResult.OK, LoadCsv())
     End Sub
 

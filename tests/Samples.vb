@@ -32,22 +32,29 @@ Public Module Samples
         AddHandler form.Shown, handler
     End Sub
 
-    ' Message boxes shown while a test runs: their captions and texts, answered with the button named
-    ' in MessageBoxAnswer (the first button when it is "").
-    Public ReadOnly MessagesShown As New List(Of String)
-    Public MessageBoxAnswer As String = ""
-    Private WithEvents messageBoxTimer As New Timer With {.Interval = 200, .Enabled = True}
-
-    Private Sub messageBoxTimer_Tick(sender As Object, e As EventArgs) Handles messageBoxTimer.Tick
-        For Each box In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
-            Dim text = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            MessagesShown.Add(box.Text & ": " & If(text?.GetValue(box), ""))
-            Dim buttons = box.Controls.OfType(Of Button)().ToList()
-            Dim answer = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = MessageBoxAnswer)
-            If answer Is Nothing Then answer = buttons.First()
-            answer.PerformClick()
-        Next
-    End Sub
+    ' Runs act while message boxes it raises are answered with the given results, in order; returns how many were.
+    Public Function Answering(act As Action, ParamArray answers As DialogResult()) As Integer
+        Dim queue As New Queue(Of DialogResult)(answers)
+        Dim asked As Integer = 0
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.GetType().Name.Contains("MessageBox") AndAlso f.Visible AndAlso queue.Count > 0 Then
+                                       asked += 1
+                                       f.DialogResult = queue.Dequeue()
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            act()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        Return asked
+    End Function
 
     ' Answers the next Load_Options showing with these files (Cancel when files is Nothing).
     Public Sub AnswerLoadOptions(files As IEnumerable(Of String))
