@@ -1,7 +1,7 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 ' Loads CSV files through the program's own preprocessor, answering its Load_Options dialog as a user would.
 Public Module Samples
-    Public ReadOnly Property DataFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
+    Public ReadOnly Property DataFolder As String = Path.Combine(Path.GetDirectoryName(GetType(Samples).Assembly.Location), "data")
 
     Public Function SampleFiles() As List(Of String)
         Return Directory.GetFiles(Path.Combine(DataFolder, "samples"), "*.csv").OrderBy(Function(f) f).ToList()
@@ -32,8 +32,23 @@ Public Module Samples
         AddHandler form.Shown, handler
     End Sub
 
+    ' A message box that no test expects is answered with its first button after a second and written
+    ' to the output, so that it cannot hold up the run.
+    Private answeringActive As Boolean
+    Private WithEvents unexpectedBoxTimer As New Timer With {.Interval = 1000, .Enabled = True}
+
+    Private Sub unexpectedBoxTimer_Tick(sender As Object, e As EventArgs) Handles unexpectedBoxTimer.Tick
+        If answeringActive Then Return
+        For Each box In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+            Dim text = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Console.WriteLine("Unexpected message box: " & box.Text & ": " & CStr(text?.GetValue(box)))
+            box.Controls.OfType(Of Button)().First().PerformClick()
+        Next
+    End Sub
+
     ' Runs act while message boxes it raises are answered with the given results, in order; returns how many were.
     Public Function Answering(act As Action, ParamArray answers As DialogResult()) As Integer
+        answeringActive = True
         Dim queue As New Queue(Of DialogResult)(answers)
         Dim asked As Integer = 0
         Dim t As New Timer With {.Interval = 100}
@@ -50,6 +65,7 @@ Public Module Samples
         Try
             act()
         Finally
+            answeringActive = False
             t.Stop()
             t.Dispose()
         End Try
