@@ -231,13 +231,12 @@ Partial Public Class T4_Chart
             For i1 As Integer = frameNumber To timeListDGV.Rows.Count - 2
                 '   move the end of this row to the start
                 '   move the end of i1+1 to the end of i1
-                markerIdent = chartIdent & "v" & i1.ToString & "v"
-                ' Marker names follow "timeMarker_<row>_<kind>_<chartIdent>v<row>v". A Start and
-                ' End marker must exist for each row in this range.
+                markerIdent = chartIdent
+                ' Marker names follow "timeMarker_<row>_<kind>_<chartIdent>" (addTimeMarkers). A
+                ' Start and End marker must exist for each row in this range.
                 Dim thisSTM As DataVisualization.Charting.Annotation = pChart.Annotations.FindByName("timeMarker_" & i1 & "_Start_" & markerIdent)
                 Dim thisETM As DataVisualization.Charting.Annotation = pChart.Annotations.FindByName("timeMarker_" & i1 & "_End_" & markerIdent)
 
-                markerIdent = chartIdent & "v" & (i1 + 1).ToString & "v"
                 Dim nextSTM As DataVisualization.Charting.Annotation = pChart.Annotations.FindByName("timeMarker_" & (i1 + 1) & "_Start_" & markerIdent)
                 Dim nextETM As DataVisualization.Charting.Annotation = pChart.Annotations.FindByName("timeMarker_" & (i1 + 1) & "_End_" & markerIdent)
 
@@ -255,7 +254,6 @@ Partial Public Class T4_Chart
 
             Dim topNum As Integer = timeListDGV.Rows.Count - 1
             '   remove the annotations from the top
-            markerIdent = chartIdent & "v" & topNum.ToString & "v"
             Dim topSTM As DataVisualization.Charting.Annotation = pChart.Annotations.FindByName("timeMarker_" & topNum & "_Start_" & markerIdent)
             Dim topETM As DataVisualization.Charting.Annotation = pChart.Annotations.FindByName("timeMarker_" & topNum & "_End_" & markerIdent)
             Dim topLabel As DataVisualization.Charting.Annotation = pChart.Annotations.FindByName("timeMarker_" & topNum & "_Label_" & markerIdent)
