@@ -465,7 +465,12 @@ Partial Public Class T4_Chart
             classesListBox.SetSelected(heldSelectedIndices(1), True)
             AddHandler classesListBox.SelectedIndexChanged, AddressOf classesListBox_SelectedIndexChanged
         End If
-        If heldSelectedIndices.Count > 0 Then classesListBox.SetSelected(heldSelectedIndices(0), True)
+        ' Reselecting an already selected item raises no event, so the handler is called to redraw.
+        If heldSelectedIndices.Count > 0 AndAlso classesListBox.GetSelected(heldSelectedIndices(0)) Then
+            classesListBox_SelectedIndexChanged(classesListBox, EventArgs.Empty)
+        ElseIf heldSelectedIndices.Count > 0 Then
+            classesListBox.SetSelected(heldSelectedIndices(0), True)
+        End If
     End Sub
 
     Private Sub granularityToolStripMenuItem_DDClick(sender As Object, e As ToolStripItemClickedEventArgs) Handles granularityToolStripMenuItem.DropDownItemClicked, granularity3DToolStripMenuItem.DropDownItemClicked

@@ -249,8 +249,8 @@ Partial Public Class T4_Chart
 
         End If
         ' theItem is set on both branches before this reselection. In the Else branch the item is
-        ' already selected in multi-select mode.
-        classesListBox.SetSelected(theItem, True)
+        ' already selected, and reselecting it raises no event, so the handler is called to redraw.
+        If classesListBox.GetSelected(theItem) Then classesListBox_SelectedIndexChanged(classesListBox, EventArgs.Empty) Else classesListBox.SetSelected(theItem, True)
         ChartToolStripMenuItem.HideDropDown()
     End Sub
 
