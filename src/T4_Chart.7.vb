@@ -407,6 +407,7 @@ Partial Public Class T4_Chart
                                             'if the thisSeriesID >0 then check if it doesn't fit with ID>0 and then don't plot
                                             If thisSeriesID = 0 Then
                                                 newTimes.Add(currentDayString)
+                                                newValues.Add(0)
                                                 index = newTimes.IndexOf(currentDayString)
                                                 pChart.Series(thisSeriesID).Points.AddXY(common_code.graphDateFormat(newTimes(index), Not allDaysRB.Checked), 0)
                                             End If
@@ -675,6 +676,7 @@ Partial Public Class T4_Chart
                                                 'if the thisSeriesID >0 then check if it doesn't fit with ID>0 and then don't plot
                                                 If thisSeriesID = 0 Then
                                                     newTimes.Add(currentDayString)
+                                                    newValues.Add(0)
                                                     index = newTimes.IndexOf(currentDayString)
                                                     pChart.Series(thisSeriesID).Points.AddXY(common_code.graphDateFormat(newTimes(index), Not allDaysRB.Checked), 0)
                                                 End If
@@ -690,8 +692,10 @@ Partial Public Class T4_Chart
             End If
 
             currentStage = 6010
-            ' Sorting keeps the shared time axis in time order for the next series.
-            newTimes.Sort(New timeListComparer)
+            ' Sorting keeps the shared time axis in time order for the next series; the values move with their times.
+            Dim sortedTimes() As String = newTimes.ToArray, sortedValues() As Double = newValues.ToArray
+            If sortedValues.Length = sortedTimes.Length Then Array.Sort(sortedTimes, sortedValues, New timeListComparer) : newValues = sortedValues.ToList Else Array.Sort(sortedTimes, New timeListComparer)
+            newTimes = sortedTimes.ToList
 
             currentStage = 6020
 
