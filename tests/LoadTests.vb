@@ -24,7 +24,7 @@ Public Class LoadTests
 
     <Fact>
     Public Sub SamplesAcrossMidnightGiveTwoDays()
-        Dim lines As New List(Of String) From {"Monitor comment: NODEC,Sampling interval: 600 seconds", "[MON.SYST]Sample Time,[MON.SYST]Cpu Busy"}
+        Dim lines As New List(Of String) From {"Monitor comment: NODEC HP rx2660 (4 x 1.60GHz) (16384 MB memory),MpCpus: 4,Sampling interval: 600 seconds", "[MON.SYST]Sample Time,[MON.SYST]Cpu Busy"}
         For i = 0 To 24
             lines.Add(CDate("2015-07-19 22:00").AddMinutes(10 * i).ToString("dd-MMM-yyyy HH:mm:ss").ToUpper() & "," & i)
         Next
@@ -33,7 +33,10 @@ Public Class LoadTests
         Dim controlRow = t4Dataset.Tables("Control_Data").Rows(0)
         Assert.Equal(2, CInt(controlRow("Days")))
         Assert.Equal(CDate("2015-07-20"), CDate(controlRow("Day-2")))
-        Assert.True(OpenMainWindow().singleDayRB.Enabled)
+        Dim main = OpenMainWindow()
+        Assert.True(main.singleDayRB.Enabled)
+        Assert.True(main.daysControlPanel.Visible)
+        Assert.Equal(25, main.pChart.Series(0).Points.Count)
     End Sub
 
     <Fact>
