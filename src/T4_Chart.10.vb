@@ -323,12 +323,12 @@ Partial Public Class T4_Chart
         Dim bm As New Bitmap(SplitContainer.Panel2.Width, SplitContainer.Panel2.Height)
         Dim sendingBtn As ToolStripMenuItem = sender
         Dim format As String
-        If sendingBtn.Name = "saveToolStripMenuItem" Then
+        If sendingBtn Is saveChartToolStripMenuItem OrElse sendingBtn Is chartCSMsaveImageToolStripMenuItem Then
             format = preferredImageFormat
         Else
-            ' Other senders take the format from the first three characters of their name.
+            ' Other senders take the format from their name up to the first "_".
             ' Anything not matched below falls back to JPEG.
-            format = sendingBtn.Name.ToString.Substring(0, 3)
+            format = sendingBtn.Name.ToString.Split("_"c)(0)
         End If
         Dim outputformat As System.Drawing.Imaging.ImageFormat
         Select Case format.ToLower
@@ -369,6 +369,7 @@ Partial Public Class T4_Chart
                 ser.IsVisibleInLegend = True
             Next
             SplitContainer.Panel2.DrawToBitmap(bm, SplitContainer.Panel2.ClientRectangle)
+            pChart.DrawToBitmap(bm, pChart.Bounds)
             bm.Save(saveImageDialog.FileName, outputformat)
             For Each ser As System.Windows.Forms.DataVisualization.Charting.Series In pChart.Series
                 ser.IsVisibleInLegend = False

@@ -1,0 +1,119 @@
+Imports System.Drawing
+Imports System.Drawing.Imaging
+Imports System.Drawing.Printing
+Imports System.Reflection
+
+' Save Chart Image, Print and Recipes on the main window once the samples are charted.
+Public Class PrintImageRecipeTests
+    Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "print-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(folder)
+    End Sub
+
+    Private Shared Function Charted() As T4_Viewer.T4_Chart
+        Assert.Equal(DialogResult.OK, LoadCsv())
+        Dim main = OpenMainWindow()
+        main.classesListBox.SelectedItem = "System Overview"
+        Application.DoEvents()
+        Return main
+    End Function
+
+    ' Clicks item while the save dialog it opens is answered with fileName.
+    Private Shared Sub SaveAs(main As T4_Viewer.T4_Chart, item As ToolStripMenuItem, fileName As String)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.Visible AndAlso f.Modal AndAlso f IsNot main Then
+                                       Dim all = Descendants(f)
+                                       all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
+                                       all.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            item.PerformClick()
+        Finally
+            t.Dispose()
+        End Try
+    End Sub
+
+    Private Shared Function Descendants(c As Control) As List(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(k) {k}.Concat(Descendants(k))).ToList()
+    End Function
+
+    ' More than one colour inside the chart's area: the chart is drawn.
+    Private Shared Function Colours(bm As Bitmap) As Integer
+        Dim seen As New HashSet(Of Integer)
+        For x = 0 To bm.Width - 1 Step 3
+            For y = 0 To bm.Height - 1 Step 3
+                seen.Add(bm.GetPixel(x, y).ToArgb)
+            Next
+        Next
+        Return seen.Count
+    End Function
+
+    <Fact>
+    Public Sub EachImageFormatItemSavesItsFormatShowingTheChart()
+        Dim main = Charted()
+        Dim expected As New Dictionary(Of String, ImageFormat) From {{"jpg", ImageFormat.Jpeg}, {"bmp", ImageFormat.Bmp}, {"gif", ImageFormat.Gif}, {"png", ImageFormat.Png}, {"tiff", ImageFormat.Tiff}}
+        For Each item As ToolStripMenuItem In main.saveChartToolStripMenuItem.DropDownItems
+            Dim file = Path.Combine(folder, "chart." & item.Text)
+            SaveAs(main, item, file)
+            Using bm As New Bitmap(file)
+                Assert.Equal(expected(item.Text).Guid, bm.RawFormat.Guid)
+                Assert.True(Colours(bm) > 2, item.Text & " holds one colour")
+            End Using
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SaveChartImageUsesTheDefaultImageFormat()
+        Dim main = Charted()
+        preferredImageFormat = "png"
+        Dim file = Path.Combine(folder, "default.png")
+        SaveAs(main, main.saveChartToolStripMenuItem, file)
+        Using bm As New Bitmap(file)
+            Assert.Equal(ImageFormat.Png.Guid, bm.RawFormat.Guid)
+        End Using
+        preferredImageFormat = "jpg"
+    End Sub
+
+    <Fact>
+    Public Sub PrintPageHandlerDrawsAPageHoldingTheChart()
+        Dim main = Charted()
+        Using bm As New Bitmap(1100, 850), g = Graphics.FromImage(bm)
+            g.Clear(Color.White)
+            Dim page As New PrintPageEventArgs(g, New Rectangle(50, 50, 1000, 750), New Rectangle(0, 0, 1100, 850), Nothing)
+            GetType(T4_Viewer.T4_Chart).GetMethod("printPageHandler", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {main, page})
+            Assert.True(Colours(bm) > 2)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavedRecipeIsListedAtStartAndRecallRestoresTheSelection()
+        Dim main = Charted()
+        checkINIFile() ' the root folder a start reads
+        Dim box = T4_Viewer.My.MyProject.Forms.multiLineInputBox
+        WhenShown(box, Sub()
+                           box.Controls("inputBox0").Text = "Sys"
+                           box.ValidateChildren()
+                           box.multiInputOKButton.Focus()
+                           box.multiInputOKButton.PerformClick()
+                       End Sub)
+        main.saveRecipeToolStripMenuItem.PerformClick()
+        Using started As New T4_Viewer.T4_Chart
+            started.Show()
+            Application.DoEvents()
+            Assert.Contains("Sys", started.recallRecipeToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+        End Using
+        main.classesListBox.SelectedItem = "Paging"
+        Application.DoEvents()
+        main.recallRecipeToolStripMenuItem.DropDownItems("Sys").PerformClick()
+        Application.DoEvents()
+        File.Delete(Path.Combine(checkRootFolder(), "T4_Recipes", "Sys.t4r"))
+        Assert.Equal("System Overview", main.classesListBox.SelectedItem)
+    End Sub
+End Class
