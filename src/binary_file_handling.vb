@@ -59,7 +59,7 @@ Module binary_file_handling
             listOfFilesForNodeAndType.Clear()
             nodeConfigurationData.Clear()
 
-            t4Dataset.Clear()
+            t4Dataset.Tables.Clear()
             nodeList.Clear()
 
             binaryFileBaseFileName = System.IO.Path.GetFileName(binaryFileName).Split(".")(0)
@@ -217,7 +217,7 @@ Module binary_file_handling
             listOfFilesForNodeAndType.Clear()
             nodeConfigurationData.Clear()
 
-            t4Dataset.Clear()
+            t4Dataset.Tables.Clear()
             nodeList.Clear()
 
             binaryFileBaseFileName = System.IO.Path.GetFileName(binaryFileName).Split(".")(0)

@@ -1,0 +1,71 @@
+Imports System.IO.Compression
+
+' File > Save Binary and File > Open > T4 Binary File on the main window, and the compression level
+' chosen under Preferences > Save Options > Binary File Compression.
+Public Class BinaryFileTests
+    Private ReadOnly folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "bin" & Guid.NewGuid().ToString("N"))).FullName
+
+    ' Answers the next file dialog shown as a user does: types the name in its File name box and presses Open or Save.
+    Private Shared Sub AnswerFileDialog(fileName As String)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   Dim all = Descendants(f)
+                                   Dim name = all.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                                   Dim ok = all.OfType(Of Button).FirstOrDefault(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", "")))
+                                   If f.Visible AndAlso name IsNot Nothing AndAlso ok IsNot Nothing Then
+                                       t.Stop()
+                                       name.Text = fileName
+                                       ok.PerformClick()
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    Private Shared Function Descendants(c As Control) As List(Of Control)
+        Dim list = c.Controls.Cast(Of Control).ToList()
+        Return list.Concat(list.SelectMany(Function(x) Descendants(x))).ToList()
+    End Function
+
+    Private Shared Sub SaveBinary(fileName As String)
+        AnswerFileDialog(fileName)
+        OpenMainWindow().saveProcessedDataToolStripMenuItem.PerformClick()
+    End Sub
+
+    ' File > Open > T4 Binary File, waiting until the read has finished and the chart is built.
+    Private Shared Sub OpenBinary(fileName As String)
+        Dim main = OpenMainWindow()
+        AnswerFileDialog(fileName)
+        main.T4BinaryFileToolStripMenuItem.PerformClick()
+        Dim until = Now.AddSeconds(30)
+        Do
+            Application.DoEvents()
+        Loop While (main.binaryBackgroundBackgroundWorker.IsBusy OrElse Not main.Enabled) AndAlso Now < until
+    End Sub
+
+    Private Shared Function Snapshot() As List(Of String)
+        Dim rows = t4Dataset.Tables.Cast(Of DataTable).SelectMany(Function(t) t.Rows.Cast(Of DataRow).Select(Function(r) t.TableName & ":" & String.Join("|", r.ItemArray)))
+        Return rows.Concat(nodeList.Keys.Cast(Of String)).Concat(listOfDaysInOrder).OrderBy(Function(s) s).ToList()
+    End Function
+
+    <Fact>
+    Public Sub SavedSamplesOpenWithTheSameTablesNodesDaysAndValues()
+        Assert.Equal(DialogResult.OK, LoadCsv())
+        Dim main = OpenMainWindow()
+        Dim loaded = Snapshot()
+        Dim classes = main.classesListBox.Items.Cast(Of String).ToArray()
+        Dim file = Path.Combine(folder, "samples.t4z")
+        SaveBinary(file)
+        Assert.True(IO.File.Exists(file))
+        ' Opened after a CSV load, then again after the binary load.
+        For Each pass In {1, 2}
+            OpenBinary(file)
+            Assert.Equal(loaded, Snapshot())
+            Assert.Equal(classes, main.classesListBox.Items.Cast(Of String).ToArray())
+            Assert.Equal({"NODEA", "NODEB"}, main.nodesListBox.Items.Cast(Of String).ToArray())
+            Assert.Equal(11, main.pChart.Series(0).Points.Count)
+        Next
+    End Sub
+End Class
