@@ -404,13 +404,13 @@ Partial Public Class T4_Chart
         Dim menuItemStruck As ToolStripMenuItem = e.ClickedItem
 
         ' Radio-style behaviour: every item is cleared and then only the clicked one is checked.
-        ' The item's Name is stored as the preference.
+        ' The item's Text is stored as the preference.
         For Each tsmItem As ToolStripMenuItem In binaryFileCompressionToolStripMenuItem.DropDownItems
             tsmItem.Checked = False
         Next
 
         menuItemStruck.Checked = True
-        preferredCompressionLevel = menuItemStruck.Name
+        preferredCompressionLevel = menuItemStruck.Text
         preferencesToolStripMenuItem.HideDropDown()
 
     End Sub

@@ -300,9 +300,8 @@ Partial Public Class T4_Chart
 
         'add binary file compression options
         With binaryFileCompressionToolStripMenuItem
-            ' Names drop the spaces ("No Compression" becomes "NoCompression"), while
-            ' preferredCompressionLevel is compared with the spaced text. No click handler is
-            ' attached here.
+            ' Names drop the spaces ("No Compression" becomes "NoCompression"); the Text is what
+            ' preferredCompressionLevel holds. No click handler is attached here.
             For Each optionItem In {"Fastest", "Optimal", "No Compression"}
                 Dim individualMenuItem As New ToolStripMenuItem
                 With individualMenuItem

@@ -1,5 +1,3 @@
-Imports System.IO.Compression
-
 ' File > Save Binary and File > Open > T4 Binary File on the main window, and the compression level
 ' chosen under Preferences > Save Options > Binary File Compression.
 Public Class BinaryFileTests
@@ -66,6 +64,26 @@ Public Class BinaryFileTests
             Assert.Equal(classes, main.classesListBox.Items.Cast(Of String).ToArray())
             Assert.Equal({"NODEA", "NODEB"}, main.nodesListBox.Items.Cast(Of String).ToArray())
             Assert.Equal(11, main.pChart.Series(0).Points.Count)
+        Next
+    End Sub
+
+    ' Mono's zip writer compresses at every level, so the level is checked as saved and read back from t4viewer.ini.
+    <Fact>
+    Public Sub EachCompressionLevelIsKeptAndWritesAFileThatOpens()
+        Dim main = OpenMainWindow()
+        For Each level As ToolStripMenuItem In main.binaryFileCompressionToolStripMenuItem.DropDownItems.Cast(Of ToolStripMenuItem).ToList()
+            ' Save Binary is for data loaded from CSV files.
+            LoadCsv()
+            Dim tables = t4Dataset.Tables.Count
+            level.PerformClick()
+            Dim file = Path.Combine(folder, level.Name & ".t4z")
+            SaveBinary(file)
+            OpenBinary(file)
+            Assert.Equal(tables, t4Dataset.Tables.Count)
+            saveINIFile()
+            preferredCompressionLevel = ""
+            checkINIFile()
+            Assert.Equal(level.Text, preferredCompressionLevel)
         Next
     End Sub
 End Class
