@@ -633,7 +633,7 @@ Module binary_file_handling
                         ' Customized shadow set - fill in customShadow dictionary
                         If shadowSetDescriptor.name <> "" Then
                             ' Some Custom Shadow is used in current configuration, so amend the shadow hash table  - otherwise this custom shadow rule is not used
-                            customShadowSetsList.Add(shadowSetName, shadowSetDescriptor)
+                            customShadowSetsList(shadowSetName) = shadowSetDescriptor
                         End If
                     Next
                 End If

@@ -86,6 +86,35 @@ Public Class BinaryFileTests
         Assert.True(OpenMainWindow().daysControlPanel.Visible)
     End Sub
 
+    <Fact>
+    Public Sub FileSavedWithCustomShadowRulesOpensAfterAStartThatLoadedThem()
+        OpenMainWindow()
+        Dim rules = Directory.CreateDirectory(Path.Combine(rootFolder, "T4_ShadowSetRules")).FullName
+        File.WriteAllText(Path.Combine(rules, "Custom1.t4s"), "Name:Custom1" & vbLf & "---SetMap = DSA1|DKA100,DKA200" & vbLf)
+        Dim before = shadowRules
+        shadowRules = "Custom"
+        shadowRuleSetsForThisConfiguration.Clear()
+        shadowRuleSetsForThisConfiguration.Add("Custom1")
+        Try
+            ' A start with these settings loads the rule set.
+            saveINIFile()
+            checkINIFile()
+            Assert.True(customShadowSetsList.ContainsKey("Custom1"))
+            LoadCsv()
+            Dim loaded = Snapshot()
+            Dim saved = Path.Combine(folder, "custom.t4z")
+            SaveBinary(saved)
+            OpenBinary(saved)
+            Assert.Equal("Binary file: custom", OpenMainWindow().dataSourceLabel.Text)
+            Assert.Equal(loaded, Snapshot())
+            Assert.Equal("DKA100,DKA200", CType(customShadowSetsList("Custom1"), shadowListDescriptor).shadowSetList("DSA1"))
+        Finally
+            shadowRules = before
+            shadowRuleSetsForThisConfiguration.Clear()
+            saveINIFile()
+        End Try
+    End Sub
+
     ' Mono's zip writer compresses at every level, so the level is checked as saved and read back from t4viewer.ini.
     <Fact>
     Public Sub EachCompressionLevelIsKeptAndWritesAFileThatOpens()
