@@ -35,12 +35,19 @@ Public Class BinaryFileTests
     ' File > Open > T4 Binary File, waiting until the read has finished and the chart is built.
     Private Shared Sub OpenBinary(fileName As String)
         Dim main = OpenMainWindow()
-        AnswerFileDialog(fileName)
-        main.T4BinaryFileToolStripMenuItem.PerformClick()
-        Dim until = Now.AddSeconds(30)
-        Do
-            Application.DoEvents()
-        Loop While (main.binaryBackgroundBackgroundWorker.IsBusy OrElse Not main.Enabled) AndAlso Now < until
+        ' The read's completion comes back on the window's thread, as it does in the running program.
+        Dim context = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Try
+            AnswerFileDialog(fileName)
+            main.T4BinaryFileToolStripMenuItem.PerformClick()
+            Dim until = Now.AddSeconds(30)
+            Do
+                Application.DoEvents()
+            Loop While (main.binaryBackgroundBackgroundWorker.IsBusy OrElse Not main.Enabled) AndAlso Now < until
+        Finally
+            Threading.SynchronizationContext.SetSynchronizationContext(context)
+        End Try
     End Sub
 
     Private Shared Function Snapshot() As List(Of String)
