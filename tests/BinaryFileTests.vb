@@ -1,0 +1,144 @@
+' File > Save Binary and File > Open > T4 Binary File on the main window, and the compression level
+' chosen under Preferences > Save Options > Binary File Compression.
+Public Class BinaryFileTests
+    Private ReadOnly folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "bin" & Guid.NewGuid().ToString("N"))).FullName
+
+    ' Answers the next file dialog shown as a user does: types the name in its File name box and presses Open or Save.
+    Private Shared Sub AnswerFileDialog(fileName As String)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   Dim all = Descendants(f)
+                                   Dim name = all.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                                   Dim ok = all.OfType(Of Button).FirstOrDefault(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", "")))
+                                   If f.Visible AndAlso name IsNot Nothing AndAlso ok IsNot Nothing Then
+                                       t.Stop()
+                                       name.Text = fileName
+                                       ok.PerformClick()
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    Private Shared Function Descendants(c As Control) As List(Of Control)
+        Dim list = c.Controls.Cast(Of Control).ToList()
+        Return list.Concat(list.SelectMany(Function(x) Descendants(x))).ToList()
+    End Function
+
+    Private Shared Sub SaveBinary(fileName As String)
+        AnswerFileDialog(fileName)
+        OpenMainWindow().saveProcessedDataToolStripMenuItem.PerformClick()
+    End Sub
+
+    ' File > Open > T4 Binary File, waiting until the read has finished and the chart is built.
+    Private Shared Sub OpenBinary(fileName As String)
+        Dim main = OpenMainWindow()
+        ' The read's completion comes back on the window's thread, as it does in the running program.
+        Dim context = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Try
+            AnswerFileDialog(fileName)
+            main.T4BinaryFileToolStripMenuItem.PerformClick()
+            Dim until = Now.AddSeconds(30)
+            Do
+                Application.DoEvents()
+            Loop While (main.binaryBackgroundBackgroundWorker.IsBusy OrElse Not main.Enabled) AndAlso Now < until
+        Finally
+            Threading.SynchronizationContext.SetSynchronizationContext(context)
+        End Try
+    End Sub
+
+    Private Shared Function Snapshot() As List(Of String)
+        Dim rows = t4Dataset.Tables.Cast(Of DataTable).SelectMany(Function(t) t.Rows.Cast(Of DataRow).Select(Function(r) t.TableName & ":" & String.Join("|", r.ItemArray)))
+        Return rows.Concat(nodeList.Keys.Cast(Of String)).Concat(listOfDaysInOrder).OrderBy(Function(s) s).ToList()
+    End Function
+
+    <Fact>
+    Public Sub SavedSamplesOpenWithTheSameTablesNodesDaysAndValues()
+        Assert.Equal(DialogResult.OK, LoadCsv())
+        Dim main = OpenMainWindow()
+        Dim loaded = Snapshot()
+        Dim classes = main.classesListBox.Items.Cast(Of String).ToArray()
+        Dim file = Path.Combine(folder, "samples.t4z")
+        SaveBinary(file)
+        Assert.True(IO.File.Exists(file))
+        ' Opened after a CSV load, then again after the binary load.
+        For Each pass In {1, 2}
+            OpenBinary(file)
+            Assert.Equal(loaded, Snapshot())
+            Assert.Equal(classes, main.classesListBox.Items.Cast(Of String).ToArray())
+            Assert.Equal({"NODEA", "NODEB"}, main.nodesListBox.Items.Cast(Of String).ToArray())
+            Assert.Equal(11, main.pChart.Series(0).Points.Count)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SamplesAcrossMidnightOpenWithBothDays()
+        Dim lines As New List(Of String) From {"Monitor comment: NODEC HP rx2660 (4 x 1.60GHz) (16384 MB memory),MpCpus: 4,Sampling interval: 600 seconds", "[MON.SYST]Sample Time,[MON.SYST]Cpu Busy"}
+        For i = 0 To 24
+            lines.Add(CDate("2015-07-19 22:00").AddMinutes(10 * i).ToString("dd-MMM-yyyy HH:mm:ss").ToUpper() & "," & i)
+        Next
+        Dim csv = Path.Combine(folder, "T4_NODEC_19jul2015_2200_0200_comp.csv")
+        File.WriteAllLines(csv, lines)
+        Assert.Equal(DialogResult.OK, LoadCsv({csv}))
+        Dim loaded = Snapshot()
+        Dim saved = Path.Combine(folder, "midnight.t4z")
+        SaveBinary(saved)
+        OpenBinary(saved)
+        Assert.Equal(loaded, Snapshot())
+        Assert.Equal(2, numberOfSampleDays)
+        Assert.Equal(2, listOfDaysInOrder.Count)
+        Assert.True(OpenMainWindow().daysControlPanel.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub FileSavedWithCustomShadowRulesOpensAfterAStartThatLoadedThem()
+        OpenMainWindow()
+        Dim rules = Directory.CreateDirectory(Path.Combine(rootFolder, "T4_ShadowSetRules")).FullName
+        File.WriteAllText(Path.Combine(rules, "Custom1.t4s"), "Name:Custom1" & vbLf & "---SetMap = DSA1|DKA100,DKA200" & vbLf)
+        Dim before = shadowRules
+        shadowRules = "Custom"
+        shadowRuleSetsForThisConfiguration.Clear()
+        shadowRuleSetsForThisConfiguration.Add("Custom1")
+        Try
+            ' A start with these settings loads the rule set.
+            saveINIFile()
+            checkINIFile()
+            Assert.True(customShadowSetsList.ContainsKey("Custom1"))
+            LoadCsv()
+            Dim loaded = Snapshot()
+            Dim saved = Path.Combine(folder, "custom.t4z")
+            SaveBinary(saved)
+            OpenBinary(saved)
+            Assert.Equal("Binary file: custom", OpenMainWindow().dataSourceLabel.Text)
+            Assert.Equal(loaded, Snapshot())
+            Assert.Equal("DKA100,DKA200", CType(customShadowSetsList("Custom1"), shadowListDescriptor).shadowSetList("DSA1"))
+        Finally
+            shadowRules = before
+            shadowRuleSetsForThisConfiguration.Clear()
+            saveINIFile()
+        End Try
+    End Sub
+
+    ' Mono's zip writer compresses at every level, so the level is checked as saved and read back from t4viewer.ini.
+    <Fact>
+    Public Sub EachCompressionLevelIsKeptAndWritesAFileThatOpens()
+        Dim main = OpenMainWindow()
+        For Each level As ToolStripMenuItem In main.binaryFileCompressionToolStripMenuItem.DropDownItems.Cast(Of ToolStripMenuItem).ToList()
+            ' Save Binary is for data loaded from CSV files.
+            LoadCsv()
+            Dim tables = t4Dataset.Tables.Count
+            level.PerformClick()
+            Dim file = Path.Combine(folder, level.Name & ".t4z")
+            SaveBinary(file)
+            OpenBinary(file)
+            Assert.Equal(tables, t4Dataset.Tables.Count)
+            saveINIFile()
+            preferredCompressionLevel = ""
+            checkINIFile()
+            Assert.Equal(level.Text, preferredCompressionLevel)
+        Next
+    End Sub
+End Class
