@@ -96,6 +96,7 @@ Public Class PrintImageRecipeTests
     Public Sub SavedRecipeIsListedAtStartAndRecallRestoresTheSelection()
         Dim main = Charted()
         checkINIFile() ' the root folder a start reads
+        Dim savedClass = main.classesListBox.SelectedItem
         Dim box = T4_Viewer.My.MyProject.Forms.multiLineInputBox
         WhenShown(box, Sub()
                            box.Controls("inputBox0").Text = "Sys"
@@ -109,11 +110,11 @@ Public Class PrintImageRecipeTests
             Application.DoEvents()
             Assert.Contains("Sys", started.recallRecipeToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
         End Using
-        main.classesListBox.SelectedItem = "Paging"
+        main.classesListBox.SelectedIndex = If(main.classesListBox.SelectedIndex = 0, 1, 0)
         Application.DoEvents()
         main.recallRecipeToolStripMenuItem.DropDownItems("Sys").PerformClick()
         Application.DoEvents()
         File.Delete(Path.Combine(checkRootFolder(), "T4_Recipes", "Sys.t4r"))
-        Assert.Equal("System Overview", main.classesListBox.SelectedItem)
+        Assert.Equal(savedClass, main.classesListBox.SelectedItem)
     End Sub
 End Class
