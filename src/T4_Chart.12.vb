@@ -221,7 +221,7 @@ Partial Public Class T4_Chart
     Private Sub deleteMultiFrame(frameNumber As Integer, chartIdent As String)
         '   remove a row from the timelist and the timeline markers
 
-        Dim markerIdent As String
+        Dim markerIdent As String = chartIdent
 
         '   remove a timeframe from the list, reorder the others up...
         If timeListDGV.Rows.Count > 1 Then
