@@ -807,7 +807,7 @@ Module common_code
                             If nodeTable.Columns.Contains(fcmtildeclass & scrResponseMSCP_indexed_shadow_statef & shadowDisk) Or nodeTable.Columns.Contains(fcmtildeclass & scrResponseMSCP_indexed_shadow_statef_index & shadowDisk) Then
                                 Dim monDskTildeKey As String = nodeItem & "|" & shadowItemname & "|"
                                 If checkDirectDiskStatus.ContainsKey(monDskTildeKey) Then
-                                    checkDirectDiskStatus(monDskTildeKey) = checkDirectDiskStatus(monDskTildeKey).ToString & "," & shadowDisk
+                                    checkDirectDiskStatus.Item(monDskTildeKey) = checkDirectDiskStatus.Item(monDskTildeKey).ToString & "," & shadowDisk
                                 Else
                                     checkDirectDiskStatus.Add(monDskTildeKey, shadowDisk)
                                 End If
@@ -910,7 +910,7 @@ Module common_code
                     For Each shadowItemname As String In shadowList.Keys
                         If nodeTable.Columns.Contains(monDskTildeClass & scrResponseMSCP_indexed_shadow_statef & shadowItemname) Or nodeTable.Columns.Contains(monDskTildeClass & scrResponseMSCP_indexed_shadow_statef_index & shadowItemname) Then
                             If checkShadowMountStatus.ContainsKey(shadowItemname) Then
-                                checkShadowMountStatus(shadowItemname) = checkShadowMountStatus(shadowItemname).ToString & "," & nodeItem
+                                checkShadowMountStatus.Item(shadowItemname) = checkShadowMountStatus.Item(shadowItemname).ToString & "," & nodeItem
                             Else
                                 checkShadowMountStatus.Add(shadowItemname, nodeItem)
                             End If
