@@ -88,7 +88,7 @@ Public Class showShadowSets
                     shad_set_member_count = 1
                     ' A set whose mount status does not mention this node is shown as never
                     ' mounted there.
-                    If shadowMountStatus.Item(shad_Set_name).ToString.Contains(nde) Then
+                    If shadowMountStatus.ContainsKey(shad_Set_name) AndAlso shadowMountStatus.Item(shad_Set_name).ToString.Contains(nde) Then
                         ' split list of disks if necessary
                         Dim shad_set_disk_name_candidates = shadowStatus.Item(shad_Set_name).ToString.Split(",")
                         shad_set_member_count = shad_set_disk_name_candidates.Count

@@ -1455,9 +1455,7 @@ Public Class T4_Preprocessor
                 For Each shadowSetKey As String In keyList
                     Dim cellContent As String = ""
                     Dim rowIndex As Integer = 1
-                    ' Every key in the selected list needs an entry in shadowMountStatus; a
-                    ' missing one throws and ends the summary in the catch.
-                    If shadowMountStatus(shadowSetKey).ToString.Contains(nodeName) Then
+                    If shadowMountStatus.ContainsKey(shadowSetKey) AndAlso shadowMountStatus(shadowSetKey).ToString.Contains(nodeName) Then
                         ' Shadow set is mounted on this node.  Get disk list and format
                         Dim shadowMembers() As String = selectedList(shadowSetKey).ToString.Split(",")
                         rowIndex = shadowMembers.Count

@@ -1,0 +1,102 @@
+Imports T4_Viewer
+' Shadow sets: building the sets from the disk columns, shadow processing on load, the mount
+' details and the long-processing warning, on the small sample in data/shadow.
+Public Class ShadowTests
+    Private Shared Function ShadowFiles() As List(Of String)
+        Return Directory.GetFiles(Path.Combine(DataFolder, "shadow"), "*.csv").OrderBy(Function(f) f).ToList()
+    End Function
+
+    ' Loads the shadow sample with shadow processing on and waits for the background processing.
+    Private Shared Function LoadShadowSample(policy As Integer) As T4_Chart
+        shadowRules = "MatchLast2"
+        shadowReadPolicy = policy
+        processShadowSetsOnLoading = True
+        LoadCsv(ShadowFiles())
+        Dim main = OpenMainWindow()
+        Dim until = Now.AddSeconds(20)
+        While (shadowProcessingInProgress OrElse main.parallelProcessingTimer.Enabled) AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Return main
+    End Function
+
+    ' The cells of the mount details grid, by set name then node name.
+    Private Shared Function MountDetails() As Dictionary(Of String, String)
+        Dim cells As New Dictionary(Of String, String)
+        Dim details = T4_Viewer.My.MyProject.Forms.showShadowSets
+        WhenShown(details, Sub()
+                               For Each row As DataGridViewRow In details.shadowSetMountSummaryDGV.Rows
+                                   For c = 1 To details.shadowSetMountSummaryDGV.ColumnCount - 1
+                                       cells(row.Cells(0).Value & "/" & details.shadowSetMountSummaryDGV.Columns(c).HeaderText) = CStr(row.Cells(c).Value)
+                                   Next
+                               Next
+                               details.finishedButton.PerformClick()
+                           End Sub)
+        OpenMainWindow().ShadowSetMemberMountDetailsToolStripMenuItem.PerformClick()
+        Dim until = Now.AddSeconds(10)
+        While details.Visible AndAlso Now < until
+            Application.DoEvents()
+        End While
+        Return cells
+    End Function
+
+    <Fact>
+    Public Sub LoadWithShadowProcessingSumsMembersIntoShadowColumns()
+        Dim main = LoadShadowSample(shadowReadPolicies.ReadOne)
+        Assert.Equal("DGA101,DGA201", String.Join(",", shadowSetListA("DSA1").ToString.Split(",").OrderBy(Function(s) s)))
+        Dim fcm = t4Dataset.Tables("19jul2015_NODEA_fcm")
+        Assert.Equal(160.0, CDbl(fcm.Rows(0)("[NODEA][SHADOWA]Read I/O rate $DSA1")))
+        Assert.Equal(80.0, CDbl(fcm.Rows(0)("[NODEA][SHADOWA]Write I/O rate $DSA1")))
+        Assert.Equal(8.0, CDbl(fcm.Rows(0)("[NODEA][SHADOWA]Avg Read I/O size $DSA1")))
+        Assert.Contains("DSA1", main.shadowSetListBox.Items.Cast(Of Object).Select(Function(o) o.ToString))
+    End Sub
+
+    <Fact>
+    Public Sub ReadBothTakesTheLargestMemberReadFigures()
+        LoadShadowSample(shadowReadPolicies.ReadBoth)
+        Dim fcm = t4Dataset.Tables("19jul2015_NODEA_fcm")
+        Assert.Equal(100.0, CDbl(fcm.Rows(0)("[NODEA][SHADOWA]Read I/O rate $DSA1")))
+        Assert.Equal(80.0, CDbl(fcm.Rows(0)("[NODEA][SHADOWA]Write I/O rate $DSA1")))
+    End Sub
+
+    <Fact>
+    Public Sub CustomDefinitionMatchesItsMembers()
+        LoadShadowSample(shadowReadPolicies.ReadOne)
+        Try
+            shadowRules = "Custom"
+            shadowRuleSetsForThisConfiguration.Clear()
+            shadowRuleSetsForThisConfiguration.Add("SampleRules")
+            customShadowSetsList.Clear()
+            customShadowSetsList.Add("SampleRules", loadShadowDataFile("SampleRules", Path.Combine(DataFolder, "shadow")))
+            buildBasicShadowSetLists()
+            ' $1$DGA201 matches DGA201 by the part after its last "$"; DGA202 is in no definition.
+            Assert.Equal("DGA101,DGA201", shadowSetListA("DSA1"))
+            Assert.Equal("DGA102", shadowSetListA("DSA2"))
+        Finally
+            shadowRules = "MatchLast2"
+            shadowRuleSetsForThisConfiguration.Clear()
+            customShadowSetsList.Clear()
+            buildBasicShadowSetLists()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MountDetailsShowUnmountedSets()
+        LoadShadowSample(shadowReadPolicies.ReadOne)
+        Dim cells = MountDetails()
+        Assert.Contains("DGA101: Local", cells("DSA1/NODEB"))
+        Assert.Equal("DSA2 Never Mounted", cells("DSA2/NODEB"))
+        Assert.Contains("DGA202: Local", cells("DSA2/NODEA"))
+        Assert.Equal("DSA3 Never Mounted", cells("DSA3/NODEA"))
+    End Sub
+
+    <Fact>
+    Public Sub WarningOffersTheFourWaysOn()
+        Using warning As New shadowwarning With {.warningHeading = "Large number of shadow sets and samples", .defaultButton = 2}
+            WhenShown(warning, Sub() warning.continueNoShasButton.PerformClick())
+            Assert.Equal(DialogResult.Ignore, warning.ShowDialog())
+            Assert.Contains("No Shadowing", warning.Label1.Text)
+        End Using
+    End Sub
+End Class
