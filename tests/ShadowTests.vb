@@ -14,10 +14,13 @@ Public Class ShadowTests
         LoadCsv(ShadowFiles())
         Dim main = OpenMainWindow()
         Dim until = Now.AddSeconds(20)
-        While (shadowProcessingInProgress OrElse main.parallelProcessingTimer.Enabled) AndAlso Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
+        ' The main window's progress timer says "Shadow processing complete" in a message box.
+        Answering(Sub()
+                      While (shadowProcessingInProgress OrElse main.parallelProcessingTimer.Enabled) AndAlso Now < until
+                          Application.DoEvents()
+                          Threading.Thread.Sleep(20)
+                      End While
+                  End Sub, DialogResult.OK)
         Return main
     End Function
 
