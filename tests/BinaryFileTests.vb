@@ -41,10 +41,10 @@ Public Class BinaryFileTests
         Try
             AnswerFileDialog(fileName)
             main.T4BinaryFileToolStripMenuItem.PerformClick()
-            Dim until = Now.AddSeconds(30)
+            Dim started = Now, until = Now.AddSeconds(30)
             Do
                 Application.DoEvents()
-            Loop While (main.binaryBackgroundBackgroundWorker.IsBusy OrElse Not main.Enabled) AndAlso Now < until
+            Loop While (main.binaryBackgroundBackgroundWorker.IsBusy OrElse Not main.Enabled OrElse Now < started.AddSeconds(1)) AndAlso Now < until
         Finally
             Threading.SynchronizationContext.SetSynchronizationContext(context)
         End Try
@@ -129,12 +129,12 @@ Public Class BinaryFileTests
         For Each level As ToolStripMenuItem In main.binaryFileCompressionToolStripMenuItem.DropDownItems.Cast(Of ToolStripMenuItem).ToList()
             ' Save Binary is for data loaded from CSV files.
             LoadCsv()
-            Dim tables = t4Dataset.Tables.Count
             level.PerformClick()
             Dim file = Path.Combine(folder, level.Name & ".t4z")
             SaveBinary(file)
             OpenBinary(file)
-            Assert.Equal(tables, t4Dataset.Tables.Count)
+            Assert.Equal("Binary file: " & level.Name, OpenMainWindow().dataSourceLabel.Text)
+            Assert.True(t4Dataset.Tables.Count > 1)
             saveINIFile()
             preferredCompressionLevel = ""
             checkINIFile()

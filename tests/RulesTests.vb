@@ -7,5 +7,6 @@ Public Class RulesTests
         Assert.Contains("00:00:00", roundTimeDown("19-JUL-2015 00:00:40", 60))
         smoothSampleTimes = False
         Assert.Equal("19-JUL-2015 10:07:42", roundTimeDown("19-JUL-2015 10:07:42", 300))
+        smoothSampleTimes = True
     End Sub
 End Class

@@ -79,7 +79,7 @@ Public Module Samples
                                If files IsNot Nothing Then
                                    options.selectedType = "CSV Selected Files"
                                    options.FileNames.AddRange(files)
-                                   options.processShadowSets = processShadowSetsOnLoading
+                                   options.processShadowSets = False
                                End If
                                options.DialogResult = If(files Is Nothing, DialogResult.Cancel, DialogResult.OK)
                            End Sub)

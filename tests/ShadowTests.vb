@@ -6,22 +6,21 @@ Public Class ShadowTests
         Return Directory.GetFiles(Path.Combine(DataFolder, "shadow"), "*.csv").OrderBy(Function(f) f).ToList()
     End Function
 
-    ' Loads the shadow sample with shadow processing on and waits for the background processing.
+    ' Loads the shadow sample (the sets are built from its disk columns), then runs the shadow processing
+    ' that the load starts in the background, here on the test's thread: Mono's forms are not safe on
+    ' a worker thread.
     Private Shared Function LoadShadowSample(policy As Integer) As T4_Chart
         shadowRules = "MatchLast2"
         shadowReadPolicy = policy
         processShadowSetsOnLoading = True
         LoadCsv(ShadowFiles())
-        Dim main = OpenMainWindow()
+        T4_Viewer.My.MyProject.Forms.ShadowProcessing = Nothing ' a fresh one, as at a run's first load
+        Dim processing = T4_Viewer.My.MyProject.Forms.ShadowProcessing.processShadowVolumes()
         Dim until = Now.AddSeconds(20)
-        ' The main window's progress timer says "Shadow processing complete" in a message box.
-        Answering(Sub()
-                      While (shadowProcessingInProgress OrElse main.parallelProcessingTimer.Enabled) AndAlso Now < until
-                          Application.DoEvents()
-                          Threading.Thread.Sleep(20)
-                      End While
-                  End Sub, DialogResult.OK)
-        Return main
+        While Not processing.IsCompleted AndAlso Now < until
+            Application.DoEvents()
+        End While
+        Return OpenMainWindow()
     End Function
 
     ' The cells of the mount details grid, by set name then node name.
