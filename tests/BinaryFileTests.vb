@@ -76,13 +76,7 @@ Public Class BinaryFileTests
 
     <Fact>
     Public Sub SamplesAcrossMidnightOpenWithBothDays()
-        Dim lines As New List(Of String) From {"Monitor comment: NODEC HP rx2660 (4 x 1.60GHz) (16384 MB memory),MpCpus: 4,Sampling interval: 600 seconds", "[MON.SYST]Sample Time,[MON.SYST]Cpu Busy"}
-        For i = 0 To 24
-            lines.Add(CDate("2015-07-19 22:00").AddMinutes(10 * i).ToString("dd-MMM-yyyy HH:mm:ss").ToUpper() & "," & i)
-        Next
-        Dim csv = Path.Combine(folder, "T4_NODEC_19jul2015_2200_0200_comp.csv")
-        File.WriteAllLines(csv, lines)
-        Assert.Equal(DialogResult.OK, LoadCsv({csv}))
+        Assert.Equal(DialogResult.OK, LoadCsv({MidnightCsv()}))
         Dim loaded = Snapshot()
         Dim saved = Path.Combine(folder, "midnight.t4z")
         SaveBinary(saved)

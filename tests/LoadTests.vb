@@ -24,11 +24,7 @@ Public Class LoadTests
 
     <Fact>
     Public Sub SamplesAcrossMidnightGiveTwoDays()
-        Dim lines As New List(Of String) From {"Monitor comment: NODEC HP rx2660 (4 x 1.60GHz) (16384 MB memory),MpCpus: 4,Sampling interval: 600 seconds", "[MON.SYST]Sample Time,[MON.SYST]Cpu Busy"}
-        For i = 0 To 24
-            lines.Add(CDate("2015-07-19 22:00").AddMinutes(10 * i).ToString("dd-MMM-yyyy HH:mm:ss").ToUpper() & "," & i)
-        Next
-        Assert.Equal(DialogResult.OK, LoadCsv({WriteCsv("T4_NODEC_19jul2015_2200_0200_comp.csv", lines.ToArray())}))
+        Assert.Equal(DialogResult.OK, LoadCsv({MidnightCsv()}))
         Assert.Equal(2, numberOfSampleDays)
         Dim controlRow = t4Dataset.Tables("Control_Data").Rows(0)
         Assert.Equal(2, CInt(controlRow("Days")))

@@ -7,6 +7,17 @@ Public Module Samples
         Return Directory.GetFiles(Path.Combine(DataFolder, "samples"), "*.csv").OrderBy(Function(f) f).ToList()
     End Function
 
+    ' Writes a file of one node sampled every 10 minutes from 22:00 to 02:00 the next day.
+    Public Function MidnightCsv() As String
+        Dim lines As New List(Of String) From {"Monitor comment: NODEC HP rx2660 (4 x 1.60GHz) (16384 MB memory),MpCpus: 4,Sampling interval: 600 seconds", "[MON.SYST]Sample Time,[MON.SYST]Cpu Busy"}
+        For i = 0 To 24
+            lines.Add(CDate("2015-07-19 22:00").AddMinutes(10 * i).ToString("dd-MMM-yyyy HH:mm:ss").ToUpper() & "," & i)
+        Next
+        Dim csv = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName, "T4_NODEC_19jul2015_2200_0200_comp.csv")
+        File.WriteAllLines(csv, lines)
+        Return csv
+    End Function
+
     ' Opens the main window as the program does at start, with a settings file that names a root folder.
     Public Function OpenMainWindow() As T4_Viewer.T4_Chart
         Dim main = T4_Viewer.My.MyProject.Forms.T4_Chart
