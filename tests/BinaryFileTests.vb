@@ -3,30 +3,6 @@
 Public Class BinaryFileTests
     Private ReadOnly folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "bin" & Guid.NewGuid().ToString("N"))).FullName
 
-    ' Answers the next file dialog shown as a user does: types the name in its File name box and presses Open or Save.
-    Private Shared Sub AnswerFileDialog(fileName As String)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   Dim all = Descendants(f)
-                                   Dim name = all.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                                   Dim ok = all.OfType(Of Button).FirstOrDefault(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", "")))
-                                   If f.Visible AndAlso name IsNot Nothing AndAlso ok IsNot Nothing Then
-                                       t.Stop()
-                                       name.Text = fileName
-                                       ok.PerformClick()
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-    End Sub
-
-    Private Shared Function Descendants(c As Control) As List(Of Control)
-        Dim list = c.Controls.Cast(Of Control).ToList()
-        Return list.Concat(list.SelectMany(Function(x) Descendants(x))).ToList()
-    End Function
-
     Private Shared Sub SaveBinary(fileName As String)
         AnswerFileDialog(fileName)
         OpenMainWindow().saveProcessedDataToolStripMenuItem.PerformClick()

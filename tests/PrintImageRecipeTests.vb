@@ -18,32 +18,6 @@ Public Class PrintImageRecipeTests
         Application.DoEvents()
         Return main
     End Function
-
-    ' Clicks item while the save dialog it opens is answered with fileName.
-    Private Shared Sub SaveAs(main As T4_Viewer.T4_Chart, item As ToolStripMenuItem, fileName As String)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.Visible AndAlso f.Modal AndAlso f IsNot main Then
-                                       Dim all = Descendants(f)
-                                       all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
-                                       all.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            item.PerformClick()
-        Finally
-            t.Dispose()
-        End Try
-    End Sub
-
-    Private Shared Function Descendants(c As Control) As List(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(k) {k}.Concat(Descendants(k))).ToList()
-    End Function
-
     ' More than one colour inside the chart's area: the chart is drawn.
     Private Shared Function Colours(bm As Bitmap) As Integer
         Dim seen As New HashSet(Of Integer)
@@ -61,7 +35,8 @@ Public Class PrintImageRecipeTests
         Dim expected As New Dictionary(Of String, ImageFormat) From {{"jpg", ImageFormat.Jpeg}, {"bmp", ImageFormat.Bmp}, {"gif", ImageFormat.Gif}, {"png", ImageFormat.Png}, {"tiff", ImageFormat.Tiff}}
         For Each item As ToolStripMenuItem In main.saveChartToolStripMenuItem.DropDownItems
             Dim file = Path.Combine(folder, "chart." & item.Text)
-            SaveAs(main, item, file)
+            AnswerFileDialog(file)
+            item.PerformClick()
             Using bm As New Bitmap(file)
                 Assert.Equal(expected(item.Text).Guid, bm.RawFormat.Guid)
                 Assert.True(Colours(bm) > 2, item.Text & " holds one colour")
@@ -74,7 +49,8 @@ Public Class PrintImageRecipeTests
         Dim main = Charted()
         preferredImageFormat = "png"
         Dim file = Path.Combine(folder, "default.png")
-        SaveAs(main, main.saveChartToolStripMenuItem, file)
+        AnswerFileDialog(file)
+        main.saveChartToolStripMenuItem.PerformClick()
         Using bm As New Bitmap(file)
             Assert.Equal(ImageFormat.Png.Guid, bm.RawFormat.Guid)
         End Using

@@ -83,6 +83,30 @@ Public Module Samples
         Return asked
     End Function
 
+    ' Answers the next file dialog shown as a user does: types the name in its File name box and presses Open or Save.
+    Public Sub AnswerFileDialog(fileName As String)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   Dim all = Descendants(f)
+                                   Dim name = all.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                                   Dim ok = all.OfType(Of Button).FirstOrDefault(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", "")))
+                                   If f.Visible AndAlso name IsNot Nothing AndAlso ok IsNot Nothing Then
+                                       t.Stop()
+                                       name.Text = fileName
+                                       ok.PerformClick()
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    Private Function Descendants(c As Control) As List(Of Control)
+        Dim list = c.Controls.Cast(Of Control).ToList()
+        Return list.Concat(list.SelectMany(Function(x) Descendants(x))).ToList()
+    End Function
+
     ' Answers the next Load_Options showing with these files (Cancel when files is Nothing).
     Public Sub AnswerLoadOptions(files As IEnumerable(Of String))
         Dim options = T4_Viewer.My.MyProject.Forms.Load_Options
