@@ -400,7 +400,10 @@ Module binary_file_handling
 
                 debugCheckPoint = 5
 
-                t4Dataset.Tables.Add(newDatatable)
+                ' Tables are read in parallel, and the collection takes one table at a time.
+                SyncLock t4Dataset
+                    t4Dataset.Tables.Add(newDatatable)
+                End SyncLock
 
                 debugCheckPoint = 54
             Else
@@ -410,7 +413,9 @@ Module binary_file_handling
                 Dim filestream1 As IO.Stream = anEntry.Open()
 
                 Dim DT As DataTable = iFormatter.Deserialize(filestream1)
-                t4Dataset.Tables.Add(DT)
+                SyncLock t4Dataset
+                    t4Dataset.Tables.Add(DT)
+                End SyncLock
 
                 debugCheckPoint = 7
 
