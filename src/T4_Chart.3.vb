@@ -426,7 +426,7 @@ Partial Public Class T4_Chart
                     ' fifth of the form height. Example: 22 pixel rows, a top of 20 and an 800
                     ' pixel form give min(120, 160) = 120.
                     legendPanel.Top = Me.Height - t4ChartMenuStrip.Height - bottomControlsPanel.Height - 14 - Math.Min(legendDataGridView.Rows(0).Height * 4 + legendDataGridView.Top + 12, CInt(Int(Me.Height / 5)))
-                    availableHeight = legendDataGridView.Rows(0).Height * 4 + 8
+                    availableHeight = Math.Min(legendDataGridView.Rows(0).Height * 4 + legendDataGridView.Top + 12, CInt(Int(Me.Height / 5)))
                 Case "Float"
                     legendPanel.Visible = True
                     If legendPanel.Left > Me.Width - legendPanel.Width - 16 Then legendPanel.Left = Me.Width - legendPanel.Width - 16

@@ -99,4 +99,43 @@ Public Class ChartJobsTests
         main.chartTypeCB.SelectedIndex = 0
         main.allDaysRB.Checked = True
     End Sub
+
+    <Fact>
+    Public Sub DraggedMaxLineSetsTheYMaximumLockKeepsItAndYResetUndoesIt()
+        Dim main = Chart()
+        Handler(main, "yAxisResetButton_Click", main.yAxisResetButton, EventArgs.Empty)
+        main.pChart.Refresh()
+        Dim auto = main.pChart.ChartAreas(0).AxisY.Maximum, x = main.pChart.Width \ 2
+        Dim top = Enumerable.Range(0, main.pChart.Height).First(Function(y) main.pChart.HitTest(x, y).Object Is main.pChart.Annotations.FindByName("maxYSelector"))
+        Mouse(main.pChart, "OnMouseDown", x, top)
+        Mouse(main.pChart, "OnMouseMove", x, top + (main.pChart.Height - top) \ 2)
+        Mouse(main.pChart, "OnMouseUp", x, top + (main.pChart.Height - top) \ 2)
+        Dim dragged = main.pChart.ChartAreas(0).AxisY.Maximum
+        Assert.InRange(dragged, 0.1, auto * 0.9)
+        main.yAxisLockChkB.Checked = True
+        Assert.Equal(dragged, main.pChart.ChartAreas(0).AxisY.Maximum)
+        Handler(main, "yAxisResetButton_Click", main.yAxisResetButton, EventArgs.Empty)
+        Assert.False(main.yAxisLockChkB.Checked)
+        Assert.Equal(auto, main.pChart.ChartAreas(0).AxisY.Maximum)
+    End Sub
+
+    <Fact>
+    Public Sub LegendAtTheBottomShowsFourRowsAClickedSeriesIsHighlightedAndCloseHidesIt()
+        Dim main = Chart()
+        Dim grid = main.legendDataGridView
+        Handler(main, "legendPositionToolStripMenuItemPositionItems_Click", main.legendBottomToolStripMenuItem, EventArgs.Empty)
+        Assert.True(main.legendPanel.Visible)
+        Assert.True(grid.Height >= Math.Min(4, grid.Rows.Count) * grid.Rows(0).Height)
+        main.pChart.Refresh()
+        Dim x = main.pChart.Width \ 2
+        Dim y = Enumerable.Range(0, main.pChart.Height).First(Function(py) main.pChart.HitTest(x, py).Series Is main.pChart.Series(0))
+        For Each e In {"OnMouseDown", "OnMouseClick", "OnMouseUp"}
+            Mouse(main.pChart, e, x, y)
+        Next
+        Assert.True(grid.Rows(0).Cells(1).Style.Font.Bold)
+        Handler(main, "closeLegendButton_Click", main.closeLegendButton, EventArgs.Empty)
+        Assert.False(main.legendPanel.Visible)
+        Handler(main, "legendPositionToolStripMenuItemPositionItems_Click", main.legendRightToolStripMenuItem, EventArgs.Empty)
+        Assert.True(main.legendPanel.Visible)
+    End Sub
 End Class

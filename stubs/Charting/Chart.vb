@@ -495,7 +495,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 Dim clip As RectangleF
                 Dim r = Geometry(an, bounds, clip)
                 If Not r.HasValue Then Continue For
-                If RectangleF.Inflate(r.Value, HitPixels, HitPixels).Contains(pt) AndAlso RectangleF.Inflate(clip, HitPixels, HitPixels).Contains(pt) Then
+                ' Lines are caught within a few pixels; a rectangle only inside (an empty one never).
+                Dim pad = If(TypeOf an Is LineAnnotation, HitPixels, 0)
+                If RectangleF.Inflate(r.Value, pad, pad).Contains(pt) AndAlso RectangleF.Inflate(clip, HitPixels, HitPixels).Contains(pt) Then
                     Return New HitTestResult(an, Nothing)
                 End If
             Next
