@@ -111,7 +111,8 @@ Partial Public Class T4_Chart
     Private Sub separateNodesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles separateNodesToolStripMenuItem.Click, sepNodesFloatAxisToolStripMenuItem.Click, sepNodesLockAxisToolStripMenuItem.Click
 
         Dim selectedButton As ToolStripMenuItem = sender
-        selectedButton.Checked = Not selectedButton.Checked
+        ' A Lock or Float item (Lock is checked from the start) turns the mode on while it is off.
+        selectedButton.Checked = Not (selectedButton.Checked And separateNodesToolStripMenuItem.Checked)
 
         If selectedButton.Checked Then
 
@@ -169,7 +170,8 @@ Partial Public Class T4_Chart
     Private Sub separateDaysToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles separateDaysToolStripMenuItem.Click, sepDaysLockAxisToolStripMenuItem.Click, sepDaysFloatAxisToolStripMenuItem.Click
 
         Dim selectedButton As ToolStripMenuItem = sender
-        selectedButton.Checked = Not selectedButton.Checked
+        ' A Lock or Float item (Lock is checked from the start) turns the mode on while it is off.
+        selectedButton.Checked = Not (selectedButton.Checked And separateDaysToolStripMenuItem.Checked)
 
         If selectedButton.Checked Then
             'ensure sibling menus are consistent

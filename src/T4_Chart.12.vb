@@ -242,6 +242,13 @@ Partial Public Class T4_Chart
 
                 thisSTM.X = nextSTM.X
                 thisETM.X = nextETM.X
+                ' The shaded block and the label move with the markers.
+                For Each part In {"_Block_", "_Label_"}
+                    Dim thisPart As DataVisualization.Charting.Annotation = pChart.Annotations.FindByName("timeMarker_" & i1 & part & markerIdent)
+                    Dim nextPart As DataVisualization.Charting.Annotation = pChart.Annotations.FindByName("timeMarker_" & (i1 + 1) & part & markerIdent)
+                    thisPart.X = nextPart.X
+                    thisPart.Width = nextPart.Width
+                Next
 
                 timeListDGV.Rows(i1).Cells(0).Value = timeListDGV.Rows(i1 + 1).Cells(0).Value
                 timeListDGV.Rows(i1).Cells(1).Value = timeListDGV.Rows(i1 + 1).Cells(1).Value

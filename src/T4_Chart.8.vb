@@ -450,12 +450,13 @@ Partial Public Class T4_Chart
 
                             ' Redefine the maxSeriesValue which is used to size the annotation
                             Dim currentAverage As Double = 0
-                            For Each plottedTime In plottedTimeList
+                            For Each plottedValue In seriesData(loopA)
                                 ' In stacked mode the area peak and average come from seriesData
-                                ' indexed by the chart area number. IndexOf returns the first
-                                ' match, so repeated time strings read the same point.
-                                maxStackedSeries = Math.Max(maxStackedSeries, seriesData(loopA).Item(plottedTimeList.IndexOf(plottedTime)))
-                                currentAverage += seriesData(loopA).Item(plottedTimeList.IndexOf(plottedTime))
+                                ' indexed by the chart area number. With separate days a later
+                                ' area holds values only for its own times, fewer than the shared
+                                ' time list.
+                                maxStackedSeries = Math.Max(maxStackedSeries, plottedValue)
+                                currentAverage += plottedValue
                             Next
 
                             ' With no plotted times this divides a Double by zero, giving NaN

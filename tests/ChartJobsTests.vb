@@ -1,6 +1,7 @@
 Imports System.Reflection
 Imports System.Windows.Forms.DataVisualization.Charting
-' Chart window jobs on the loaded samples: zoom, days, multiple time frames, separate nodes, chart type.
+' Chart window jobs on the loaded samples: zoom, days, multiple time frames, separate nodes and days (lock/float axis),
+' chart type, 3D, granularity and rolling average.
 Public Class ChartJobsTests
     Private Shared Function Chart(Optional files As IEnumerable(Of String) = Nothing) As T4_Viewer.T4_Chart
         LoadCsv(files)
@@ -20,13 +21,13 @@ Public Class ChartJobsTests
         GetType(Control).GetMethod(what, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(chart, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
     End Sub
 
-    ' 25 samples 10 minutes apart per node from the start given (22:00 gives two days).
-    Private Shared Function Files(start As Date) As String()
+    ' 25 samples 10 minutes apart per node from the start given (22:00 gives two days), or as many and as far apart as asked.
+    Private Shared Function Files(start As Date, Optional samples As Integer = 25, Optional minutes As Integer = 10) As String()
         Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
         Return {"NODEC", "NODED"}.Select(Function(node)
-                                             Dim lines As New List(Of String) From {"Monitor comment: " & node & " HP rx2660 (4 x 1.60GHz) (16384 MB memory),MpCpus: 4,Sampling interval: 600 seconds", "[MON.SYST]Sample Time,[MON.SYST]Cpu Busy,[MON.SYST]Kernel Mode"}
-                                             For i = 0 To 24
-                                                 lines.Add(start.AddMinutes(10 * i).ToString("dd-MMM-yyyy HH:mm:ss").ToUpper() & "," & (10 + i) & "," & (5 + i Mod 4))
+                                             Dim lines As New List(Of String) From {"Monitor comment: " & node & " HP rx2660 (4 x 1.60GHz) (16384 MB memory),MpCpus: 4,Sampling interval: " & minutes * 60 & " seconds", "[MON.SYST]Sample Time,[MON.SYST]Cpu Busy,[MON.SYST]Kernel Mode"}
+                                             For i = 0 To samples - 1
+                                                 lines.Add(start.AddMinutes(minutes * i).ToString("dd-MMM-yyyy HH:mm:ss").ToUpper() & "," & (10 + i) & "," & (5 + i Mod 4))
                                              Next
                                              Dim csv = Path.Combine(folder, "T4_" & node & start.ToString("_ddMMMyyyy_HHmm_").ToLower() & start.AddHours(4).ToString("HHmm") & "_comp.csv")
                                              File.WriteAllLines(csv, lines)
@@ -98,5 +99,76 @@ Public Class ChartJobsTests
         Assert.True(main.pChart.ChartAreas(0).AxisY.Maximum >= 10)
         main.chartTypeCB.SelectedIndex = 0
         main.allDaysRB.Checked = True
+    End Sub
+
+    <Fact>
+    Public Sub ThreeDChartAveragesSamplesAndItsSlidersTurnTheView()
+        Dim main = Chart()
+        Dim all = main.pChart.Series(0).Points.Count
+        Handler(main, "chart3DToolStripMenuItem_Click", main.chart3DToolStripMenuItem, EventArgs.Empty)
+        Assert.True(main.pChart.ChartAreas(0).Area3DStyle.Enable3D)
+        Assert.InRange(main.pChart.Series(0).Points.Count, 1, all - 1)
+        main.rotationTrB.Value = 90
+        Handler(main, "rotationTrB_Scroll", main.rotationTrB, EventArgs.Empty)
+        Assert.Equal(90, main.pChart.ChartAreas(0).Area3DStyle.Rotation)
+        Handler(main, "chart3DToolStripMenuItem_Click", main.chart3DToolStripMenuItem, EventArgs.Empty)
+        Assert.Equal(all, main.pChart.Series(0).Points.Count)
+    End Sub
+
+    <Fact>
+    Public Sub GranularityAndRollingAverageSizeReshapeTheSeries()
+        Dim main = Chart(Files(#7/19/2015 10:00:00 AM#, 1300, 1))
+        Dim pick = Sub(menu As ToolStripMenuItem, item As String) Handler(main, If(menu Is main.granularityToolStripMenuItem, "granularityToolStripMenuItem_DDClick", "rollingAverageSampleSizeToolStripMenuItem_Click"), menu, New ToolStripItemClickedEventArgs(menu.DropDownItems(item)))
+        Dim all = main.pChart.Series(0).Points.Count
+        pick(main.granularityToolStripMenuItem, "granularityVal-8")
+        Assert.InRange(main.pChart.Series(0).Points.Count, all \ 8 - 2, all \ 8 + 2)
+        pick(main.granularityToolStripMenuItem, "granularityVal-0")
+        main.chartTypeCB.SelectedItem = "Rolling Average"
+        pick(main.rollingAverageSampleSizeToolStripMenuItem, "newPreselectVal-2")
+        Dim shortAverageTop = main.pChart.ChartAreas(0).AxisY.Maximum
+        pick(main.rollingAverageSampleSizeToolStripMenuItem, "newPreselectVal-64")
+        Assert.True(main.pChart.ChartAreas(0).AxisY.Maximum < shortAverageTop)
+        pick(main.rollingAverageSampleSizeToolStripMenuItem, "newPreselectVal-8")
+        main.chartTypeCB.SelectedIndex = 0
+    End Sub
+
+    <Fact>
+    Public Sub FramesDeleteDrawHideAndClear()
+        Dim main = Chart(Files(#7/19/2015 10:00:00 PM#, 300, 1))
+        Dim all = main.pChart.Series(0).Points.Count
+        Handler(main, "multiTimeFramesButton_Click", main.multiTimeFramesButton, EventArgs.Empty)
+        Handler(main, "addMultiFrameButton_Click", main.addMultiFrameButton, EventArgs.Empty)
+        Dim first = main.pChart.Annotations.FindByName("timeMarker_0_Start_0")
+        first.X = main.pChart.Annotations.FindByName("timeMarker_0_End_0").X
+        Handler(main, "timeOrYAxisAnnotationsMoved", first, EventArgs.Empty)
+        Assert.Equal(first.X, main.pChart.Annotations.FindByName("timeMarker_0_Block_0").X)
+        main.ignoreDateChkB.Checked = False
+        Assert.Contains("/", CStr(main.timeListDGV.Rows(0).Cells(0).Value))
+        Handler(main, "acceptTimesButton_Click", main.acceptTimesButton, EventArgs.Empty)
+        Assert.InRange(main.pChart.Series(0).Points.Count, 2, all - 1)
+        Handler(main, "hideMultiButton_Click", main.hideMultiButton, EventArgs.Empty)
+        Assert.False(main.multiTimesPanel.Visible)
+        Handler(main, "clearMultiButton_Click", main.clearMultiButton, EventArgs.Empty)
+        Assert.Equal(all, main.pChart.Series(0).Points.Count)
+        main.ignoreDateChkB.Checked = True
+        main.resetZoomToolStripMenuItem.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub LockAxisGivesEveryAreaOneScaleAndFloatLetsEachFollowItsData()
+        Dim main = Chart(Files(#7/19/2015 10:00:00 PM#))
+        main.chartTypeCB.SelectedItem = "Stacked Column"
+        Handler(main, "separateDaysToolStripMenuItem_Click", main.sepDaysLockAxisToolStripMenuItem, EventArgs.Empty)
+        Dim areas = main.pChart.ChartAreas
+        Assert.Equal(2, areas.Count)
+        Assert.Equal(areas(0).AxisY.Maximum, areas(1).AxisY.Maximum)
+        Handler(main, "separateDaysToolStripMenuItem_Click", main.sepDaysFloatAxisToolStripMenuItem, EventArgs.Empty)
+        Assert.True(areas(0).AxisY.Maximum < areas(1).AxisY.Maximum)
+        Handler(main, "separateDaysToolStripMenuItem_Click", main.separateDaysToolStripMenuItem, EventArgs.Empty)
+        Handler(main, "separateNodesToolStripMenuItem_Click", main.sepNodesLockAxisToolStripMenuItem, EventArgs.Empty)
+        Assert.Equal(2, areas.Count)
+        Assert.True(main.crossChartYAxisLockChkB.Checked)
+        Handler(main, "separateNodesToolStripMenuItem_Click", main.separateNodesToolStripMenuItem, EventArgs.Empty)
+        main.chartTypeCB.SelectedIndex = 0
     End Sub
 End Class

@@ -250,30 +250,79 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 End Using
             End If
 
-            ' Series: a line through the points, x = point index.
+            ' Series, clipped to the plot.
             Dim oldClip = g.Clip
             g.SetClip(plot, CombineMode.Intersect)
+            DrawSeries(g, a, here, plot)
+            g.Clip = oldClip
+        End Sub
+
+        ''' <summary>Each series as a line; area types filled down to their base, stacked types on
+        ''' the series of their kind before them, column types as bars. In 3D each series is drawn
+        ''' one row further back, with a ribbon as deep as Perspective, Inclination and Rotation make it.</summary>
+        Private Sub DrawSeries(g As Graphics, a As ChartArea, here As List(Of Series), plot As RectangleF)
+            Dim style = a.Area3DStyle
+            Dim depth = If(style.Enable3D, 12 * (1 + style.Perspective / 50.0), 0)
+            Dim dx = CSng(depth * Math.Sin(style.Rotation * Math.PI / 180)), dy = CSng(-depth * Math.Sin(style.Inclination * Math.PI / 180))
+            Dim pxPer = plot.Width / CSng(Axis.Span(a.AxisX.Minimum, a.AxisX.Maximum) - a.AxisX.Minimum)
+            Dim columns = here.Where(Function(q) q.ChartType = SeriesChartType.Column).ToList()
+            Dim tops As New Dictionary(Of Boolean, List(Of Double))
+            Dim drawn As New List(Of Action)
             For Each s In here
                 Dim yAxis = If(s.YAxisTypeValue = AxisType.Secondary, a.AxisY2, a.AxisY)
-                Dim mapX = x.Mapper(plot), mapY = yAxis.Mapper(plot)
+                Dim mapX = a.AxisX.Mapper(plot), mapY = yAxis.Mapper(plot)
                 Dim values As Double()
                 SyncLock s.Points.Values
                     values = s.Points.Values.ToArray()
                 End SyncLock
-                Dim run As New List(Of PointF)
-                Using p As New Pen(SeriesColor(s), Math.Max(1, s.BorderWidthValue))
-                    p.LineJoin = LineJoin.Round
-                    For i = 0 To values.Length
-                        If i < values.Length AndAlso Not Double.IsNaN(values(i)) AndAlso Not Double.IsInfinity(values(i)) Then
-                            run.Add(New PointF(mapX(i), Clamp(mapY(values(i)))))
-                        Else
-                            If run.Count > 1 Then g.DrawLines(p, run.ToArray())
-                            run.Clear()
-                        End If
+                Dim type = s.ChartType, row = drawn.Count
+                Dim isArea = type = SeriesChartType.Area OrElse type = SeriesChartType.StackedArea OrElse type = SeriesChartType.SplineArea
+                Dim isColumn = type = SeriesChartType.Column OrElse type = SeriesChartType.StackedColumn
+                Dim bases(values.Length - 1) As Double
+                If type = SeriesChartType.StackedArea OrElse type = SeriesChartType.StackedColumn Then
+                    If Not tops.ContainsKey(isColumn) Then tops(isColumn) = New List(Of Double)
+                    Dim t = tops(isColumn)
+                    For i = 0 To values.Length - 1
+                        If i >= t.Count Then t.Add(0)
+                        bases(i) = t(i)
+                        If Not Double.IsNaN(values(i)) AndAlso Not Double.IsInfinity(values(i)) Then t(i) += values(i)
+                        values(i) = t(i)
                     Next
-                End Using
+                End If
+                Dim colour = SeriesColor(s), width = Math.Max(1, s.BorderWidthValue)
+                Dim slot = If(type = SeriesChartType.Column, columns.IndexOf(s), 0), slots = If(type = SeriesChartType.Column, columns.Count, 1)
+                drawn.Add(Sub()
+                              Dim saved = g.Save()
+                              If style.Enable3D Then g.TranslateTransform(row * dx, row * dy)
+                              Dim run As New List(Of PointF), baseRun As New List(Of PointF)
+                              Using p As New Pen(colour, width), fill As New SolidBrush(Color.FromArgb(If(isArea, 150, 255), colour)), back As New SolidBrush(ControlPaint.Dark(colour))
+                                  p.LineJoin = LineJoin.Round
+                                  For i = 0 To values.Length
+                                      If i < values.Length AndAlso Not Double.IsNaN(values(i)) AndAlso Not Double.IsInfinity(values(i)) Then
+                                          Dim pt As New PointF(mapX(i), Clamp(mapY(values(i)))), baseY = Clamp(mapY(bases(i)))
+                                          If isColumn Then
+                                              Dim left = pt.X - pxPer * 0.4F + slot * pxPer * 0.8F / slots
+                                              Dim bar = RectangleF.FromLTRB(left, Math.Min(pt.Y, baseY), left + pxPer * 0.8F / slots, Math.Max(pt.Y, baseY))
+                                              If style.Enable3D Then g.FillRectangle(back, bar.X + dx, bar.Y + dy, bar.Width, bar.Height)
+                                              g.FillRectangle(fill, bar)
+                                          End If
+                                          run.Add(pt)
+                                          baseRun.Add(New PointF(pt.X, baseY))
+                                      Else
+                                          If run.Count > 1 AndAlso isArea Then g.FillPolygon(fill, run.Concat(Enumerable.Reverse(baseRun)).ToArray())
+                                          If run.Count > 1 AndAlso style.Enable3D AndAlso Not isColumn Then g.FillPolygon(back, run.Concat(run.Select(Function(q) New PointF(q.X + dx, q.Y + dy)).Reverse()).ToArray())
+                                          If run.Count > 1 AndAlso Not isColumn Then g.DrawLines(p, run.ToArray())
+                                          run.Clear()
+                                          baseRun.Clear()
+                                      End If
+                                  Next
+                              End Using
+                              g.Restore(saved)
+                          End Sub)
             Next
-            g.Clip = oldClip
+            ' Back rows first in 3D, so the front series stays in view.
+            If style.Enable3D Then drawn.Reverse()
+            drawn.ForEach(Sub(d) d())
         End Sub
 
         Private Shared Function Clamp(v As Single) As Single

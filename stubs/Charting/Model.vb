@@ -165,12 +165,46 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         End Sub
     End Class
 
-    ''' <summary>3D settings are stored only; drawing stays 2D.</summary>
+    ''' <summary>3D settings: the chart draws each series with a ribbon as deep as they make it.</summary>
     Public Class ChartArea3DStyle
+        Inherits ChartElement
+        Private _enable As Boolean
+        Private _perspective, _inclination, _rotation As Integer
+        Friend Sub New(parent As ChartElement)
+            Me.Parent = parent
+        End Sub
         Public Property Enable3D As Boolean
-        Public Property Perspective As Integer ' stored only
-        Public Property Inclination As Integer ' stored only
-        Public Property Rotation As Integer ' stored only
+            Get
+                Return _enable
+            End Get
+            Set(value As Boolean)
+                SetValue(_enable, value)
+            End Set
+        End Property
+        Public Property Perspective As Integer
+            Get
+                Return _perspective
+            End Get
+            Set(value As Integer)
+                SetValue(_perspective, value)
+            End Set
+        End Property
+        Public Property Inclination As Integer
+            Get
+                Return _inclination
+            End Get
+            Set(value As Integer)
+                SetValue(_inclination, value)
+            End Set
+        End Property
+        Public Property Rotation As Integer
+            Get
+                Return _rotation
+            End Get
+            Set(value As Integer)
+                SetValue(_rotation, value)
+            End Set
+        End Property
         Public Property LightStyle As LightStyle ' stored only
     End Class
 
@@ -179,7 +213,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Private _name As String = ""
         Private ReadOnly _axisX, _axisY, _axisY2 As Axis
         Private ReadOnly _inner, _position As ElementPosition
-        Private ReadOnly _style As New ChartArea3DStyle()
+        Private ReadOnly _style As ChartArea3DStyle
         ''' <summary>Rectangles of the last screen layout (used by PixelPositionToValue and HitTest).</summary>
         Friend AreaRect, PlotRect As RectangleF
 
@@ -189,6 +223,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             _axisY2 = New Axis(Me, AxisKind.Y2)
             _inner = New ElementPosition(Me)
             _position = New ElementPosition(Me)
+            _style = New ChartArea3DStyle(Me)
         End Sub
 
         Public Property Name As String
@@ -520,7 +555,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 SetValue(InLegend, value)
             End Set
         End Property
-        ''' <summary>Stored; every type is drawn as a line through the points.</summary>
+        ''' <summary>Line types as lines, area types filled, column types as bars; stacked types add up.</summary>
         Public Property ChartType As SeriesChartType
             Get
                 Return _type
