@@ -529,8 +529,8 @@ Partial Public Class T4_Chart
                         Case Else
                             .Text = Int(minTimeOption / 3600.0).ToString & " hours"
                     End Select
-                    ' 600 seconds is checked on every build.
-                    If minTimeOption = 600 Then
+                    ' The saved minimum is checked, as the other range menus check theirs.
+                    If minTimeOption = minimumGraphTimeRange Then
                         .Checked = True
                     Else
                         .Checked = False
