@@ -362,7 +362,8 @@ Partial Public Class T4_Chart
             If (ignoreDateChkB.Checked = True And multiTimesPanel.Visible = True And
                 maintainWindows = True) Or
                 singleDayRB.Checked = True Then
-                Select Case numberOfSampleDays
+                ' Counted over the days shown, which a drawn frame list can cut to one day.
+                Select Case listOfDaysShown.Count
                     Case 1
                         selectedDayIndexForIgnoreDays = 0
                         thisDay = listOfDays(listOfDaysShown.Item(0))
@@ -435,7 +436,7 @@ Partial Public Class T4_Chart
             If debugLevel >= 2 Then
                 Dim timelistText As String
                 For i1 = 0 To timeListDGV.Rows.Count - 1
-                    timelistText = timeListDGV.Rows(i1).Cells(0).Value.ToString & "," & timeListDGV.Rows(i1).Cells(1).Value.ToString
+                    timelistText = timeListDGV.Rows(i1).Cells(0).Value & "," & timeListDGV.Rows(i1).Cells(1).Value
                     For i2 = 2 To 5
                         If Not IsNothing(timeListDGV.Rows(i1).Cells(i2).Value) Then timelistText &= "," & timeListDGV.Rows(i1).Cells(i2).Value.ToString
                     Next

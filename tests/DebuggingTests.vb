@@ -20,6 +20,7 @@ Public Class DebuggingTests
                                    End Sub)
         Assert.Equal(DialogResult.OK, result)
         Assert.Equal(CInt(debugLevels.full), debugLevel)
+        debugLevel = 0
     End Sub
 
     <Fact>
