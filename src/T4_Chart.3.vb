@@ -352,13 +352,15 @@ Partial Public Class T4_Chart
                     Dim labelFont = New Drawing.Font(t4ChartMenuStrip.Font.FontFamily, menuFontSize)
                     Dim labelLength = TextRenderer.MeasureText(zoomStartTime.Text, labelFont).Width
 
+                    ' The left splitter goes first: moving it resizes the right container, which
+                    ' would scale a right splitter distance already set.
+                    zoomControlSplitContainer.SplitterDistance = CInt(Round(startDiff / timeToPixels))
                     zoomStartTime.Left = zoomControlSplitContainer.SplitterDistance - labelLength - 10
 
                     ' The right splitter sits inside the right container, so its distance is the
                     ' width of the zoomed span, not an absolute position. Both offsets are
                     ' measured from the chart start.
                     zoomControlSplitContainerRight.SplitterDistance = CInt(Round(EndDiff / timeToPixels)) - CInt(Round(startDiff / timeToPixels))     'ControlSplit should equal width of zoom panel times changes in seconds divided by total number of seconds
-                    zoomControlSplitContainer.SplitterDistance = CInt(Round(startDiff / timeToPixels))
                     AddHandler zoomControlSplitContainerRight.SplitterMoving, AddressOf zoomControlSplitContainerRight_SplitterMoving
                     AddHandler zoomControlSplitContainer.SplitterMoving, AddressOf zoomControlSplitContainer_SplitterMoving
 

@@ -73,6 +73,7 @@ Partial Public Class T4_Chart
 
     Private chartZoomBoxVisible As Boolean = False
     Private chartZoomRectangles As New List(Of RectangleAnnotation)
+    Private zoomTimesAtPress() As Object     ' zoom labels and row 0 times at the press, put back when the drag is discarded
 
     Private selectionBlockRectangles As New List(Of RectangleAnnotation)
 

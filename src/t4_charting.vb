@@ -40,6 +40,7 @@ Partial Public Class T4_Chart
                 ' last point. Every area uses the X value from chart area 0.
                 Dim currentMouseX = Math.Min(pChart.ChartAreas(0).AxisX.PixelPositionToValue(e.X), pChart.ChartAreas(0).AxisX.Maximum)
                 chartMouseDownPosition = currentMouseX
+                zoomTimesAtPress = {zoomStartTime.Text, zoomEndTime.Text, timeListDGV.Rows.Item(0).Cells(0).Value, timeListDGV.Rows.Item(0).Cells(1).Value}
 
                 'remove any existing areas
                 For Each item In chartZoomRectangles
@@ -80,7 +81,7 @@ Partial Public Class T4_Chart
                     timeZoomInProgress = True
                 Next
                 chartZoomBoxVisible = True
-                ' Both labels take the same value, so a click without a drag shows an empty range.
+                ' Both labels take the same value until the drag moves on.
                 zoomStartTime.Text = setStandardZoomTimeValues("Start", currentMouseX)
                 zoomEndTime.Text = setStandardZoomTimeValues("End", currentMouseX)
             Catch ex As Exception
@@ -161,6 +162,13 @@ Partial Public Class T4_Chart
                         pChart.Annotations.Remove(ir)
                     Next
                     chartZoomRectangles.Clear()
+                    chartZoomBoxVisible = False
+                    ' The chart keeps its range, so the zoom labels and row 0 go back to it.
+                    zoomStartTime.Text = zoomTimesAtPress(0)
+                    zoomEndTime.Text = zoomTimesAtPress(1)
+                    timeListDGV.Rows.Item(0).Cells(0).Value = zoomTimesAtPress(2)
+                    timeListDGV.Rows.Item(0).Cells(1).Value = zoomTimesAtPress(3)
+                    adjustZoomInfo()
                 End If
             End If
         Catch ex As Exception

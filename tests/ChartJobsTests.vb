@@ -49,6 +49,27 @@ Public Class ChartJobsTests
     End Sub
 
     <Fact>
+    Public Sub ShortDragLeavesTheZoomBarOnTheChartRangeAndItsSplitterStillZooms()
+        Dim main = Chart()
+        Dim w = main.pChart.Width, h = main.pChart.Height \ 2
+        Mouse(main.pChart, "OnMouseDown", w * 10 \ 100, h)
+        Mouse(main.pChart, "OnMouseMove", w * 75 \ 100, h)
+        Mouse(main.pChart, "OnMouseUp", w * 75 \ 100, h)
+        Dim zoomBar = Function() {main.zoomStartTime.Text, main.zoomEndTime.Text, CStr(main.zoomControlSplitContainerRight.SplitterDistance)}
+        Dim zoomed = zoomBar(), points = main.pChart.Series(0).Points.Count
+        Application.DoEvents()
+        Mouse(main.pChart, "OnMouseDown", w * 40 \ 100, h)
+        Mouse(main.pChart, "OnMouseMove", w * 45 \ 100, h)
+        Mouse(main.pChart, "OnMouseUp", w * 45 \ 100, h)
+        Assert.Equal(zoomed, zoomBar())
+        Dim splitX = main.zoomControlPanel.Width \ 2
+        Handler(main, "zoomControlSplitContainer_SplitterMoving", main.zoomControlSplitContainer, New SplitterCancelEventArgs(splitX, 10, splitX, 0))
+        Handler(main, "zoomControlSplitContainer_SplitterMoved", main.zoomControlSplitContainer, New SplitterEventArgs(splitX, 10, splitX, 0))
+        Assert.InRange(main.pChart.Series(0).Points.Count, 2, points - 1)
+        main.resetZoomToolStripMenuItem.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub FrameAddedThenDraggedShutIsDeleted()
         Dim main = Chart(Files(#7/19/2015 10:00:00 AM#))
         Handler(main, "multiTimeFramesButton_Click", main.multiTimeFramesButton, EventArgs.Empty)
