@@ -231,7 +231,6 @@ Partial Public Class T4_Chart
             For i1 As Integer = frameNumber To timeListDGV.Rows.Count - 2
                 '   move the end of this row to the start
                 '   move the end of i1+1 to the end of i1
-                markerIdent = chartIdent
                 ' Marker names follow "timeMarker_<row>_<kind>_<chartIdent>" (addTimeMarkers). A
                 ' Start and End marker must exist for each row in this range.
                 Dim thisSTM As DataVisualization.Charting.Annotation = pChart.Annotations.FindByName("timeMarker_" & i1 & "_Start_" & markerIdent)
