@@ -529,7 +529,7 @@ Partial Public Class T4_Chart
 
         ' The preselected count is capped at maximumSelectedFields. Choosing 20 while the maximum
         ' is 10 stores 10, and the check mark moves to the "-10" item.
-        If selectedVal > maximumSelectedFields Then
+        If maximumSelectedFields > 0 And selectedVal > maximumSelectedFields Then
             maximumPreselectedFields = maximumSelectedFields
         Else
             maximumPreselectedFields = selectedVal
@@ -559,7 +559,7 @@ Partial Public Class T4_Chart
         maximumSelectedFields = menuItemStruck.Name.Split("-")(1)
         ' Lowering the maximum pulls the preselected count down with it, keeping preselected no
         ' greater than selected.
-        If maximumPreselectedFields > maximumSelectedFields Then
+        If maximumSelectedFields > 0 And maximumPreselectedFields > maximumSelectedFields Then
             maximumPreselectedFields = maximumSelectedFields
             For Each tsmItem As ToolStripMenuItem In maxPreselectedDevicesItemsToolStripMenuItem.DropDownItems
                 If CInt(tsmItem.Name.Split("-")(1)) = maximumPreselectedFields Then

@@ -461,7 +461,7 @@ Partial Public Class T4_Chart
                         If unitNameForSeries <> firstUnitsInChartArea(chartAID) And secondUnitsInChartArea(chartAID) = "Units" Then
                             secondUnitsInChartArea(pChart.ChartAreas.Count - 1) = unitNameForSeries
                             newSeries.YAxisType = DataVisualization.Charting.AxisType.Secondary
-                        ElseIf unitNameForSeries = secondUnitsInChartArea(chartAID) Then
+                        ElseIf unitNameForSeries = secondUnitsInChartArea(chartAID) And unitNameForSeries <> firstUnitsInChartArea(chartAID) Then
                             newSeries.YAxisType = DataVisualization.Charting.AxisType.Secondary
                         Else
                             newSeries.YAxisType = DataVisualization.Charting.AxisType.Primary

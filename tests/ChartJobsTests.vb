@@ -97,6 +97,17 @@ Public Class ChartJobsTests
     End Sub
 
     <Fact>
+    Public Sub SeriesOfAFieldWithNoKnownUnitShareOneAxis()
+        Dim main = Chart()
+        main.classesListBox.SelectedItem = main.classesListBox.Items.Cast(Of String).Single(Function(c) c = "Disk Detail" OrElse c = "MON.DSK")
+        main.fieldsListBox.SelectedItems.Clear()
+        main.fieldsListBox.SelectedItem = "Queue"
+        Application.DoEvents()
+        Assert.Equal(4, main.pChart.Series.Count)
+        Assert.All(main.pChart.Series, Sub(s) Assert.Equal(AxisType.Primary, s.YAxisType))
+    End Sub
+
+    <Fact>
     Public Sub DaysSwitchNextDayAndSeparateDays()
         Dim main = Chart(Files(#7/19/2015 10:00:00 PM#))
         Assert.Equal(2, numberOfSampleDays)

@@ -587,7 +587,10 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public Property XValueType As ChartValueType ' stored only
         Public Property XAxisType As AxisType ' stored only
         ''' <summary>Secondary scales the series on AxisY2.</summary>
-        Public WriteOnly Property YAxisType As AxisType
+        Public Property YAxisType As AxisType
+            Get
+                Return YAxisTypeValue
+            End Get
             Set(value As AxisType)
                 SetValue(YAxisTypeValue, value)
             End Set
