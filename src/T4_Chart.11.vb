@@ -329,6 +329,9 @@ Partial Public Class T4_Chart
         nodesListBox.Visible = False
         listOfSelectedNodes.Sort()
 
+        ' While buildControls refills the lists the selectors still hold the last load's choices,
+        ' so the chart is left to the class selection that follows it.
+        If selectorLock Then Exit Sub
         listOfFieldsToGraph = prepareDataToGraph()
 
         drawChart(0)

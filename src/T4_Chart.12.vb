@@ -384,6 +384,12 @@ Partial Public Class T4_Chart
                 End Select
                 timeListDGV.Rows(0).Cells(0).Value = thisDay.startTime
                 timeListDGV.Rows(0).Cells(1).Value = thisDay.endTime
+                ' Single Day charts each of two days in this one window, so it runs from the
+                ' earlier start to the later end of the two (days across midnight share no hours).
+                If singleDayRB.Checked And listOfDaysShown.Count = 2 Then
+                    timeListDGV.Rows(0).Cells(0).Value = If(nextday.startTime < listOfDays(listOfDaysShown.Item(0)).startTime, nextday.startTime, listOfDays(listOfDaysShown.Item(0)).startTime)
+                    timeListDGV.Rows(0).Cells(1).Value = If(nextday.endTime > listOfDays(listOfDaysShown.Item(0)).endTime, nextday.endTime, listOfDays(listOfDaysShown.Item(0)).endTime)
+                End If
             Else
                 timeListDGV.Rows(0).Cells(0).Value = timeAsString(chartStartTime)
                 timeListDGV.Rows(0).Cells(1).Value = timeAsString(chartEndTime)

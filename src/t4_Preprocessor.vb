@@ -140,8 +140,8 @@ Public Class T4_Preprocessor
         shadowSetMountSummaryDGV.BackgroundColor = defaultControlPanelColour
     End Sub
     ''' <summary>
-    ''' "Create" also clears the node, day, field and file lists; any other value clears only the
-    ''' hashes and keeps those lists.
+    ''' "Create" also clears the node, day, field and file lists and the earliest and latest times;
+    ''' any other value clears only the hashes and keeps those lists.
     ''' </summary>
     Private Sub clearAll(ByVal clearState As String)
         clearAllHashes()
@@ -154,6 +154,8 @@ Public Class T4_Preprocessor
             sampleCountByDay.Clear()
             listOfFilesForNodeAndType.Clear()
             nodeConfigurationData.Clear()
+            startTime = infiniteFuture
+            endTime = dimdistantPast
         End If
     End Sub
     Private Function getFilesToOpen() As List(Of String)

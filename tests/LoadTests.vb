@@ -33,6 +33,33 @@ Public Class LoadTests
         Assert.True(main.singleDayRB.Enabled)
         Assert.True(main.daysControlPanel.Visible)
         Assert.Equal(25, main.pChart.Series(0).Points.Count)
+        ' Single Day opens on the first day, whose hours the second day does not share.
+        main.singleDayRB.Checked = True
+        Assert.True(main.pChart.Series(0).Points.Count > 0)
+    End Sub
+
+    <Fact>
+    Public Sub PreprocessorHeaderShowsThisLoadOnly()
+        LoadCsv({MidnightCsv()})
+        LoadCsv()
+        Dim preprocessor = T4_Viewer.My.MyProject.Forms.T4_Preprocessor
+        Assert.Equal("19/07/2015 10:00:00", preprocessor.startTimeLab.Text)
+        Assert.Equal("19/07/2015 10:10:00", preprocessor.endTimeLab.Text)
+        Assert.Equal("1", preprocessor.numDaysLab.Text)
+    End Sub
+
+    <Fact>
+    Public Sub CsvLoadAfterTheShadowSetsClassChartsTheNewData()
+        shadowRules = "MatchLast2"
+        LoadCsv(Directory.GetFiles(Path.Combine(DataFolder, "shadow"), "*.csv"))
+        Dim main = OpenMainWindow()
+        main.classesListBox.SelectedItems.Clear()
+        main.classesListBox.SelectedItem = "Shadow Sets"
+        main.shadowSetListBox.SelectedItems.Clear()
+        main.shadowSetListBox.SelectedItem = "DSA1"
+        Assert.Equal(DialogResult.OK, LoadCsv())
+        Assert.NotEqual("Loading error", main.pChart.Titles(0).Text)
+        Assert.Equal(11, main.pChart.Series(0).Points.Count)
     End Sub
 
     <Fact>
