@@ -240,14 +240,20 @@ Partial Public Class T4_Chart
                             parallelProcessingProgressBar.Maximum = 100
                             parallelProcessingProgressBar.Visible = True
                             ' On success the form is left disabled while the read proceeds; this
-                            ' handler does not re-enable it. On failure only the wait cursor set
-                            ' earlier is reset.
+                            ' handler does not re-enable it. On failure the title says so, as for a
+                            ' failed CSV load, and the progress bar and wait cursor go.
                             If initiateReadBinaryDataSet(binaryReadFileDialog.FileName) Then
                                 Me.Enabled = False
                             Else
                                 enableDisableDataTools(False)
+                                pChart.Titles(0).Text = "Nothing Loaded"
+                                parallelProcessingProgressBar.Visible = False
                                 Me.Cursor = Cursors.Default
                             End If
+                        Else
+                            ' No file was picked: the data already loaded stays charted.
+                            pChart.Titles(0).Text = titleBeforeLoading
+                            Me.Cursor = Cursors.Default
                         End If
                     Catch exSt As Exception
                         pChart.Titles(0).Text = "Loading error"

@@ -884,6 +884,8 @@ Module binary_file_handling
                         thisCompressionLevel = CompressionLevel.Fastest
                 End Select
 
+                ' The save dialog has confirmed any overwrite; the zip writer will not replace a file
+                File.Delete(existingBinaryFileName & ".t4z")
                 ZipFile.CreateFromDirectory(existingBinaryFileName, existingBinaryFileName & ".t4z", thisCompressionLevel, True)
 
                 T4_Chart.loadingSavingLab.Text() = "Cleaning up                                      "

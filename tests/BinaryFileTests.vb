@@ -64,6 +64,37 @@ Public Class BinaryFileTests
     End Sub
 
     <Fact>
+    Public Sub SaveBinaryOverAnExistingFileReplacesIt()
+        Dim file = Path.Combine(folder, "again.t4z")
+        LoadCsv()
+        SaveBinary(file)
+        LoadCsv({MidnightCsv()})
+        Dim loaded = Snapshot()
+        Answering(Sub() SaveBinary(file), DialogResult.OK)
+        Assert.False(Directory.Exists(Path.Combine(folder, "again")))
+        OpenBinary(file)
+        Assert.Equal(loaded, Snapshot())
+    End Sub
+
+    <Fact>
+    Public Sub CancelledOrFailedOpenLeavesNoLoadingTitle()
+        LoadCsv()
+        Dim main = OpenMainWindow()
+        Dim title = main.pChart.Titles(0).Text
+        Dim t As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler t.Tick, Sub()
+                               Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.CancelButton IsNot Nothing)
+                               If dialog IsNot Nothing Then t.Stop() : CType(dialog.CancelButton, Button).PerformClick()
+                           End Sub
+        main.T4BinaryFileToolStripMenuItem.PerformClick()
+        Assert.Equal(title, main.pChart.Titles(0).Text)
+        ' A file that is not a T4 binary file.
+        OpenBinary(SampleFiles()(0))
+        Assert.Equal("Nothing Loaded", main.pChart.Titles(0).Text)
+        Assert.False(main.parallelProcessingProgressBar.Visible)
+    End Sub
+
+    <Fact>
     Public Sub FileSavedWithCustomShadowRulesOpensAfterAStartThatLoadedThem()
         OpenMainWindow()
         Dim rules = Directory.CreateDirectory(Path.Combine(rootFolder, "T4_ShadowSetRules")).FullName
