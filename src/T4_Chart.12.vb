@@ -154,9 +154,9 @@ Partial Public Class T4_Chart
                 ' Here "/" gives a Double, and the index is converted by rounding to even, not by
                 ' the truncation used above. For example, 150 + 2.5 becomes 152.
                 timeListDGV.Rows(timeListDGV.Rows.Count - 1).Cells(1).Value = plottedTimeList.Item(rowVariance + largestDayGap / 10)
-            ElseIf (largestDayGap > 10) And rowVariance + 10 < plottedTimeList.Count Then
+            ElseIf (largestDayGap > 10) And rowVariance + 10 < samplesEndIndex And rowVariance + 10 < plottedTimeList.Count Then
                 For i1 As Integer = 0 To pChart.ChartAreas.Count - 1
-                    addTimeMarkers(rowVariance - 1, rowVariance + 1,
+                    addTimeMarkers(rowVariance, rowVariance + 10,
                                    multiTimesIndex, "New", timeListDGV.Rows.Count - 1, i1)
                 Next
 

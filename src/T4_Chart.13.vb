@@ -388,8 +388,10 @@ Partial Public Class T4_Chart
                 chartHourString = chartHourString & ":00"
             End If
             lastStep = 1200
+            ' The single-day view plots only the day shown, so thisDay's plot positions (set for
+            ' another view or day) do not apply there.
             If startEndTag.Contains("Start") Then
-                If doweIgnoreDate() AndAlso (Not (thisDay Is Nothing)) Then
+                If doweIgnoreDate() AndAlso (Not (thisDay Is Nothing)) AndAlso Not singleDayRB.Checked Then
                     If newXloc < thisDay.startPlotPosition Then
                         chartHourString = thisDay.startTime
                         newXloc = thisDay.startPlotPosition
@@ -397,7 +399,7 @@ Partial Public Class T4_Chart
                         chartHourString = timeAsString(maxPossibleTime)
                         newXloc = maxPossibleX
                     End If
-                ElseIf doweIgnoreDate() AndAlso (thisDay Is Nothing) Then
+                ElseIf doweIgnoreDate() Then
 
                     If newXloc < 0 Then
                         chartHourString = timeAsString(minPossibleTime)
@@ -409,7 +411,7 @@ Partial Public Class T4_Chart
 
                 End If
             Else
-                If doweIgnoreDate() AndAlso (Not (thisDay Is Nothing)) Then
+                If doweIgnoreDate() AndAlso (Not (thisDay Is Nothing)) AndAlso Not singleDayRB.Checked Then
                     If newXloc > thisDay.endPlotPosition Then
                         chartHourString = thisDay.endTime
                         newXloc = thisDay.endPlotPosition - 1
@@ -417,7 +419,7 @@ Partial Public Class T4_Chart
                         chartHourString = timeAsString(minPossibleTime)
                         newXloc = minPossibleX
                     End If
-                ElseIf doweIgnoreDate() AndAlso (thisDay Is Nothing) Then
+                ElseIf doweIgnoreDate() Then
                     If newXloc > maxPossibleX Then
                         chartHourString = timeAsString(maxPossibleTime)
 

@@ -533,7 +533,7 @@ Partial Public Class T4_Chart
                                             currentStackTotal += CDbl(dataRow.Item(seriesField))
                                         End If
 
-                                        If pChart.Series(thisSeriesID).ChartType = DataVisualization.Charting.SeriesChartType.StackedArea Then
+                                        If pChart.Series(thisSeriesID).ChartType = DataVisualization.Charting.SeriesChartType.StackedArea Or pChart.Series(thisSeriesID).ChartType = DataVisualization.Charting.SeriesChartType.StackedColumn Then
                                             ' just get the rolling average here - not done in this app yet
                                             currentSmoothedTotal += newValues(index) / graphGranularity
                                         End If
@@ -631,7 +631,7 @@ Partial Public Class T4_Chart
                                         currentStackTotal += CDbl(dataRow.Item(seriesField))
                                     End If
 
-                                    If pChart.Series(thisSeriesID).ChartType = DataVisualization.Charting.SeriesChartType.StackedArea Then
+                                    If pChart.Series(thisSeriesID).ChartType = DataVisualization.Charting.SeriesChartType.StackedArea Or pChart.Series(thisSeriesID).ChartType = DataVisualization.Charting.SeriesChartType.StackedColumn Then
                                         ' just get the rolling average here - not done in this app yet
                                         currentSmoothedTotal += newValues(index) / graphGranularity
                                     End If

@@ -301,7 +301,11 @@ Partial Public Class T4_Chart
                         fieldIndex = 3000 + loopA
 
                         For loopC = 0 To pChart.Series.Count - 1
-                            Dim currentClassIDs As fieldDetail = getComponentsByClass(legendMaster(pChart.Series(loopC).Name).ToString, True)
+                            ' In day modes the legend text ends with " " and the day (getSeriesID), which is
+                            ' left out here so that the series of every day share their field's units.
+                            Dim legendText As String = legendMaster(pChart.Series(loopC).Name).ToString
+                            If overlayDaysRB.Checked Or separateDaysToolStripMenuItem.Checked Then legendText = legendText.Remove(legendText.LastIndexOf(" "))
+                            Dim currentClassIDs As fieldDetail = getComponentsByClass(legendText, True)
                             Dim activeClass As String
 
                             ' Test whether the class selection has defaulted to one of the channel classes
@@ -1166,7 +1170,7 @@ Partial Public Class T4_Chart
                     End If
                 ElseIf availableFieldItemsListBox2.Visible Then
                     multiItemsC2 = fieldsListBox2.SelectedItems.Count * availableFieldItemsListBox2.SelectedItems.Count
-                Else
+                ElseIf fieldsListBox2.Visible Then
                     multiItemsC2 = fieldsListBox2.SelectedItems.Count
                 End If
 

@@ -146,8 +146,9 @@ Partial Public Class T4_Chart
             If chartZoomRectangles.Count > 0 Then
                 ' Width is in X-axis units because the rectangles are not relative-sized. A drag
                 ' of 5 units or less counts as a click and is discarded. A leftward drag leaves
-                ' Width negative, so it is discarded too.
-                If chartZoomBoxVisible = True And multiTimesMode = False And timeSelectionDragAndDrop = True And chartZoomRectangles(0).Width > 5 Then
+                ' Width negative, so it is discarded too, as is a drag spanning less time than
+                ' the Minimum Time Window Size.
+                If chartZoomBoxVisible = True And multiTimesMode = False And timeSelectionDragAndDrop = True And chartZoomRectangles(0).Width > 5 And DateDiff(DateInterval.Second, CDate(zoomStartTime.Text), CDate(zoomEndTime.Text)) >= minimumGraphTimeRange Then
                     resetZoomToolStripMenuItem.Enabled = True
                     For Each item In chartZoomRectangles
                         pChart.Annotations.Remove(item)

@@ -37,7 +37,7 @@ Public Class ChartJobsTests
 
     <Fact>
     Public Sub DraggingOnTheChartZoomsToTheTimesUnderTheMouse()
-        Dim main = Chart()
+        Dim main = Chart(Files(#7/19/2015 10:00:00 AM#))
         Dim all = main.pChart.Series(0).Points.Count
         Dim w = main.pChart.Width, h = main.pChart.Height \ 2
         Mouse(main.pChart, "OnMouseDown", w * 10 \ 100, h)
@@ -51,7 +51,7 @@ Public Class ChartJobsTests
 
     <Fact>
     Public Sub ShortDragLeavesTheZoomBarOnTheChartRangeAndItsSplitterStillZooms()
-        Dim main = Chart()
+        Dim main = Chart(Files(#7/19/2015 10:00:00 AM#))
         Dim w = main.pChart.Width, h = main.pChart.Height \ 2
         Mouse(main.pChart, "OnMouseDown", w * 10 \ 100, h)
         Mouse(main.pChart, "OnMouseMove", w * 75 \ 100, h)
@@ -110,6 +110,52 @@ Public Class ChartJobsTests
         Assert.Equal(2, main.pChart.ChartAreas.Count)
         Handler(main, "separateDaysToolStripMenuItem_Click", main.separateDaysToolStripMenuItem, EventArgs.Empty)
         Assert.Equal(1, main.pChart.ChartAreas.Count)
+    End Sub
+
+    <Fact>
+    Public Sub StackedColumnScalesToTheStackAsStackedAreaDoes()
+        Dim main = Chart(Files(#7/19/2015 10:00:00 AM#))
+        main.chartTypeCB.SelectedItem = "Stacked Area"
+        Dim stackTop = main.pChart.ChartAreas(0).AxisY.Maximum
+        main.chartTypeCB.SelectedItem = "Stacked Column"
+        Assert.Equal(stackTop, main.pChart.ChartAreas(0).AxisY.Maximum)
+        main.chartTypeCB.SelectedIndex = 0
+    End Sub
+
+    <Fact>
+    Public Sub FramesAddedUpToADaysEndEndAfterTheyStartAndAreMarkedAtTheirTimes()
+        Dim main = Chart({19, 20, 21}.SelectMany(Function(d) Files(New Date(2015, 7, d, 10, 0, 0), 121, 2)))
+        Handler(main, "multiTimeFramesButton_Click", main.multiTimeFramesButton, EventArgs.Empty)
+        For i = 1 To 8
+            Handler(main, "addMultiFrameButton_Click", main.addMultiFrameButton, EventArgs.Empty)
+        Next
+        For i = 0 To main.timeListDGV.Rows.Count - 1
+            Dim frame = main.timeListDGV.Rows(i)
+            Assert.True(CDate(frame.Cells(0).Value) < CDate(frame.Cells(1).Value), frame.Cells(0).Value & " -> " & frame.Cells(1).Value)
+            Assert.EndsWith(CStr(frame.Cells(1).Value), main.plottedTimeList(CInt(main.pChart.Annotations.FindByName("timeMarker_" & i & "_End_0").X)))
+        Next
+        Handler(main, "clearMultiButton_Click", main.clearMultiButton, EventArgs.Empty)
+    End Sub
+
+    <Fact>
+    Public Sub DragSpanningLessThanTheMinimumTimeWindowSizeDoesNotZoom()
+        Dim main = Chart(Files(#7/19/2015 10:00:00 AM#, 241, 1))
+        Dim all = main.pChart.Series(0).Points.Count
+        Dim w = main.pChart.Width, h = main.pChart.Height \ 2
+        Dim pick = Sub(size As String) Handler(main, "minimumTimeRangeToolStripMenuItem_DDClick", main.minimumTimeRangeToolStripMenuItem, New ToolStripItemClickedEventArgs(main.minimumTimeRangeToolStripMenuItem.DropDownItems("graphInterval-" & size)))
+        Dim drag = Sub()
+                       Application.DoEvents()
+                       Mouse(main.pChart, "OnMouseDown", w * 20 \ 100, h)
+                       Mouse(main.pChart, "OnMouseMove", w * 27 \ 100, h)
+                       Mouse(main.pChart, "OnMouseUp", w * 27 \ 100, h)
+                   End Sub
+        pick("1800")
+        drag()
+        Assert.Equal(all, main.pChart.Series(0).Points.Count)
+        pick("600")
+        drag()
+        Assert.InRange(main.pChart.Series(0).Points.Count, 2, all - 1)
+        main.resetZoomToolStripMenuItem.PerformClick()
     End Sub
 
     <Fact>
