@@ -600,6 +600,9 @@ Partial Public Class T4_Chart
                     daysControlPanel.Visible = False
                     selectedDayIndexForIgnoreDays = 0
                 End If
+            Else
+                ' A file that holds no T4 tables loads nothing, as a failed CSV load.
+                pChart.Titles(0).Text = "Nothing Loaded"
             End If
         Catch ex As Exception
             errorReporter("Binary completion processing (common) error", "")

@@ -92,6 +92,10 @@ Public Class BinaryFileTests
         OpenBinary(SampleFiles()(0))
         Assert.Equal("Nothing Loaded", main.pChart.Titles(0).Text)
         Assert.False(main.parallelProcessingProgressBar.Visible)
+        ' A zip that holds no T4 tables.
+        IO.Compression.ZipFile.CreateFromDirectory(Path.Combine(DataFolder, "shadow"), Path.Combine(folder, "other.t4z"))
+        OpenBinary(Path.Combine(folder, "other.t4z"))
+        Assert.Equal("Nothing Loaded", main.pChart.Titles(0).Text)
     End Sub
 
     <Fact>
