@@ -308,10 +308,10 @@ Partial Public Class T4_Chart
         pRect.Y = e.MarginBounds.Y
         pRect.Height = e.MarginBounds.Height
         pRect.Width = e.MarginBounds.Width
-        ' Legend entries are made visible only for the duration of the print and hidden again
-        ' afterwards. The on-screen chart keeps them hidden.
+        ' Legend entries are made visible (when the legend is to be included) only for the
+        ' duration of the print and hidden again afterwards. The on-screen chart keeps them hidden.
         For Each ser As System.Windows.Forms.DataVisualization.Charting.Series In pChart.Series
-            ser.IsVisibleInLegend = True
+            ser.IsVisibleInLegend = includeLegendInPrintoutAndImageSaveToolStripMenuItem.Checked
         Next
         pChart.Printing.PrintPaint(e.Graphics, pRect)
         For Each ser As System.Windows.Forms.DataVisualization.Charting.Series In pChart.Series
@@ -364,9 +364,9 @@ Partial Public Class T4_Chart
         saveImageDialog.FileName = (pChart.Titles(0).Text.Replace("."c, " "c).Replace(":", "%").Replace("/", "")) & " % " & pChart.ChartAreas(0).AxisX.Title.Replace("/", "-").Replace(":", "")
 
         If saveImageDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            ' Legends are shown only while the panel is captured, then hidden again.
+            ' Legends are shown (when to be included) only while the panel is captured, then hidden again.
             For Each ser As System.Windows.Forms.DataVisualization.Charting.Series In pChart.Series
-                ser.IsVisibleInLegend = True
+                ser.IsVisibleInLegend = includeLegendInPrintoutAndImageSaveToolStripMenuItem.Checked
             Next
             SplitContainer.Panel2.DrawToBitmap(bm, SplitContainer.Panel2.ClientRectangle)
             pChart.DrawToBitmap(bm, pChart.Bounds)

@@ -346,6 +346,9 @@ Partial Public Class T4_Chart
         secondUnitsInChartArea(returnValue) = "Units"
         If chart3DToolStripMenuItem.Checked Then
             pChart.ChartAreas(returnValue).Area3DStyle.Enable3D = True
+            pChart.ChartAreas(returnValue).Area3DStyle.Perspective = perspectiveTrB.Value
+            pChart.ChartAreas(returnValue).Area3DStyle.Inclination = inclinationTrB.Value
+            pChart.ChartAreas(returnValue).Area3DStyle.Rotation = rotationTrB.Value
         Else
             pChart.ChartAreas(returnValue).Area3DStyle.Enable3D = False
         End If

@@ -112,6 +112,8 @@ Partial Public Class T4_Chart
                 .Rows.Add()
 
                 With .Rows(counter)
+                    ' The highlight makes the bold font from this cell font, also in text-colour mode.
+                    .Cells(0).Style.Font = New Font("Sergio UI", 26)
                     If showSeriesColourAsTextColourToolStripMenuItem.Checked Then
                         .Cells(1).Style.ForeColor = thisSeries.BorderColor
                         .Cells(1).Style.SelectionForeColor = thisSeries.BorderColor
@@ -121,7 +123,6 @@ Partial Public Class T4_Chart
                             .Cells(0).Style.SelectionBackColor = thisSeries.BorderColor
                         End If
 
-                        .Cells(0).Style.Font = New Font("Sergio UI", 26)
                         ' The glyph from Chr(151) in a large font draws the colour swatch. Area
                         ' charts also fill the cell background.
                         .Cells(0).Value = Chr(151)
@@ -147,11 +148,13 @@ Partial Public Class T4_Chart
                     .Cells(2).Value = thisSeries.Name
                     ' With a font size of 10 the row height is 18.
                     .Height = common_data.chartLegendFontSize * 1.8
+                    ' A series that is all 0 keeps its row (rows follow the series order), hidden.
+                    .Visible = Not (common_data.hideEmptyLegends And maxSeriesValue(counter) = 0)
                 End With
 
                 ' The grid is never taller than the form. With row height 18 and 40 rows it asks
                 ' for 720 and gets Min(Height, 720).
-                .Height = Math.Min(Height, legendDataGridView.Rows.Count * legendDataGridView.Rows(0).Height)
+                .Height = Math.Min(Height, legendDataGridView.Rows.GetRowCount(DataGridViewElementStates.Visible) * legendDataGridView.Rows(0).Height)
 
                 counter += 1
 
@@ -216,7 +219,7 @@ Partial Public Class T4_Chart
 
     ''' <summary>
     ''' This adds one series' points for every row of timeListDGV. It returns {seriesID, running
-    ''' max, sum of non-null values, mean of those values}. newTimes and newValues are shared across
+    ''' max, sum of non-null values, mean of those values, count of those values}. newTimes and newValues are shared across
     ''' calls and carry the time axis and per-time totals from one series to the next.
     ''' </summary>
     Private Function plotSeriesSection(thisSeriesID As Integer, seriesField As String, tableWithField As String, stackingReq As Boolean, rollingAverageReq As Boolean, graphGranularity As Integer, ByRef newTimes As List(Of String), ByRef newValues As List(Of Double), currentSeriesMax As Double, chartAreaIndex As Integer) As Double()
@@ -701,9 +704,9 @@ Partial Public Class T4_Chart
 
             ' With no non-null values in range the mean is 0, which avoids dividing by zero.
             If ycount = 0 Then
-                Return {thisSeriesID, yMax, yTotal, 0}
+                Return {thisSeriesID, yMax, yTotal, 0, 0}
             Else
-                Return {thisSeriesID, yMax, yTotal, yTotal / ycount}
+                Return {thisSeriesID, yMax, yTotal, yTotal / ycount, ycount}
             End If
 
         Catch ex As Exception
@@ -721,7 +724,7 @@ Partial Public Class T4_Chart
                 common_code.errorReporter("   ---- exception: " & ex.Message.ToString, "")
             End If
 
-            Return {thisSeriesID, 0, 0, 0}
+            Return {thisSeriesID, 0, 0, 0, 0}
 
         End Try
 

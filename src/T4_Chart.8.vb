@@ -30,7 +30,7 @@ Partial Public Class T4_Chart
         ElseIf maximumSeriesToPlot <> 0 Then
 
             ' Check whether the maximum number of series have been exceeded
-            If listOfFieldsToGraph.Count > maximumSeriesToPlot Then
+            If listOfFieldsToGraph.Count - 1 > maximumSeriesToPlot Then
                 MsgBox("Too many items to display (" & listOfFieldsToGraph.Count - 1 & " selected, limit is set to " &
                    maximumSeriesToPlot & ") - either reduce selection or raise limit")
 
@@ -103,6 +103,7 @@ Partial Public Class T4_Chart
         ReDim maxSeriesValue(0)                         ' List of maximum values in each series
         ReDim aveSeriesValue(0)                         ' list of average values for the series
         Dim seriesChartAreaPtrs() As Double
+        Dim seriesRowCounts(0) As Double                ' rows averaged so far in each series (a series can span several days' tables)
         Dim preChartHighestAveSeries() As Double
         ReDim seriesChartAreaPtrs(0)                    ' merge the actual graph number with the (array) number of charts displayed
         ReDim preChartHighestAveSeries(0)
@@ -118,6 +119,9 @@ Partial Public Class T4_Chart
 
         If chart3DToolStripMenuItem.Checked Then
             pChart.ChartAreas(0).Area3DStyle.Enable3D = True
+            pChart.ChartAreas(0).Area3DStyle.Perspective = perspectiveTrB.Value
+            pChart.ChartAreas(0).Area3DStyle.Inclination = inclinationTrB.Value
+            pChart.ChartAreas(0).Area3DStyle.Rotation = rotationTrB.Value
         Else
             pChart.ChartAreas(0).Area3DStyle.Enable3D = False
         End If
@@ -241,6 +245,7 @@ Partial Public Class T4_Chart
                     ' Reallocate the chart dimension array as required
                     If chartIndex > seriesChartAreaPtrs.Length - 1 Then
                         ReDim Preserve seriesChartAreaPtrs(chartIndex)
+                        ReDim Preserve seriesRowCounts(chartIndex)
                     End If
 
                     ' Reallocate the series dimension array as required
@@ -262,9 +267,10 @@ Partial Public Class T4_Chart
                     minChartSeriesValue(returnChartSeriesIndex) = 0
                     maxMaxSeriesValue = Math.Max(maxSeriesValue(chartIndex), maxMaxSeriesValue)
 
-                    ' Log the chart area pointer and average value for the series
-                    seriesChartAreaPtrs(chartIndex) = pointData(2)
-                    aveSeriesValue(chartIndex) = pointData(3)
+                    ' Log the series total and average value, over every table plotted into the series
+                    seriesChartAreaPtrs(chartIndex) += pointData(2)
+                    seriesRowCounts(chartIndex) += pointData(4)
+                    aveSeriesValue(chartIndex) = If(seriesRowCounts(chartIndex) = 0, 0, seriesChartAreaPtrs(chartIndex) / seriesRowCounts(chartIndex))
 
                     ' Keep the highest average value for the series
                     maxAveChartSeriesValue(returnChartSeriesIndex) = Math.Max(pointData(3), maxAveChartSeriesValue(returnChartSeriesIndex))
@@ -297,6 +303,8 @@ Partial Public Class T4_Chart
                         ReDim Preserve minValuesInChartAreas(loopA)
                         activeUnits = ""
                         activeUnits2 = ""
+                        chartAreaCounterMax = 0
+                        chartAreaCounterMin = 0
 
                         fieldIndex = 3000 + loopA
 
@@ -438,10 +446,10 @@ Partial Public Class T4_Chart
 
                     End If
 
-                    ' By this loop the area scan above has finished. chartAreaCounterMax and
-                    ' chartAreaCounterMin hold the values its last pass left, one pair shared by
-                    ' every area. The cross-chart lock and the system-maximum branch read that
-                    ' shared pair, while the plain branch reads the per-area arrays.
+                    ' By this loop the area scan above has finished. Each area's own maxima are in the
+                    ' per-area arrays; chartAreaCounterMax holds what the last pass left (the system
+                    ' maximum where it applies). The cross-chart lock and the scaling test take the
+                    ' largest of these for all areas, the plain branch reads the area's own.
                     For loopA = 0 To pChart.ChartAreas.Count - 1
 
 
@@ -540,19 +548,19 @@ Partial Public Class T4_Chart
                                 If yAxisLockChkB.Checked Then   ' Lock all Y in all chart areas to the same value
                                     pChart.ChartAreas(loopA).AxisY.Maximum = yAxisLockValue
                                 Else
-                                    pChart.ChartAreas(loopA).AxisY.Maximum = Math.Round(chartAreaCounterMax * maximumYAxisPercent / 100, 0)
+                                    pChart.ChartAreas(loopA).AxisY.Maximum = Math.Round(Math.Max(chartAreaCounterMax, maxValuesInChartAreas.Max) * maximumYAxisPercent / 100, 0)
                                 End If
 
                                 yaxisControlsPanel.Visible = True
 
                                 If secondUnitsInChartArea(loopA) <> "" Then
-                                    pChart.ChartAreas(loopA).AxisY2.Maximum = Math.Round(chartAreaCounterMin * maximumYAxisPercent / 100, 0)
+                                    pChart.ChartAreas(loopA).AxisY2.Maximum = Math.Round(minValuesInChartAreas.Max * maximumYAxisPercent / 100, 0)
                                     pChart.ChartAreas(loopA).AxisY2.LineWidth = 2
                                 End If
                                 pChart.ChartAreas(loopA).RecalculateAxesScale()
                             ElseIf yAxisLockChkB.Checked Then   ' Lock all Y in all chart areas to the same value
                                 pChart.ChartAreas(loopA).AxisY.Maximum = yAxisLockValue
-                            ElseIf chartAreaCounterMax > 0.2 Then
+                            ElseIf Math.Max(chartAreaCounterMax, maxValuesInChartAreas.Max) > 0.2 Then
 
                                 If systemMaxChkB.Checked Then   ' Adjust the maximimum y value for the chart area to the maximum node CPU (or memory) to be plotted
                                     pChart.ChartAreas(loopA).AxisY.Maximum = Math.Round(chartAreaCounterMax, 0)

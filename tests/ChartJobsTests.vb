@@ -231,4 +231,45 @@ Public Class ChartJobsTests
         Handler(main, "legendPositionToolStripMenuItemPositionItems_Click", main.legendRightToolStripMenuItem, EventArgs.Empty)
         Assert.True(main.legendPanel.Visible)
     End Sub
+
+    <Fact>
+    Public Sub LegendRowClickWithSeriesColourAsTextHighlightsTheSeries()
+        Dim main = Chart()
+        Dim tick = Sub() Handler(main, "legendsToolStripMenuItemNonPositionItems_Click", main.showSeriesColourAsTextColourToolStripMenuItem, EventArgs.Empty)
+        tick()
+        Try
+            Handler(main, "legendDataGridView_CellClick", main.legendDataGridView, New DataGridViewCellEventArgs(1, 0))
+            Assert.True(main.legendDataGridView.Rows(0).Cells(1).Style.Font.Bold)
+        Finally
+            tick()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FloatAxisScalesEachNodeToItsOwnPeakAndLockToTheHighest()
+        Dim csv = Files(#7/19/2015 10:00:00 AM#)
+        File.WriteAllText(csv(0), File.ReadAllText(csv(0)).Replace(",20,", ",300,"))
+        Dim main = Chart(csv), areas = main.pChart.ChartAreas
+        Handler(main, "separateNodesToolStripMenuItem_Click", main.sepNodesFloatAxisToolStripMenuItem, EventArgs.Empty)
+        Assert.True(areas(1).AxisY.Maximum < 100 AndAlso areas(0).AxisY.Maximum >= 300)
+        Handler(main, "separateNodesToolStripMenuItem_Click", main.sepNodesLockAxisToolStripMenuItem, EventArgs.Empty)
+        Assert.Equal(areas(0).AxisY.Maximum, areas(1).AxisY.Maximum)
+        Handler(main, "separateNodesToolStripMenuItem_Click", main.separateNodesToolStripMenuItem, EventArgs.Empty)
+    End Sub
+
+    <Fact>
+    Public Sub SeriesLimitOfFourDrawsFourSeries()
+        Dim main = Chart(), limits = main.totalMaxSeriesToPlotMetricsItemsNodesToolStripMenuItem, old = maximumSeriesToPlot
+        Handler(main, "totalMaxSeriesToPlotMetricsItemsNodesToolStripMenuItem_dropdownSelected", limits, New ToolStripItemClickedEventArgs(limits.DropDownItems("graphMax-4")))
+        Try
+            ' Disk Detail OpRt on 2 disks of 2 nodes makes 4 series.
+            Assert.Equal(0, Answering(Sub()
+                                          main.fieldsListBox.SelectedItems.Clear()
+                                          main.fieldsListBox.SetSelected(0, True)
+                                      End Sub, DialogResult.OK))
+            Assert.Equal(4, main.pChart.Series.Count)
+        Finally
+            maximumSeriesToPlot = old
+        End Try
+    End Sub
 End Class
