@@ -148,7 +148,8 @@ Partial Public Class T4_Chart
                     .Cells(2).Value = thisSeries.Name
                     ' With a font size of 10 the row height is 18.
                     .Height = common_data.chartLegendFontSize * 1.8
-                    ' A series that is all 0 keeps its row (rows follow the series order), hidden.
+                    ' Hide Empty Legends hides the row of a series that is all 0. The row stays, so
+                    ' rows still follow the order of pChart.Series.
                     .Visible = Not (common_data.hideEmptyLegends And maxSeriesValue(counter) = 0)
                 End With
 
@@ -219,8 +220,9 @@ Partial Public Class T4_Chart
 
     ''' <summary>
     ''' This adds one series' points for every row of timeListDGV. It returns {seriesID, running
-    ''' max, sum of non-null values, mean of those values, count of those values}. newTimes and newValues are shared across
-    ''' calls and carry the time axis and per-time totals from one series to the next.
+    ''' max, sum of non-null values, mean of those values, count of those values}. newTimes and
+    ''' newValues are shared across calls and carry the time axis and per-time totals from one
+    ''' series to the next.
     ''' </summary>
     Private Function plotSeriesSection(thisSeriesID As Integer, seriesField As String, tableWithField As String, stackingReq As Boolean, rollingAverageReq As Boolean, graphGranularity As Integer, ByRef newTimes As List(Of String), ByRef newValues As List(Of Double), currentSeriesMax As Double, chartAreaIndex As Integer) As Double()
 
