@@ -327,6 +327,9 @@ Partial Public Class T4_Chart
                 End If
             Loop Until fileHeaderItem Is Nothing
             reader.Close()
+            ' All Nodes stays ticked only when every node was recalled, so the chart takes the
+            ' recalled nodes.
+            allNodesToolStripMenuItem.Checked = listOfSelectedNodes.Count = nodesListBox.Items.Count
 
             selectorLock = True
             'add time/day entry
@@ -359,6 +362,8 @@ Partial Public Class T4_Chart
                     classesListBox.SetSelected(lastSelectedCategoryItems(0), True)
                 End If
             End If
+            ' Applied after the recalled class has enabled or disabled the box.
+            systemMaxChkB.Checked = systemMaxMemory
         End If
     End Sub
 

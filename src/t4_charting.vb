@@ -313,6 +313,7 @@ Partial Public Class T4_Chart
 
     Private Sub systemMax_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles systemMaxChkB.CheckedChanged
         'sets the default y-axis to the global maximum
+        systemMaxMemory = systemMaxChkB.Checked
 
         'note:  don't redraw the chart until the last routine has completed.
         If selectorLock = True Then

@@ -73,6 +73,9 @@ Public Class PrintImageRecipeTests
         Dim main = Charted()
         checkINIFile() ' the root folder a start reads
         Dim savedClass = main.classesListBox.SelectedItem
+        main.nodesListBox.ClearSelected()
+        main.nodesListBox.SetSelected(1, True) ' Nodes > Selected Nodes: NODEB
+        main.systemMaxChkB.Checked = True
         Dim box = T4_Viewer.My.MyProject.Forms.multiLineInputBox
         WhenShown(box, Sub()
                            box.Controls("inputBox0").Text = "Sys"
@@ -86,11 +89,16 @@ Public Class PrintImageRecipeTests
             Application.DoEvents()
             Assert.Contains("Sys", started.recallRecipeToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
         End Using
+        main.allNodesToolStripMenuItem.PerformClick()
+        main.systemMaxChkB.Checked = False
         main.classesListBox.SelectedIndex = If(main.classesListBox.SelectedIndex = 0, 1, 0)
         Application.DoEvents()
         main.recallRecipeToolStripMenuItem.DropDownItems("Sys").PerformClick()
         Application.DoEvents()
         File.Delete(Path.Combine(checkRootFolder(), "T4_Recipes", "Sys.t4r"))
         Assert.Equal(savedClass, main.classesListBox.SelectedItem)
+        Assert.Equal({"[NODEB"}, main.pChart.Series.Cast(Of Object).Select(Function(s) CStr(s.Name).Split("]")(0)).Distinct())
+        Assert.True(main.systemMaxChkB.Checked)
+        main.systemMaxChkB.Checked = False
     End Sub
 End Class
