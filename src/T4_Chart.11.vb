@@ -384,7 +384,9 @@ Partial Public Class T4_Chart
             End If
         End If
 
-        nodesToolStripMenuItem.HideDropDown()
+        listOfFieldsToGraph = prepareDataToGraph()
+        drawChart(0)
+        shadowSetsToolStripMenuItem.HideDropDown()
     End Sub
 
     Private Sub ShadowSetMemberMountDetailsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShadowSetMemberMountDetailsToolStripMenuItem.Click

@@ -9,8 +9,8 @@ Public Class ShadowTests
     ' Loads the shadow sample (the sets are built from its disk columns), then runs the shadow processing
     ' that the load starts in the background, here on the test's thread: Mono's forms are not safe on
     ' a worker thread.
-    Private Shared Function LoadShadowSample(policy As Integer) As T4_Chart
-        shadowRules = "MatchLast2"
+    Private Shared Function LoadShadowSample(policy As Integer, Optional rules As String = "MatchLast2") As T4_Chart
+        shadowRules = rules
         shadowReadPolicy = policy
         processShadowSetsOnLoading = True
         LoadCsv(ShadowFiles())
@@ -80,6 +80,31 @@ Public Class ShadowTests
             shadowRuleSetsForThisConfiguration.Clear()
             customShadowSetsList.Clear()
             buildBasicShadowSetLists()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ActiveShadowSetListBRedrawsTheChartWithSetB()
+        OpenMainWindow() ' its start reads the settings; the two custom rule sets come after
+        shadowRuleSetsForThisConfiguration.AddRange({"SampleRules", "SampleRulesB"})
+        shadowRuleSetActive = "SampleRules"
+        For Each name In shadowRuleSetsForThisConfiguration
+            customShadowSetsList.Add(name, loadShadowDataFile(name, Path.Combine(DataFolder, "shadow")))
+        Next
+        Try
+            Dim main = LoadShadowSample(shadowReadPolicies.ReadOne, "Custom")
+            main.classesListBox.SelectedItems.Clear()
+            main.classesListBox.SelectedItem = "Shadow Sets"
+            main.shadowSetFieldsListBox.SelectedItem = "Read I/O rate"
+            Dim top = Function() main.pChart.ChartAreas(0).AxisY.Maximum
+            Assert.True(top() >= 210) ' set A: DSA1 is DGA101 and DGA201, up to 210 reads a second
+            main.BToolStripMenuItem.PerformClick()
+            Assert.InRange(top(), 125, 209) ' set B: DGA101 alone, up to 125
+        Finally
+            shadowRules = "MatchLast2"
+            shadowRuleSetsForThisConfiguration.Clear()
+            customShadowSetsList.Clear()
+            shadowRuleSetActive = "MatchLast2"
         End Try
     End Sub
 
