@@ -208,6 +208,7 @@ Partial Public Class preferencesForm
 
         Else
             MsgBox("Cannot reset root folder - specified folder does not exist", MsgBoxStyle.OkOnly, "Specified Folder Not Found")
+            rootFolderTB.Text = rootFolder
         End If
 
     End Sub
