@@ -341,7 +341,7 @@ Public Class data_view
                 .Columns(0).Width = dataListerDGV.Width / dataListerDGV.Columns.Count
                 For I As Integer = 1 To listOfFieldsToPresent.Count - 1
                     .Columns(I).HeaderText = listOfFieldsToPresent(I)
-                    .Columns(I).Width = Math.Min(30, dataListerDGV.Width / dataListerDGV.Columns.Count)
+                    .Columns(I).Width = Math.Max(30, dataListerDGV.Width / dataListerDGV.Columns.Count)
                 Next
             End With
 
