@@ -425,6 +425,10 @@ Partial Public Class T4_Chart
 
         menuItemStruck.Checked = True
         preferredImageFormat = menuItemStruck.Name
+        ' The Save Chart Image and chart menu items tick the new default too.
+        For Each tsmItem As ToolStripMenuItem In saveChartToolStripMenuItem.DropDownItems.Cast(Of ToolStripMenuItem).Concat(chartCSMsaveImageToolStripMenuItem.DropDownItems.Cast(Of ToolStripMenuItem))
+            tsmItem.Checked = tsmItem.Text = preferredImageFormat
+        Next
         preferencesToolStripMenuItem.HideDropDown()
     End Sub
 
