@@ -68,6 +68,7 @@ Public Class activeShadowSetSelection
 
         ' This is saved as soon as the box toggles, so Cancel does not undo it.
         processShadowSetsOnLoading = processShadowSetsButton.Checked
+        T4_Chart.processShadowSetsToolStripMenuItem.Checked = processShadowSetsOnLoading
         If processShadowSetsButton.Checked Then
             shadowSetRulesGB.Visible = True
             setUpRuleSets()
