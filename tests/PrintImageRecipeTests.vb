@@ -14,7 +14,8 @@ Public Class PrintImageRecipeTests
     Private Shared Function Charted() As T4_Viewer.T4_Chart
         Assert.Equal(DialogResult.OK, LoadCsv())
         Dim main = OpenMainWindow()
-        main.classesListBox.SelectedItem = "System Overview"
+        main.classesListBox.SelectedItems.Clear()
+        main.classesListBox.SelectedItem = main.classesListBox.Items.Cast(Of String).Single(Function(c) c = "System Overview" OrElse c = "MON.SYST")
         Application.DoEvents()
         Return main
     End Function
