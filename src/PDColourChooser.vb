@@ -68,6 +68,7 @@ Public Class PDColourChooser
     ''' PDColourChooser_Resize and okButton_Click hard-code 32, so keep them in step.
     ''' </summary>
     Private expandedGridSize As Integer = 32
+    Private addColourNameCount As Integer = 0
 
     Private Sub setColourSelected(selCol As Color, colPalette As String)
 
@@ -111,6 +112,7 @@ Public Class PDColourChooser
         Dim val1 As Short
         Dim val2 As Short
         Dim val3 As Short
+        Dim hexValue As Integer
         ' With 32 cells this is 8, so i runs 0 to 248 in 32 steps.
         Dim increment As Integer = 256 / expandedGridSize
 
@@ -118,7 +120,7 @@ Public Class PDColourChooser
         ' "ff112233" both set colour1TB to 0x11.
         If initColour.StartsWith("#") Then
             Me.colour1TB.Value = Convert.ToInt32(initColour.Substring(3, 2), 16)
-        ElseIf initColour.ToLower.StartsWith("f") Then
+        ElseIf initColour.ToLower.StartsWith("f") AndAlso Integer.TryParse(initColour, System.Globalization.NumberStyles.HexNumber, System.Globalization.CultureInfo.InvariantCulture, hexValue) Then
             Me.colour1TB.Value = Convert.ToInt32(initColour.Substring(2, 2), 16)
         End If
 
@@ -396,6 +398,7 @@ Public Class PDColourChooser
             ' Lookup order is the standard list, then greys, then the extended grid, then the
             ' mixer. ChooserClass.Extended skips the first two.
             If Me.inputColourStandardIndex >= 0 And ColourChooserClass <> ChooserClass.Extended Then
+                ColourSpace = "Standard"
                 Me.colourDGV.Rows(Me.inputColourStandardIndex).Selected = True
                 Me.colourDGV.CurrentCell = Me.colourDGV.Rows(Me.inputColourStandardIndex).Cells(0)
                 Me.extendedColourDGV.ClearSelection()
@@ -478,10 +481,11 @@ Public Class PDColourChooser
                     ' Row-major index over 32 columns, so row 3, column 5 gives 101.
                     Me.ColourIndex = extendedColourDGV.SelectedCells(0).RowIndex * 32 + extendedColourDGV.SelectedCells(0).ColumnIndex
                 End If
-            Case "Grays"
+            Case "Grays", "Gray"
                 If Me.grayDGV.SelectedRows.Count > 0 Then
                     Me.ColourIndex = Me.grayDGV.SelectedRows(0).Index
                 End If
+            Case "Mixer", "Mix"
             Case Else
                 If Me.colourDGV.SelectedRows.Count > 0 Then
                     Me.ColourIndex = Me.colourDGV.SelectedRows(0).Index
@@ -524,6 +528,7 @@ Public Class PDColourChooser
         Next
         For Each obj As Panel In removeList
             addColourListPanel.Controls.Remove(obj)
+            obj.Dispose()
         Next
     End Sub
 
@@ -846,7 +851,8 @@ Public Class PDColourChooser
 
         ColourColour.Add(Me.selectedColourPanel.BackColor)
 
-        addColour.Name = "Colour_" & ColourColour.Count - 1
+        addColour.Name = "Colour_" & addColourNameCount
+        addColourNameCount += 1
         addColour.Top = (ColourColour.Count - 1) * 22 + 2
         addColour.Height = 20
         addColour.Width = Me.addColourListPanel.Width
@@ -898,7 +904,7 @@ Public Class PDColourChooser
                             Exit Sub
                         End If
                     End If
-                    ColourColour.Add(Me.selectedColourPanel.BackColor)
+                    ColourColour(ColourColour.IndexOf(vertIndex.BackColor)) = Me.selectedColourPanel.BackColor
                     vertIndex.BackColor = Me.selectedColourPanel.BackColor
                     Exit For
 

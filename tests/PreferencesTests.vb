@@ -277,4 +277,24 @@ Public Class PreferencesTests
         RemoveHandler box.Shown, editSecondDevice
         Assert.Equal("DKA1,DKC3,,,,", loadShadowDataFile("Prod").shadowSetList("DSA1"))
     End Sub
+
+    <Fact>
+    Public Sub ChooserOpensOnASwatchWhoseColourNameBeginsWithF()
+        customChartColours.Add(Color.ForestGreen)
+        Dim chooser = T4_Viewer.My.MyProject.Forms.PDColourChooser
+        Dim shown As Boolean = False
+        Using prefs As New preferencesForm
+            prefs.Show()
+            Dim pressOk As EventHandler = Sub()
+                                              shown = True
+                                              chooser.BeginInvoke(Sub() chooser.okButton.PerformClick())
+                                          End Sub
+            AddHandler chooser.Shown, pressOk
+            prefs.customChartColoursContextMenuStrip.Tag = Swatches(prefs)(0).Name
+            prefs.changeColourToolStripMenuItem.PerformClick()
+            RemoveHandler chooser.Shown, pressOk
+            Assert.True(shown)
+            Assert.Equal(Color.ForestGreen.ToArgb, Swatches(prefs)(0).BackColor.ToArgb)
+        End Using
+    End Sub
 End Class
