@@ -53,10 +53,9 @@ Public Class Shadow_Sets_and_Config_Data
         If Directory.Exists(rulesFilePath) Then
             Dim fileList = New DirectoryInfo(rulesFilePath)
             For Each shadowFile As String In Directory.GetFiles(rulesFilePath, "*.t4s")
-                ' The file's base name is cut at the first "."; saveCustomRulesFile forbids "." in
-                ' names so this cut is the extension. Files whose record has an empty name are not
-                ' listed.
-                Dim shadowListRecord = loadShadowDataFile(My.Computer.FileSystem.GetFileInfo(shadowFile).Name.Split(".")(0), "")
+                ' Only the extension is cut from the file name. Files whose record has an empty name
+                ' are not listed.
+                Dim shadowListRecord = loadShadowDataFile(Path.GetFileNameWithoutExtension(My.Computer.FileSystem.GetFileInfo(shadowFile).Name), "")
 
                 If shadowListRecord.name <> "" Then
                     customShadowSetsCB.Items.Add(shadowListRecord.name)
@@ -100,8 +99,10 @@ Public Class Shadow_Sets_and_Config_Data
                 ' into the grid.
                 selectorLock = False
                 customShadowSetsCB_SelectedIndexChanged(customShadowSetsCB, EventArgs.Empty)
-                currentRulesNameLab.Text = customShadowSetsCB.SelectedItem.ToString
-                If currentRulesFileNameLab.Text <> "" Then
+                If customShadowSetsCB.SelectedItem IsNot Nothing Then
+                    currentRulesNameLab.Text = customShadowSetsCB.SelectedItem.ToString
+                End If
+                If customShadowSetFullFilenameHash.ContainsKey(currentRulesNameLab.Text) Then
                     currentRulesFileNameLab.Text = customShadowSetFullFilenameHash(currentRulesNameLab.Text).ToString
                 End If
             End If
@@ -218,9 +219,9 @@ Public Class Shadow_Sets_and_Config_Data
         Dim shadowRulesFile As StreamWriter
         Dim rulesFilePath As String = checkRootFolder() & "\T4_ShadowSetRules"
 
-        ' The selected rules name decides between replacing its existing file and asking for a new
-        ' name.
-        Dim checkShadowRuleSetName As String = customShadowSetsCB.SelectedItem.ToString
+        ' The rules name shown in the label decides between replacing its existing file and asking
+        ' for a new name.
+        Dim checkShadowRuleSetName As String = currentRulesNameLab.Text
 
         If checkShadowRuleSetName <> "" Then
             ' A non-empty stored path means the set is already on disk; the old file is deleted
@@ -250,17 +251,16 @@ Public Class Shadow_Sets_and_Config_Data
             If Directory.Exists(ruleSetPath) Then
                 Dim fileList = New DirectoryInfo(ruleSetPath)
                 For Each shadowFile As String In Directory.GetFiles(ruleSetPath, "*.t4s")
-                    Dim shadowFiles = shadowFile.Split(".")(0).Split("\")
+                    Dim shadowFiles = Path.GetFileName(shadowFile).Split(".")(0).Split("\")
                     rulesetsAvaiable.Add(shadowFiles(shadowFiles.Length - 1))
                 Next
             End If
 
             ' The name prompt excludes the base names of existing .t4s files, and the banned
-            ' characters keep the name usable as a file name that Split(".") in setUpRuleSets will
-            ' not cut short.
+            ' characters keep the name usable as a file name.
             T4_Viewer.multiLineInputBox.promptString.Add("Name of Shadow Rules")
             T4_Viewer.multiLineInputBox.exclusionsList.Add(rulesetsAvaiable)
-            T4_Viewer.multiLineInputBox.defaultValue.Add(customShadowSetsCB.SelectedItem.ToString)
+            T4_Viewer.multiLineInputBox.defaultValue.Add(checkShadowRuleSetName)
             T4_Viewer.multiLineInputBox.invalidCharacters.Add("\")
             T4_Viewer.multiLineInputBox.invalidCharacters.Add("/")
             T4_Viewer.multiLineInputBox.invalidCharacters.Add(".")
@@ -303,11 +303,11 @@ Public Class Shadow_Sets_and_Config_Data
                 Next
                 shadowRulesFile.WriteLine("---SetMap = " & rowData)
             Next
-            customShadowSetFullFilenameHash(checkShadowRuleSetName) = completeFileName
+            customShadowSetFullFilenameHash(thisFileName) = completeFileName
             shadowRulesFile.WriteLine("")
             shadowRulesFile.Close()
             tableStateSave()
-            saveCustomRulesFile = checkShadowRuleSetName
+            saveCustomRulesFile = thisFileName
         Else
             'no file written
             saveCustomRulesFile = ""
@@ -332,7 +332,7 @@ Public Class Shadow_Sets_and_Config_Data
         If shadowRules = "MatchCustom" Then
             shadowRules = "Custom"
             'Are there any lines defined?
-            If customShadowSetsList.Count > 0 And tableChanged() Then
+            If (customShadowSetsList.Count > 0 Or customShadowMatcherDGV.Rows.Count > 0) And tableChanged() Then
                 If MsgBox("Save Custom Rules?", MsgBoxStyle.YesNo, "Save Custom?") = MsgBoxResult.Yes Then
                     saveCustomRulesFile()
                 End If
@@ -507,11 +507,12 @@ Public Class Shadow_Sets_and_Config_Data
         Dim hti As DataGridView.HitTestInfo
         hti = customShadowMatcherDGV.HitTest(e.X, e.Y)
         If hti.RowIndex = -1 Then
+            customShadowDGVContextMenuStrip.Tag = Nothing
             customShadowDGVContextMenuStrip.Show(Cursor.Position)
             Exit Sub
         End If
-        ' Tag holds the row index that Edit and Delete act on. A click outside any row shows the
-        ' menu but leaves Tag unchanged.
+        ' Tag holds the row index that Edit and Delete act on. A click outside any row clears Tag
+        ' before showing the menu.
         customShadowDGVContextMenuStrip.Tag = hti.RowIndex
         customShadowDGVContextMenuStrip.Show(Cursor.Position)
     End Sub
@@ -525,6 +526,9 @@ Public Class Shadow_Sets_and_Config_Data
         Dim menuItem As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         ' The owning context menu carries the row index in its Tag.
         Dim querySource As ContextMenuStrip = menuItem.Owner
+        If querySource.Tag Is Nothing OrElse CInt(querySource.Tag) >= customShadowMatcherDGV.Rows.Count Then
+            Exit Sub
+        End If
         Select Case menuItem.Name
             Case "editIShadowToolStripMenuItem"
                 modifyShadowMembersList(CInt(querySource.Tag))
@@ -548,21 +552,24 @@ Public Class Shadow_Sets_and_Config_Data
                 If tableChanged() Then
                     If MsgBox("Save Current Custom Rules?", MsgBoxStyle.YesNo, "Save Custom?") = MsgBoxResult.Yes Then
                         thisRulesFileName = saveCustomRulesFile()
-                        ' if we're saving then a name will have been defined
-                        If Not customShadowSetsCB.Items.Contains(thisRulesFileName) Then
-                            customShadowSetsCB.Items.Add(thisRulesFileName)
-                        End If
-                        If Not setAShadowsCB.Items.Contains(thisRulesFileName) Then
-                            setAShadowsCB.Items.Add(thisRulesFileName)
-                        End If
-                        If Not setBShadowsCB.Items.Contains(thisRulesFileName) Then
-                            setBShadowsCB.Items.Add(thisRulesFileName)
+                        ' an empty name means nothing was written
+                        If thisRulesFileName <> "" Then
+                            If Not customShadowSetsCB.Items.Contains(thisRulesFileName) Then
+                                customShadowSetsCB.Items.Add(thisRulesFileName)
+                            End If
+                            If Not setAShadowsCB.Items.Contains(thisRulesFileName) Then
+                                setAShadowsCB.Items.Add(thisRulesFileName)
+                            End If
+                            If Not setBShadowsCB.Items.Contains(thisRulesFileName) Then
+                                setBShadowsCB.Items.Add(thisRulesFileName)
+                            End If
                         End If
                     End If
 
                 End If
 
                 customShadowMatcherDGV.Rows.Clear()
+                If customShadowSetsCB.SelectedItem Is Nothing Then Exit Sub
 
                 Dim thisRules = loadShadowDataFile(customShadowSetsCB.SelectedItem.ToString, "")
                 If thisRules.shadowSetList.Count > 0 Then
@@ -655,6 +662,8 @@ Public Class Shadow_Sets_and_Config_Data
             If debugLevel >= 3 Then
                 errorReporter("   Error message is " & ex.Message, "")
             End If
+        Finally
+            selectorLock = False
         End Try
 
     End Sub
@@ -689,7 +698,7 @@ Public Class Shadow_Sets_and_Config_Data
                 MsgBox("Invalid of duplicate rules name")
                 currentRulesNameLab.Text = ""
             End If
-            If currentRulesNameLab.Text <> "" Then
+            If currentRulesNameLab.Text <> "" AndAlso Not customShadowSetFullFilenameHash.ContainsKey(currentRulesNameLab.Text) Then
                 ' An empty path marks the set as not yet on disk, so saveCustomRulesFile will ask
                 ' for a file name.
                 customShadowSetFullFilenameHash.Add(currentRulesNameLab.Text, "")
@@ -832,9 +841,11 @@ Public Class Shadow_Sets_and_Config_Data
         If MsgBox("Confirm shadow set definition deletion " & currentRulesNameLab.Text & " - this cannot be undone",
                   MsgBoxStyle.YesNo, "Confirm Delete?") = MsgBoxResult.Yes Then
             If customShadowSetFullFilenameHash.ContainsKey(currentRulesNameLab.Text) Then
-                Dim tempFileInfo As New FileInfo(CStr(customShadowSetFullFilenameHash(currentRulesNameLab.Text)))
-                If tempFileInfo.Exists Then
-                    tempFileInfo.Delete()
+                If CStr(customShadowSetFullFilenameHash(currentRulesNameLab.Text)) <> "" Then
+                    Dim tempFileInfo As New FileInfo(CStr(customShadowSetFullFilenameHash(currentRulesNameLab.Text)))
+                    If tempFileInfo.Exists Then
+                        tempFileInfo.Delete()
+                    End If
                 End If
                 ' Lists are rebuilt from the files on disk after deletion. Custom is then checked
                 ' so the edit group stays visible whatever shadowRules restored.
