@@ -172,7 +172,7 @@ Partial Public Class T4_Chart
                     End If
                     If doweIgnoreDate Then
                         newTime = timeAsString(newTime).Split(" ")(1)
-                        If newXloc > thisDay.endPlotPosition Then
+                        If (Not (thisDay Is Nothing)) AndAlso newXloc > thisDay.endPlotPosition Then
                             chartHourString = timeAsString(latestTime)
                         Else
                             chartHourString = timeAsString(newTime)
@@ -534,6 +534,8 @@ Partial Public Class T4_Chart
                             e.NewLocationX = timeAnnotationStart.X
                         End If
 
+                        newXlocation = setTimeValues(chartAnnotation.Name, e.NewLocationX, timeAnnotationStart.X, timeAnnotationEnd.X)
+
                         timeListDGV.Rows(multiTimesIndex).Cells(1).Value = newXlocation
                         If (separateDaysToolStripMenuItem.Checked Or overlayDaysRB.Checked Or ignoreDateChkB.Checked) And newXlocation.Contains(" ") Then
                             timeListDGV.Rows(multiTimesIndex).Cells(1).Value = newXlocation.Split(" ")(1)
@@ -667,7 +669,7 @@ Partial Public Class T4_Chart
                         If chartAnnotation.Name.StartsWith("min") Then
                             oldYMin = pChart.ChartAreas(0).AxisY.Minimum
                             pChart.ChartAreas(0).AxisY.Minimum = newYAxisMin
-                            If pChart.ChartAreas(0).AxisY2.Maximum <> 0 AndAlso newYAxisMin <> 0 Then
+                            If pChart.ChartAreas(0).AxisY2.Maximum <> 0 AndAlso origYAxisMin <> 0 Then
                                 ' Y2 is scaled by the same factor as Y against the original
                                 ' limits. For example, an original Y min of 10 and Y2 min of 100
                                 ' with a new Y min of 5 give a Y2 min of 50. This is skipped when
@@ -677,7 +679,7 @@ Partial Public Class T4_Chart
                         Else
                             oldYMax = pChart.ChartAreas(0).AxisY.Maximum
                             pChart.ChartAreas(0).AxisY.Maximum = newYAxisMax
-                            If pChart.ChartAreas(0).AxisY2.Maximum <> 0 AndAlso oldYMax <> 0 Then
+                            If pChart.ChartAreas(0).AxisY2.Maximum <> 0 AndAlso origYAxisMax <> 0 Then
                                 ' Same proportion for the maximum. For example, an original Y max
                                 ' of 200 and Y2 max of 40 with a new Y max of 100 give a Y2 max of
                                 ' 20.
@@ -751,7 +753,7 @@ Partial Public Class T4_Chart
     End Sub
     Private Sub legendDataGridView_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles legendDataGridView.CellClick
         ' Legend clicks are ignored while chartLock or selectorLock is set.
-        If Not chartLock And Not selectorLock Then
+        If Not chartLock And Not selectorLock And e.RowIndex >= 0 Then
             genericHighlightHandler(e.RowIndex)
         End If
     End Sub
