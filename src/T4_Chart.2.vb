@@ -46,12 +46,12 @@ Partial Public Class T4_Chart
     End Function
 
     Private Function doweIgnoreDate() As Boolean
-        ' And binds tighter than Or, so the date is ignored when multiTimesMode and ignoreDateChkB
-        ' are both set. Or does not short-circuit, so plottedTimeList(1) is read on every call.
-        ' plottedTimeList must therefore hold at least two entries even when an earlier test is
-        ' already True, or this throws. Any of the listed conditions alone is enough to return
+        ' And binds tighter than OrElse, so the date is ignored when multiTimesMode and ignoreDateChkB
+        ' are both set. OrElse short-circuits, so plottedTimeList(1) is read only when no earlier
+        ' test is True; plottedTimeList must then hold at least two entries, or this throws.
+        ' Any of the listed conditions alone is enough to return
         ' True.
-        Dim result As Boolean = separateDaysToolStripMenuItem.Checked Or singleDayRB.Checked Or overlayDaysRB.Checked Or common_data.listOfDays.Count = 0 Or multiTimesMode And ignoreDateChkB.Checked Or Not plottedTimeList(1).ToString().Contains(" ")
+        Dim result As Boolean = separateDaysToolStripMenuItem.Checked OrElse singleDayRB.Checked OrElse overlayDaysRB.Checked OrElse common_data.listOfDays.Count = 0 OrElse multiTimesMode And ignoreDateChkB.Checked OrElse Not plottedTimeList(1).ToString().Contains(" ")
         Return result
     End Function
 
