@@ -462,7 +462,7 @@ Partial Public Class T4_Chart
                         ' secondary Y axis. A series whose unit matches the recorded second unit
                         ' also goes there.
                         If unitNameForSeries <> firstUnitsInChartArea(chartAID) And secondUnitsInChartArea(chartAID) = "Units" Then
-                            secondUnitsInChartArea(pChart.ChartAreas.Count - 1) = unitNameForSeries
+                            secondUnitsInChartArea(chartAID) = unitNameForSeries
                             newSeries.YAxisType = DataVisualization.Charting.AxisType.Secondary
                         ElseIf unitNameForSeries = secondUnitsInChartArea(chartAID) And unitNameForSeries <> firstUnitsInChartArea(chartAID) Then
                             newSeries.YAxisType = DataVisualization.Charting.AxisType.Secondary
