@@ -876,6 +876,8 @@ Partial Public Class T4_Chart
 
                     ' The handlers are attached after the selector and time annotations have been
                     ' added.
+                    RemoveHandler pChart.AnnotationPositionChanging, AddressOf timeOrYAxisAnnotationsMoving
+                    RemoveHandler pChart.AnnotationPositionChanged, AddressOf timeOrYAxisAnnotationsMoved
                     AddHandler pChart.AnnotationPositionChanging, AddressOf timeOrYAxisAnnotationsMoving
                     AddHandler pChart.AnnotationPositionChanged, AddressOf timeOrYAxisAnnotationsMoved
 
@@ -1068,7 +1070,7 @@ Partial Public Class T4_Chart
                     setChartLegends(baseLineChartData)
 
                     ' Add the number of points to the reference point for the chartstart and chartend times
-                    If timeListDGV.Rows(0).Cells(1).Value.ToString = timeAsString(chartEndTime) Then
+                    If timeListDGV.Rows.Count > 0 AndAlso timeListDGV.Rows(0).Cells(1).Value.ToString = timeAsString(chartEndTime) Then
                         timeListDGV.Rows(0).Cells(3).Value = pChart.Series(0).Points.Count - 1
                     End If
                 Else
