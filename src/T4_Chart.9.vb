@@ -256,11 +256,11 @@ Partial Public Class T4_Chart
                         'available list is sorted and selection sorted to match allowing easy retention or achieving the desired display order.
                         availableItemsBoxes(yAxisIndex).Items.Clear()
                         ' Strips the leading comma. This is reached only when the two lists
-                        ' differ. If no selected field has sub-items, selectedTelemetry is empty,
-                        ' Substring(1) throws, and the Catch below reports it.
-                        selectedTelemetry = selectedTelemetry.Substring(1)
+                        ' differ. If no selected field has sub-items, selectedTelemetry is empty
+                        ' and the list is left empty.
+                        If selectedTelemetry.Length > 0 Then selectedTelemetry = selectedTelemetry.Substring(1)
                         For Each squeezedItem As String In selectedTelemetry.Split(",")
-                            If Not tempItems.Contains(squeezedItem) Then tempItems.Add(squeezedItem)
+                            If selectedTelemetry <> "" AndAlso Not tempItems.Contains(squeezedItem) Then tempItems.Add(squeezedItem)
                         Next
                         tempItems.Sort(New shadowSetNameComparer)
                         For Each sortedItem As String In tempItems
@@ -327,13 +327,15 @@ Partial Public Class T4_Chart
                     drawChart(0)
                 End If
 
-                ' Rebuilt as comma-separated names. Substring(1) at 291/293 drops the leading
-                ' comma.
+                ' Rebuilt as comma-separated names. Substring(1) drops the leading comma.
                 Dim currentYAxisListItems As String = ""
                 For Each classItemKey As String In fieldsBoxes(yAxisIndex).SelectedItems
                     currentYAxisListItems &= "," & classItemKey
                 Next
-                If selectedCategoryItemsHash.ContainsKey(classNameReverseHash(classesListBox.SelectedItems(yAxisIndex))) Then
+                If currentYAxisListItems = "" Then
+                    ' An empty selection is not stored, so the last remembered field list survives
+                    ' clearing the box.
+                ElseIf selectedCategoryItemsHash.ContainsKey(classNameReverseHash(classesListBox.SelectedItems(yAxisIndex))) Then
                     selectedCategoryItemsHash(classNameReverseHash(classesListBox.SelectedItems(yAxisIndex))) = currentYAxisListItems.Substring(1)
                 Else
                     selectedCategoryItemsHash.Add(classNameReverseHash(classesListBox.SelectedItems(yAxisIndex)), currentYAxisListItems.Substring(1))

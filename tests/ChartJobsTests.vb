@@ -3,6 +3,24 @@ Imports System.Windows.Forms.DataVisualization.Charting
 ' Chart window jobs on the loaded samples: zoom, days, multiple time frames, separate nodes and days (lock/float axis),
 ' chart type, 3D, granularity and rolling average.
 Public Class ChartJobsTests
+    <Fact>
+    Public Sub ClearingAFieldSelectionAtDebugLevelTwoKeepsTheRememberedFields()
+        Dim main = Chart(), old = debugLevel
+        main.classesListBox.SelectedItem = main.classesListBox.Items.Cast(Of String).Single(Function(c) c = "Disk Detail" OrElse c = "MON.DSK")
+        Dim disks = main.classesListBox.SelectedIndex
+        main.fieldsListBox.SelectedItems.Clear()
+        main.fieldsListBox.SelectedItem = "Queue"
+        debugLevel = 2
+        Try
+            main.fieldsListBox.SelectedItems.Clear()
+            main.classesListBox.SelectedIndex = If(disks = 0, 1, 0)
+            main.classesListBox.SelectedIndex = disks
+            Assert.Equal({"Queue"}, main.fieldsListBox.SelectedItems.Cast(Of String))
+        Finally
+            debugLevel = old
+        End Try
+    End Sub
+
     Private Shared Function Chart(Optional files As IEnumerable(Of String) = Nothing) As T4_Viewer.T4_Chart
         LoadCsv(files)
         Dim main = OpenMainWindow()
