@@ -26,8 +26,8 @@ Public Class activeShadowSetSelection
             Dim thisDirectory = New IO.DirectoryInfo(shadowSetDirectory)
             For Each file As String In IO.Directory.GetFiles(shadowSetDirectory, "*.t4s")
                 Dim thisName = My.Computer.FileSystem.GetFileInfo(file).Name
-                ' The name is taken up to the first dot, so "rules.v2.t4s" loads as "rules".
-                Dim shadowData As shadowListDescriptor = loadShadowDataFile(thisName.Split("."c)(0), "")
+                ' Only the extension is removed, so "rules.v2.t4s" loads as "rules.v2".
+                Dim shadowData As shadowListDescriptor = loadShadowDataFile(IO.Path.GetFileNameWithoutExtension(thisName), "")
                 If shadowData.name <> "" Then
                     setAShadowsCB.Items.Add(shadowData.name)
                     setBShadowsCB.Items.Add(shadowData.name)
