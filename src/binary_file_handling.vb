@@ -7,6 +7,7 @@ Module binary_file_handling
     Dim binary_file_info_name As String = ""
     Dim archiveFileName As String = ""
     Dim extractToDirectoryFirst As Boolean = False
+    Dim binarySaveFailed As Boolean = False
 
     Public Function initiateReadBinaryDataSet(ByVal binaryFileName As String) As Boolean
         If extractToDirectoryFirst Then
@@ -830,7 +831,12 @@ Module binary_file_handling
                 Next
 
                 ' =========================================== Write each dataset file
+                binarySaveFailed = False
                 Parallel.ForEach(savingTableList, AddressOf writeSingleBinary)
+                If binarySaveFailed Then
+                    My.Computer.FileSystem.DeleteDirectory(existingBinaryFileName, FileIO.DeleteDirectoryOption.DeleteAllContents)
+                    Throw New System.Exception("Table write failed")
+                End If
 
                 ' =========================================== Dataset File - Save custom edits if configured
                 Dim binaryFileInfo As String
@@ -897,6 +903,7 @@ Module binary_file_handling
                 returnValue = True
 
             Catch ex As Exception
+                MsgBox("Cannot save binary file - " & binaryFileName)
                 Call errorReporter("Save Binary Processing Error", "")
                 If debugLevel >= 3 Then Call errorReporter("   ---- exception: " & ex.Message.ToString, "")
                 returnValue = False
@@ -943,25 +950,22 @@ Module binary_file_handling
                         savingStart += 1
                     End While
 
-                    Dim stream As FileStream = IO.File.Create(fileSavingBaseName & savingTable & "_" & fileSetCount.ToString & ".t4b")
-                    Dim binarySaveFormatter As BinaryFormatter = New BinaryFormatter()
-                    binarySaveFormatter.Serialize(stream, splitTable)
-
-                    stream.Close()
-                    stream.Dispose()
+                    Using stream As FileStream = IO.File.Create(fileSavingBaseName & savingTable & "_" & fileSetCount.ToString & ".t4b")
+                        Dim binarySaveFormatter As BinaryFormatter = New BinaryFormatter()
+                        binarySaveFormatter.Serialize(stream, splitTable)
+                    End Using
 
                     fileSetCount += 1
                 End While
             Else
-                Dim stream As FileStream = IO.File.Create(fileSavingBaseName & savingTable & ".t4b")
-                Dim binarySaveFormatter As BinaryFormatter = New BinaryFormatter()
-                binarySaveFormatter.Serialize(stream, t4Dataset.Tables.Item(savingTable))
-
-                stream.Close()
-                stream.Dispose()
+                Using stream As FileStream = IO.File.Create(fileSavingBaseName & savingTable & ".t4b")
+                    Dim binarySaveFormatter As BinaryFormatter = New BinaryFormatter()
+                    binarySaveFormatter.Serialize(stream, t4Dataset.Tables.Item(savingTable))
+                End Using
             End If
 
         Catch ex As Exception
+            binarySaveFailed = True
             Call errorReporter("Binary file creation error", savingTable)
             If debugLevel >= 3 Then Call errorReporter("   ---- exception: " & ex.Message.ToString, savingTable)
         End Try

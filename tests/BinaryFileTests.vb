@@ -146,4 +146,15 @@ Public Class BinaryFileTests
             Assert.Equal(level.Text, preferredCompressionLevel)
         Next
     End Sub
+
+    ' A name so long that the table files in the save folder cannot be created, though the folder can.
+    <Fact>
+    Public Sub SaveThatCannotWriteATableSaysSoAndLeavesNoFile()
+        LoadCsv()
+        Dim file = Path.Combine(folder, New String("t"c, 236) & ".t4z")
+        Dim told = Answering(Sub() SaveBinary(file), DialogResult.OK)
+        Assert.False(IO.File.Exists(file))
+        Assert.Equal(1, told)
+        Assert.False(Directory.Exists(Path.ChangeExtension(file, Nothing)))
+    End Sub
 End Class
