@@ -88,7 +88,7 @@ Module class_handlers
                     ' covers the other. The field list grows with every column, but a table name
                     ' is added only once per item.
                     If classesTableHash.ContainsKey(itemName) Then
-                        If classesTableHash.Item(itemName).ToString.Contains(tableTime) = False Then
+                        If ("," + classesTableHash.Item(itemName).ToString + ",").Contains("," + tableTime + ",") = False Then
                             classesTableHash.Item(itemName) = classesTableHash.Item(itemName).ToString + "," + tableTime
                         End If
                         classesFieldsHash.Item(itemName) = classesFieldsHash.Item(itemName).ToString + "," + fullFieldName
@@ -165,7 +165,7 @@ Module class_handlers
                 For i = 2 To itemNameParts.Length - 1
                     returnValue.fieldName += itemNameParts(i) + " "
                 Next
-                returnValue.fieldName.Trim()
+                returnValue.fieldName = returnValue.fieldName.Trim()
                 ' The first two words form the entity, and the remaining words form the field.
                 returnValue.entityName = itemNameParts(0) + " " + itemNameParts(1)
 
@@ -180,13 +180,13 @@ Module class_handlers
             Case splittedName(1) Like "NET*"
                 returnValue.fieldName = splittedName(2)
                 returnValue.entityName = splittedName(1).Split(".")(1)
-                returnValue.isNetworkProtocol = ("TCP,INET,DECN".Contains(returnValue.entityName))
+                returnValue.isNetworkProtocol = (",TCP,INET,DECN,".Contains("," + returnValue.entityName + ","))
 
             Case splittedName(1) Like "T4Fc*"
                 For i = 0 To partsCount - 2
                     returnValue.fieldName += itemNameParts(i) + " "
                 Next
-                returnValue.fieldName.Trim()
+                returnValue.fieldName = returnValue.fieldName.Trim()
                 returnValue.entityName = itemNameParts(partsCount - 1).Replace("(", "").Replace(")", "")
 
             Case splittedName(1) Like "HBMM*"
@@ -206,7 +206,7 @@ Module class_handlers
                     For i = 0 To partsCount - 2
                         returnValue.fieldName += itemNameParts(i) + " "
                     Next
-                    returnValue.fieldName.Trim()
+                    returnValue.fieldName = returnValue.fieldName.Trim()
                     returnValue.entityName = itemNameParts(partsCount - 1)
                 Else
                     returnValue.fieldName = ""
@@ -232,12 +232,12 @@ Module class_handlers
                         For i = 0 To partsCount - 2
                             returnValue.fieldName += itemNameParts(i) + " "
                         Next
-                        returnValue.fieldName.Trim()
+                        returnValue.fieldName = returnValue.fieldName.Trim()
                     ElseIf thisCustomClass.t4FieldSource = "dc2.2" Then
                         For i = 1 To partsCount - 1
                             returnValue.fieldName += itemNameParts(i) + " "
                         Next
-                        returnValue.fieldName.Trim()
+                        returnValue.fieldName = returnValue.fieldName.Trim()
                     End If
                     If thisCustomClass.t4ItemSource = "dc2.2" Then
                         returnValue.entityName = itemNameParts(partsCount - 1).Replace("(", "").Replace(")", "")
@@ -286,9 +286,9 @@ Module class_handlers
         End Select
 
         If availableFieldItemsHash.ContainsKey(newClassName + "\" + classItemDescription.fieldName) Then
-            ' A comma is appended to the list before the check so that its last entry can match as
-            ' well.
-            If Not ((availableFieldItemsHash.Item(newClassName + "\" + classItemDescription.fieldName).ToString + ",").Contains(classItemDescription.entityName + ",")) Then
+            ' Commas are placed around the list and the name before the check so that only whole
+            ' entries match, the first and last included.
+            If Not (("," + availableFieldItemsHash.Item(newClassName + "\" + classItemDescription.fieldName).ToString + ",").Contains("," + classItemDescription.entityName + ",")) Then
                 availableFieldItemsHash.Item(newClassName + "\" + classItemDescription.fieldName) = availableFieldItemsHash.Item(newClassName + "\" + classItemDescription.fieldName).ToString + "," + classItemDescription.entityName
             End If
         Else
