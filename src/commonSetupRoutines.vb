@@ -54,7 +54,7 @@ Module commonSetupRoutines
                 ' "5m" is read as 5 minutes, not 5 seconds.
                 inputString += "00"
             End If
-            inputString = inputString.Trim.Replace("m", ":")
+            inputString = inputString.Trim.Replace("m", ":").Replace("M", ":")
             inputString = inputString.Replace("s", "")
             inputString = inputString.Replace(" ", "")
             ' From here on, "m" and ":" both act as separators between the parts.
