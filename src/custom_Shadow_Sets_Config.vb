@@ -33,9 +33,8 @@ Public Class custom_Shadow_Sets_Config
             Dim dirInfo As New DirectoryInfo(shadowSetRulesFolder)
             For Each File In Directory.GetFiles(shadowSetRulesFolder, "*.t4s")
                 Dim shadowListDescriptor As shadowListDescriptor
-                ' The file name up to its first dot is the rules name. Saved names cannot contain
-                ' "." so this is the whole name.
-                shadowListDescriptor = loadShadowDataFile(My.Computer.FileSystem.GetFileInfo(File).Name.Split(".")(0), "")
+                ' The file name without its extension is the rules name.
+                shadowListDescriptor = loadShadowDataFile(Path.GetFileNameWithoutExtension(My.Computer.FileSystem.GetFileInfo(File).Name), "")
                 ' Only files whose descriptor carries a non-empty name are listed.
                 If shadowListDescriptor.name <> "" Then
                     customShadowSetsCB.Items.Add(shadowListDescriptor.name)
@@ -47,7 +46,7 @@ Public Class custom_Shadow_Sets_Config
                     End If
                 End If
             Next
-            If customShadowSetsCB.Items.Count > 0 Then
+            If customShadowSetsCB.Items.Count > 0 AndAlso customShadowSetsCB.SelectedIndex = -1 Then
                 customShadowSetsCB.SelectedIndex = 0
             End If
         End If
@@ -122,7 +121,7 @@ Public Class custom_Shadow_Sets_Config
         Dim shadowDefName As String = ""
         Dim fullFilename As String = ""
         Dim shadowSetRulesFolder = checkRootFolder() + "\T4_ShadowSetRules"
-        Dim customShadowSetName As String = customShadowSetsCB.SelectedItem.ToString
+        Dim customShadowSetName As String = currentRulesNameLab.Text
         If customShadowSetName <> "" Then
             ' A stored path of "" means the rules were never saved, so the replace prompt is
             ' skipped and a new name is asked for.
@@ -154,15 +153,14 @@ Public Class custom_Shadow_Sets_Config
                     ' Keeps the file stem. For example "...\T4_ShadowSetRules\Prod.t4s" gives
                     ' "Prod". Existing stems are passed as exclusions so a new save cannot reuse
                     ' one.
-                    Dim splitPath = File.Split(".")(0).Split("\")
+                    Dim splitPath = Path.GetFileName(File).Split(".")(0).Split("\")
                     existingNamesList.Add(splitPath(splitPath.Length - 1))
                 Next
             End If
             My.Forms.multiLineInputBox.promptString.Add("Name of Shadow Rules")
             My.Forms.multiLineInputBox.exclusionsList.Add(existingNamesList)
-            My.Forms.multiLineInputBox.defaultValue.Add(customShadowSetsCB.SelectedItem.ToString)
-            ' These characters are refused because the name becomes a file stem. A "." would also
-            ' be cut off by Split(".")(0) when the list is rebuilt.
+            My.Forms.multiLineInputBox.defaultValue.Add(customShadowSetName)
+            ' These characters are refused because the name becomes a file stem.
             My.Forms.multiLineInputBox.invalidCharacters.Add("\")
             My.Forms.multiLineInputBox.invalidCharacters.Add("/")
             My.Forms.multiLineInputBox.invalidCharacters.Add(".")
@@ -325,12 +323,13 @@ Public Class custom_Shadow_Sets_Config
         selectedDGVRow = customShadowMatcherDGV.HitTest(e.X, e.Y).RowIndex
         If selectedDGVRow = -1 Then
             ' Show shadow context menu
+            customShadowDGVContextMenuStrip.Tag = -1
             customShadowDGVContextMenuStrip.Show(System.Windows.Forms.Cursor.Position)
         Else
             ' Show shadow context menu
             customShadowDGVContextMenuStrip.Tag = selectedDGVRow
-            ' Tag carries the clicked row index to the Edit and Delete handlers. It is left
-            ' unchanged when no row is under the pointer.
+            ' Tag carries the clicked row index to the Edit and Delete handlers. It is set to
+            ' -1 when no row is under the pointer.
             customShadowDGVContextMenuStrip.Show(System.Windows.Forms.Cursor.Position)
         End If
     End Sub
@@ -341,6 +340,7 @@ Public Class custom_Shadow_Sets_Config
 
     Private Sub iMaxToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles deleteShadowToolStripMenuItem.Click, editIShadowToolStripMenuItem.Click
         Dim toolStripMenuItem As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
+        If toolStripMenuItem.Owner.Tag Is Nothing OrElse CInt(toolStripMenuItem.Owner.Tag) < 0 Then Exit Sub
         Select Case toolStripMenuItem.Name
             Case "editIShadowToolStripMenuItem"
                 ' Owner is the context menu strip, whose Tag holds the row index set on MouseDown.
@@ -361,12 +361,13 @@ Public Class custom_Shadow_Sets_Config
             If tableChanged() Then
                 If MsgBox("Save Current Custom Rules?", MsgBoxStyle.YesNo, "Save Custom?") = MsgBoxResult.Yes Then
                     Dim savedRulesName = saveCustomRulesFile()
-                    If Not customShadowSetsCB.Items.Contains(savedRulesName) Then
+                    If savedRulesName <> "" AndAlso Not customShadowSetsCB.Items.Contains(savedRulesName) Then
                         customShadowSetsCB.Items.Add(savedRulesName)
                     End If
                 End If
             End If
             customShadowMatcherDGV.Rows.Clear()
+            If customShadowSetsCB.SelectedItem Is Nothing Then Exit Sub
             Dim shadowListDescriptor As shadowListDescriptor
             shadowListDescriptor = loadShadowDataFile(customShadowSetsCB.SelectedItem.ToString, "")
             If shadowListDescriptor.shadowSetList.Count > 0 Then
@@ -387,8 +388,8 @@ Public Class custom_Shadow_Sets_Config
             End If
             customShadowMatcherDGV.Sort(customShadowMatcherDGV.Columns.Item(0), System.ComponentModel.ListSortDirection.Ascending)
             currentRulesNameLab.Text = customShadowSetsCB.SelectedItem.ToString
-            ' The hidden file label is refreshed only once it holds a path. Load sets it to "".
-            If currentRulesFileNameLab.Text <> "" Then
+            ' The hidden file label shows the stored path of the rules loaded.
+            If customShadowSetFullFilenameHash.ContainsKey(currentRulesNameLab.Text) Then
                 currentRulesFileNameLab.Text = customShadowSetFullFilenameHash.Item(currentRulesNameLab.Text).ToString
             End If
             tableStateSave()
@@ -552,9 +553,11 @@ Public Class custom_Shadow_Sets_Config
     Private Sub deleteDefinitionsButton_Click(sender As Object, e As EventArgs) Handles deleteDefinitionsButton.Click
         If MsgBox("Confirm shadow set definition deletion " + currentRulesNameLab.Text + " - this cannot be undone", MsgBoxStyle.YesNo, "Confirm Delete?") = MsgBoxResult.Yes Then
             If customShadowSetFullFilenameHash.ContainsKey(currentRulesNameLab.Text) Then
-                Dim fileToDelete As New FileInfo(CStr(customShadowSetFullFilenameHash.Item(currentRulesNameLab.Text)))
-                If fileToDelete.Exists Then
-                    fileToDelete.Delete()
+                If CStr(customShadowSetFullFilenameHash.Item(currentRulesNameLab.Text)) <> "" Then
+                    Dim fileToDelete As New FileInfo(CStr(customShadowSetFullFilenameHash.Item(currentRulesNameLab.Text)))
+                    If fileToDelete.Exists Then
+                        fileToDelete.Delete()
+                    End If
                 End If
                 setUpRuleSets()
             End If

@@ -126,4 +126,80 @@ Public Class ShadowTests
             Assert.Contains("No Shadowing", warning.Label1.Text)
         End Using
     End Sub
+
+    ' Opens the rules editor on a fresh rules folder holding SampleRules and SampleRulesB, with
+    ' SampleRules active; act runs while it is shown.
+    Private Shared Sub WithRulesEditor(act As Action(Of custom_Shadow_Sets_Config))
+        Dim oldRoot = rootFolder, oldActive = shadowRuleSetActive
+        rootFolder = Path.Combine(Path.GetTempPath(), "rules-" & Guid.NewGuid().ToString("N"))
+        Dim rules = Directory.CreateDirectory(Path.Combine(rootFolder, "T4_ShadowSetRules")).FullName
+        For Each name In {"SampleRules.t4s", "SampleRulesB.t4s"}
+            File.Copy(Path.Combine(DataFolder, "shadow", name), Path.Combine(rules, name))
+        Next
+        shadowRuleSetActive = "SampleRules"
+        Dim config = T4_Viewer.My.MyProject.Forms.custom_Shadow_Sets_Config
+        Try
+            config.Show()
+            act(config)
+        Finally
+            config.quitButton.PerformClick()
+            rootFolder = oldRoot
+            shadowRuleSetActive = oldActive
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RulesSavedOnPickingOtherRulesGoToTheirOwnFile()
+        WithRulesEditor(Sub(config)
+                            config.customShadowDGVContextMenuStrip.Tag = 1 ' DSA2
+                            config.deleteShadowToolStripMenuItem.PerformClick()
+                            ' Save Current Custom Rules? Yes; Replace existing rules? Yes.
+                            Assert.Equal(2, Answering(Sub() config.customShadowSetsCB.SelectedItem = "SampleRulesB", DialogResult.Yes, DialogResult.Yes))
+                            Assert.False(loadShadowDataFile("SampleRules").shadowSetList.ContainsKey("DSA2"))
+                            Assert.Equal("DGA102,DGA202", loadShadowDataFile("SampleRulesB").shadowSetList("DSA2"))
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NewRulesNotYetSavedCanBeDeleted()
+        WithRulesEditor(Sub(config)
+                            ' The name box of New Definitions is answered "Fresh".
+                            Dim t As New Timer With {.Interval = 100}
+                            AddHandler t.Tick, Sub()
+                                                   For Each f As Form In Application.OpenForms
+                                                       Dim ok = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")
+                                                       If f IsNot config AndAlso f.Visible AndAlso ok IsNot Nothing AndAlso f.Controls.OfType(Of TextBox).Any Then
+                                                           t.Stop()
+                                                           f.Controls.OfType(Of TextBox).First.Text = "Fresh"
+                                                           ok.PerformClick()
+                                                           Exit For
+                                                       End If
+                                                   Next
+                                               End Sub
+                            t.Start()
+                            ' The grid it clears is offered for saving first: No.
+                            Answering(Sub() config.newDescriptionButton.PerformClick(), DialogResult.No)
+                            t.Dispose()
+                            Assert.Equal("Fresh", config.currentRulesNameLab.Text)
+                            Answering(Sub() config.deleteDefinitionsButton.PerformClick(), DialogResult.Yes)
+                            Assert.Equal(2, Directory.GetFiles(Path.Combine(rootFolder, "T4_ShadowSetRules")).Length)
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteFromTheMenuOpenedBelowTheRowsDeletesNothing()
+        WithRulesEditor(Sub(config)
+                            Dim grid = config.customShadowMatcherDGV
+                            Dim pressAt = Sub(p As Drawing.Point)
+                                              GetType(custom_Shadow_Sets_Config).GetMethod("shadowDGV_MouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(config, {grid, New MouseEventArgs(MouseButtons.Right, 1, p.X, p.Y, 0)})
+                                              config.customShadowDGVContextMenuStrip.Close()
+                                          End Sub
+                            Dim second = grid.GetRowDisplayRectangle(1, False)
+                            pressAt(New Drawing.Point(second.X + 5, second.Y + second.Height \ 2))
+                            config.deleteShadowToolStripMenuItem.PerformClick()
+                            pressAt(New Drawing.Point(5, grid.Height - 5))
+                            config.deleteShadowToolStripMenuItem.PerformClick()
+                            Assert.Equal("DSA1", grid.Rows.Cast(Of DataGridViewRow).Single.Cells(0).Value)
+                        End Sub)
+    End Sub
 End Class
