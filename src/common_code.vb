@@ -179,6 +179,13 @@ Module common_code
     Public Function timeOfDayAsString(inputAsDateTime As Date) As String
         timeOfDayAsString = Format(inputAsDateTime, "HH:mm:ss")
     End Function
+    ' A time that parses becomes "HH:mm:ss.fffffff" (24 hour), so "9:00" sorts before "10:00" and
+    ' "2:00 PM" after "11:00 AM"; any other text is returned as given.
+    Public Function normalizeTime(timeText As String) As String
+        Dim parsed As Date
+        If Date.TryParse(timeText, parsed) Then Return parsed.ToString("HH:mm:ss.fffffff", CultureInfo.InvariantCulture)
+        Return timeText
+    End Function
     Public Function getDateFromDateTime(inputAsDateTime As Date) As String
         getDateFromDateTime = Format(inputAsDateTime, "dd-MMM-yyyy")
     End Function

@@ -6,10 +6,11 @@ Public Class dateListComparer
 
     Public Function Compare(ByVal x As String, ByVal y As String) As Integer Implements IComparer(Of String).Compare
         If x = Nothing Then
-            Return 0
+            If y = Nothing Then Return 0
+            Return -1
         End If
         If y = Nothing Then
-            Return 0
+            Return 1
         End If
 
         Dim fin_Date_Sep_X As String()
@@ -25,7 +26,7 @@ Public Class dateListComparer
         If x.Contains(" ") Then
 
             fin_Date_Sep_X = x.Split(" ")(0).Split(DateSep)
-            XTime = x.Split(" ")(1)
+            XTime = normalizeTime(x.Substring(x.IndexOf(" ") + 1))
         Else
 
             fin_Date_Sep_X = x.Split(DateSep)
@@ -42,7 +43,7 @@ Public Class dateListComparer
 
         If y.Contains(" ") Then
             fin_Date_Sep_Y = y.Split(" ")(0).Split(DateSep)
-            YTime = y.Split(" ")(1)
+            YTime = normalizeTime(y.Substring(y.IndexOf(" ") + 1))
         Else
             fin_Date_Sep_Y = y.Split(DateSep)
             YTime = "00:00:00"

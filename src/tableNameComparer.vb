@@ -8,10 +8,10 @@ Public Class tableNameComparer
         Dim currentDBNAMEX As String
 
         If x = Nothing Then
-            Return 0
+            Return If(y = Nothing, 0, -1)
         End If
         If y = Nothing Then
-            Return 0
+            Return 1
         End If
 
         currentDBNAme = x.Split("|")(0)
