@@ -228,7 +228,7 @@ Module inifileHandler
         If ft4File.Exists Then
             'process the .ini file
             Try
-                Dim T4IniFile As StreamReader = New StreamReader(ft4File.FullName)
+                Using T4IniFile As StreamReader = New StreamReader(ft4File.FullName)
                 Dim s, dataBuffer As String
                 Dim bits(2) As String
                 Do
@@ -292,7 +292,7 @@ Module inifileHandler
                                     'units processing
                                 Case "---Unit Entry" : unitsList.Add(s)
                                 Case "---Category Entry" : categoriesList.Add(s)
-                                Case "---System Max Entry" : If Not systemMaxFields.ContainsKey(s.Split("|"c)(1)) Then systemMaxFields.Add(s.Split("|"c)(0), s.Split("|"c)(1))
+                                Case "---System Max Entry" : If Not systemMaxFields.ContainsKey(s.Split("|"c)(0)) Then systemMaxFields.Add(s.Split("|"c)(0), s.Split("|"c)(1))
                                 'fle loading options
                                 Case "smoothSampleTimes" : smoothSampleTimes = s = "True"
                                 Case "fillGapsOnLoad" : fillGapsOnLoad = s = "True"
@@ -318,7 +318,7 @@ Module inifileHandler
                         End If
                     End If
                 Loop Until dataBuffer Is Nothing
-                T4IniFile.Close()
+                End Using
             Catch ex As Exception
                 MsgBox("Error reading .ini file")
                 errorReporter("Error reading .ini file " & ft4File.FullName, "")

@@ -50,6 +50,21 @@ Public Class PreferencesTests
         Return prefs.customColoursPanel.Controls.OfType(Of Panel)().ToList()
     End Function
 
+    ' The same class on two System Max lines, as a hand edit gives: the first is kept and reading goes on.
+    <Fact>
+    Public Sub IniWithOneSystemMaxClassTwiceKeepsTheSettingsAfterIt()
+        Dim ini = inifileHandler.checkForIniFile().FullName
+        Dim before = If(File.Exists(ini), File.ReadAllText(ini), Nothing)
+        Try
+            File.WriteAllLines(ini, {"rootFolder = " & root, "---System Max Entry = MON.X|a^CPU", "---System Max Entry = MON.X|b^MEM", "---Unit Entry = *Foo*|bars"})
+            Assert.Equal(0, Answering(Sub() checkINIFile(), DialogResult.OK))
+            Assert.Equal("*Foo*|bars", unitsList(0))
+            Assert.Equal("a^CPU", systemMaxFields("MON.X"))
+        Finally
+            If before Is Nothing Then File.Delete(ini) Else File.WriteAllText(ini, before)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub SaveWritesTheIniAndTheNextStartReadsTheSameSettings()
         customChartColours.AddRange({Color.FromArgb(255, 1, 2, 3), Color.FromArgb(255, 4, 5, 6), Color.FromArgb(255, 7, 8, 9)})
