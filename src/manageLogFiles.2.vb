@@ -83,7 +83,11 @@ Public Class manageLogFiles
     Private Sub logFilesDGV_SelectionChanged(sender As Object, e As EventArgs) Handles logFilesDGV.SelectionChanged
         logFileContentRTB.Text = ""
         If logFilesDGV.SelectedRows.Count > 0 Then
-            logFileContentRTB.Text = File.ReadAllText(logFilesDGV.SelectedRows(0).Cells(3).Value.ToString())
+            Try
+                logFileContentRTB.Text = File.ReadAllText(logFilesDGV.SelectedRows(0).Cells(3).Value.ToString())
+            Catch ex As IOException
+                ' Leave the preview empty when the file cannot be read.
+            End Try
         End If
     End Sub
 
