@@ -55,9 +55,9 @@ Partial Public Class preferencesForm
             Dim filt = Directory.GetFiles(shadowPath, "*.t4s")
             With shadowDefsDGV
                 For Each fil As String In filt
-                    ' The shadow set name passed is the file name up to its first dot, so
-                    ' "a.b.t4s" passes "a".
-                    Dim shadowDef As shadowListDescriptor = loadShadowDataFile(My.Computer.FileSystem.GetFileInfo(fil).Name.Split("."c)(0), "")
+                    ' The shadow set name passed is the file name without its extension, so
+                    ' "a.b.t4s" passes "a.b".
+                    Dim shadowDef As shadowListDescriptor = loadShadowDataFile(Path.GetFileNameWithoutExtension(My.Computer.FileSystem.GetFileInfo(fil).Name), "")
                     If shadowDef.name <> "" Then
                         .Rows.Add()
                         .Rows(.Rows.Count - 1).Cells(0).Value = shadowDef.name
@@ -139,9 +139,8 @@ Partial Public Class preferencesForm
         rootFolder = rootFolderTB.Text
         unitsList.Clear()
         For Each row As DataGridViewRow In unitsDGV.Rows
-            ' Every cell in every row must hold a value. A cell whose Value is Nothing makes
-            ' ToString throw before the rest of the settings are applied.
-            unitsList.Add(row.Cells(0).Value.ToString & "|" & row.Cells(1).Value.ToString)
+            ' An empty cell is taken as an empty string.
+            unitsList.Add(Convert.ToString(row.Cells(0).Value) & "|" & Convert.ToString(row.Cells(1).Value))
         Next
         categoriesList.Clear()
         For Each row As DataGridViewRow In categoriesDGV.Rows
@@ -224,9 +223,13 @@ Partial Public Class preferencesForm
         Dim p As Panel = CType(sender, Panel)
         If panelSelected = True Then
             ' One flag is shared by every colour panel, so all panels draw the same border.
-            e.Graphics.DrawRectangle(New Pen(Color.Red, 5), p.ClientRectangle)
+            Using redPen As New Pen(Color.Red, 5)
+                e.Graphics.DrawRectangle(redPen, p.ClientRectangle)
+            End Using
         Else
-            e.Graphics.DrawRectangle(New Pen(Color.Gray, 1), p.ClientRectangle)
+            Using grayPen As New Pen(Color.Gray, 1)
+                e.Graphics.DrawRectangle(grayPen, p.ClientRectangle)
+            End Using
         End If
     End Sub
 
@@ -271,7 +274,7 @@ Partial Public Class preferencesForm
         Next
 
         'Initialise limits comboboxes on Preferences operational tab
-        If maximumSelectedFields < maximumPreselectedFields Then maximumPreselectedFields = maximumSelectedFields
+        If maximumSelectedFields > 0 AndAlso maximumSelectedFields < maximumPreselectedFields Then maximumPreselectedFields = maximumSelectedFields
         If maximumSelectedFields = 0 Then
             numFieldsCB.SelectedIndex = 0
         ElseIf maximumSelectedFields < 96 Then
@@ -376,9 +379,8 @@ Partial Public Class preferencesForm
 
     Private Sub setInitial_Click(sender As Object, e As EventArgs) Handles setCurrentInitialButton.Click
         initialClassTB.Text = T4_Chart.lastSelectedCategoryNames(0)
-        ' Needs at least one category name and one selected field in T4_Chart, or the (0) index
-        ' throws.
-        initialFieldTB.Text = T4_Chart.fieldsListBox.SelectedItems(0).ToString
+        ' With no field selected in T4_Chart the field is left empty.
+        initialFieldTB.Text = If(T4_Chart.fieldsListBox.SelectedItems.Count > 0, T4_Chart.fieldsListBox.SelectedItems(0).ToString, "")
     End Sub
 
     Private Sub addChartColButton_Click(sender As Object, e As EventArgs) Handles customColourAddToolStripMenuItem.Click, addChartColButton.Click
@@ -422,6 +424,7 @@ Partial Public Class preferencesForm
         Next
         For Each pan As Panel In panelList
             customColoursPanel.Controls.Remove(pan)
+            pan.Dispose()
         Next
         ' Emptying the list together with removing the panels makes new panels start again at
         ' offset 2 with names from Series_0.

@@ -312,4 +312,41 @@ Public Class PreferencesTests
             Assert.Equal(Color.ForestGreen.ToArgb, Swatches(prefs)(0).BackColor.ToArgb)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub OpeningPreferencesKeepsThePreselectedLimitWhenFieldsHaveNoLimit()
+        Dim saved = {maximumSelectedFields, maximumPreselectedFields}
+        maximumSelectedFields = 0 : maximumPreselectedFields = 5
+        Try
+            Using prefs As New preferencesForm
+                prefs.Show()
+                Application.DoEvents()
+                Assert.Equal(5, prefs.numPreselectedCB.SelectedIndex)
+            End Using
+            Assert.Equal(5, maximumPreselectedFields)
+        Finally
+            maximumSelectedFields = saved(0) : maximumPreselectedFields = saved(1)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SetCurrentTakesTheChartsClassWhenNoFieldIsSelected()
+        LoadCsv()
+        Dim main = OpenMainWindow()
+        main.classesListBox.SelectedItem = main.classesListBox.Items.Cast(Of String).Single(Function(c) c = "Disk Detail" OrElse c = "MON.DSK")
+        Dim fields = main.fieldsListBox.SelectedIndices.Cast(Of Integer).ToList()
+        main.fieldsListBox.ClearSelected()
+        Try
+            Using prefs As New preferencesForm
+                prefs.Show()
+                prefs.preferencesTabControl.SelectedTab = prefs.TabPage2
+                Application.DoEvents()
+                prefs.setCurrentInitialButton.PerformClick()
+                Assert.Equal({"MON.DSK", ""}, {prefs.initialClassTB.Text, prefs.initialFieldTB.Text})
+            End Using
+        Finally
+            ' Later charts need a selected field again.
+            fields.ForEach(Sub(i) main.fieldsListBox.SetSelected(i, True))
+        End Try
+    End Sub
 End Class
