@@ -34,6 +34,7 @@ Partial Public Class preferencesForm
                         Dim panel As Panel = panel1
                         If panel.Name = customChartColoursContextMenuStrip.Tag Then
                             customColoursPanel.Controls.Remove(panel)
+                            panel.Dispose()
                             ' Stop right after Remove so that enumeration of Controls does not
                             ' continue over the collection just changed.
                             Exit For
@@ -76,6 +77,7 @@ Partial Public Class preferencesForm
                     For Each panel1 In currentPanel
                         'remove control from panel
                         customColoursPanel.Controls.Remove(panel1)
+                        panel1.Dispose()
                     Next
                     ' Rows above the moving pair keep their colours. Example: moving row 3 of 5 up
                     ' rebuilds rows 0 and 1 as they were, gives row 2 the colour of row 3 and row
@@ -114,6 +116,7 @@ Partial Public Class preferencesForm
                     For Each panel1 In currentPanel
                         'remove control from panel
                         customColoursPanel.Controls.Remove(panel1)
+                        panel1.Dispose()
                     Next
                     For j = 0 To lineNumber - 1
                         addColourPanel("Series_" & j.ToString & "_seriesColourPanel", j * (colourPanelHeight + colourPanelGap) + 2, fieldColour.Item(j))
@@ -224,7 +227,9 @@ Partial Public Class preferencesForm
             Case Is = "clearAllCategoryToolStripMenuItem"
                 categoriesDGV.Rows.Clear()
             Case Is = "setInitialClassToolStripMenuItem"
-                initialClassTB.Text = categoriesDGV.Rows.Item(MenuItem.Owner.Tag).Cells(0).Value
+                If CInt(MenuItem.Owner.Tag) >= 0 Then
+                    initialClassTB.Text = categoriesDGV.Rows.Item(MenuItem.Owner.Tag).Cells(0).Value
+                End If
         End Select
     End Sub
 

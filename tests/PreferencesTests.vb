@@ -349,4 +349,16 @@ Public Class PreferencesTests
             fields.ForEach(Sub(i) main.fieldsListBox.SetSelected(i, True))
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SetInitialClassFromABlankPartOfTheCategoryGridLeavesTheClass()
+        categoriesList.Add("MON.X|Exes|Ex")
+        Using prefs As New preferencesForm
+            prefs.Show()
+            prefs.initialClassTB.Text = "MON.X"
+            prefs.categoryNameContextMenuStrip.Tag = -1
+            prefs.setInitialClassToolStripMenuItem.PerformClick()
+            Assert.Equal("MON.X", prefs.initialClassTB.Text)
+        End Using
+    End Sub
 End Class
