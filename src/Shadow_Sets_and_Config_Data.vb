@@ -718,7 +718,7 @@ Public Class Shadow_Sets_and_Config_Data
         Dim left = e.CellValue1.ToString
         Dim right = e.CellValue2.ToString
         ' In VB a String compared with Nothing is equal to it when empty, so an empty cell on
-        ' either side fails this test too and the first row is placed first.
+        ' either side fails this test too; an empty cell sorts first.
         If left <> Nothing And right <> Nothing Then
             Dim len1 As Integer = left.Length
             Dim len2 As Integer = right.Length
@@ -775,9 +775,10 @@ Public Class Shadow_Sets_and_Config_Data
                 ' Numeric comparison only applies when both chunks are digits; a digit chunk
                 ' against a letter chunk falls back to the string comparison.
                 If (Char.IsDigit(space1(0)) And Char.IsDigit(space2(0))) Then
-                    Dim thisNumericX As Integer = Integer.Parse(str1)
-                    Dim thisNumericY As Integer = Integer.Parse(str2)
-                    result = thisNumericX.CompareTo(thisNumericY)
+                    Dim thisNumericX As String = New String(space1, 0, loc1).TrimStart("0"c)
+                    Dim thisNumericY As String = New String(space2, 0, loc2).TrimStart("0"c)
+                    result = thisNumericX.Length.CompareTo(thisNumericY.Length)
+                    If result = 0 Then result = String.CompareOrdinal(thisNumericX, thisNumericY)
                 Else
                     result = str1.CompareTo(str2)
                 End If
@@ -793,7 +794,7 @@ Public Class Shadow_Sets_and_Config_Data
 
 
         Else
-            e.SortResult = -1
+            e.SortResult = If(left = Nothing, If(right = Nothing, 0, -1), 1)
         End If
         e.Handled = True
 

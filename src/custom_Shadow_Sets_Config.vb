@@ -478,7 +478,7 @@ Public Class custom_Shadow_Sets_Config
         Dim cellValue1 As String = e.CellValue1.ToString()
         Dim cellValue2 As String = e.CellValue2.ToString()
         ' In VB a string compared with Nothing is compared with "", so an empty cell on either
-        ' side gives -1.
+        ' side fails this test; an empty cell sorts first.
         If cellValue1 <> Nothing And cellValue2 <> Nothing Then
             Dim value1Length As Integer = cellValue1.Length
             Dim value2Length As Integer = cellValue2.Length
@@ -527,9 +527,10 @@ Public Class custom_Shadow_Sets_Config
                 ' number sequences in the strings are not identical, then ordinal
                 ' comparison is used.
                 If Char.IsDigit(value1(0)) And Char.IsDigit(value2(0)) Then
-                    Dim num1 As Integer = Integer.Parse(str1)
-                    Dim num2 As Integer = Integer.Parse(str2)
-                    result = num1.CompareTo(num2)
+                    Dim num1 As String = New String(value1, 0, subValue1Marker).TrimStart("0"c)
+                    Dim num2 As String = New String(value2, 0, subValue2Marker).TrimStart("0"c)
+                    result = num1.Length.CompareTo(num2.Length)
+                    If result = 0 Then result = String.CompareOrdinal(num1, num2)
                 Else
                     result = str1.CompareTo(str2)
                 End If
@@ -541,7 +542,7 @@ Public Class custom_Shadow_Sets_Config
                 End If
             End While
         Else
-            e.SortResult = -1
+            e.SortResult = If(cellValue1 = Nothing, If(cellValue2 = Nothing, 0, -1), 1)
         End If
         e.Handled = True
     End Sub

@@ -8,13 +8,13 @@ Public Class shadowSetNameComparer
         Dim X1 As String = x
         Dim Y1 As String = y
 
-        ' In VB this comparison also matches "", so a null or empty name compares equal to
-        ' anything.
+        ' In VB this comparison also matches "", so a null or empty name sorts before any
+        ' other name.
         If X1 = Nothing Then
-            Return 0
+            Return If(Y1 = Nothing, 0, -1)
         End If
         If Y1 = Nothing Then
-            Return 0
+            Return 1
         End If
         'String.Compare(s1,s2) 
         '   s1 < s2 Returns < 0 
@@ -71,10 +71,11 @@ Public Class shadowSetNameComparer
             Dim result As Integer
 
             If Char.IsDigit(space1(0)) And Char.IsDigit(space2(0)) Then
-                ' A digit run above Integer.MaxValue makes Integer.Parse throw.
-                Dim thisNumericChunk As Integer = Integer.Parse(str1)
-                Dim thatNumericChunk As Integer = Integer.Parse(str2)
-                result = thisNumericChunk.CompareTo(thatNumericChunk)
+                ' Compare digit runs without leading zeros by length, then digit by digit.
+                Dim thisNumericChunk As String = New String(space1, 0, loc1).TrimStart("0"c)
+                Dim thatNumericChunk As String = New String(space2, 0, loc2).TrimStart("0"c)
+                result = thisNumericChunk.Length.CompareTo(thatNumericChunk.Length)
+                If result = 0 Then result = String.CompareOrdinal(thisNumericChunk, thatNumericChunk)
             Else
                 result = str1.CompareTo(str2)
             End If

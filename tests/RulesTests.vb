@@ -9,4 +9,12 @@ Public Class RulesTests
         Assert.Equal("19-JUL-2015 10:07:42", roundTimeDown("19-JUL-2015 10:07:42", 300))
         smoothSampleTimes = True
     End Sub
+
+    <Fact>
+    Public Sub ShadowSetNamesWithDigitRunsBeyondIntegerSortNaturally()
+        Dim names As New List(Of String) From {"DSA3000000000", "DSA20", "DSA3"}
+        names.Sort(New shadowSetNameComparer)
+        Assert.Equal({"DSA3", "DSA20", "DSA3000000000"}, names)
+    End Sub
+
 End Class
