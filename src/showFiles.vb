@@ -17,11 +17,13 @@ Public Class showFiles
             Next
             .ItemHeight = 28
         End With
-        ' Counts at most 40 items, so 5 files give 60 pixels and 100 files give 480.
-        adjustedHeight = Math.Min(40, listOfFilesOpenedListBox.Items.Count) * 12
+        ' Counts at most 40 items, so 5 files give 140 pixels and 100 files give 1120.
+        adjustedHeight = Math.Min(40, listOfFilesOpenedListBox.Items.Count) * listOfFilesOpenedListBox.ItemHeight
         listOfFilesOpenedListBox.Height = adjustedHeight
         ' Working area 1000 pixels high caps the form at 800.
         Me.Height = Math.Min((listOfFilesOpenedListBox.Height + listOfFilesOpenedListBox.Top + finishedButton.Height + 80), CInt(My.Computer.Screen.WorkingArea.Size.Height * 0.8))
+        ' Under that cap the list is cut to fit the form and scrolls, so no file is out of reach.
+        listOfFilesOpenedListBox.Height = Math.Min(adjustedHeight, Me.Height - listOfFilesOpenedListBox.Top - finishedButton.Height - 80)
         ' Placed after the height is final, so the button stays 50 pixels above the bottom edge.
         finishedButton.Top = Me.Height - finishedButton.Height - 50
         finishedButton.Left = Me.Width - finishedButton.Width - 40
@@ -32,8 +34,8 @@ Public Class showFiles
         Me.Close()
     End Sub
     Private Sub showConfig_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
-        ' Snaps the size back to the content whenever the form is resized.
-        Me.Height = listOfFilesOpenedListBox.Height + listOfFilesOpenedListBox.Top + finishedButton.Height + 80
+        ' Snaps the size back to the content, up to 80% of the screen height, whenever the form is resized.
+        Me.Height = Math.Min((listOfFilesOpenedListBox.Height + listOfFilesOpenedListBox.Top + finishedButton.Height + 80), CInt(My.Computer.Screen.WorkingArea.Size.Height * 0.8))
         Me.Width = listOfFilesOpenedListBox.Width + 2 * listOfFilesOpenedListBox.Left + 16
 
 
