@@ -95,9 +95,9 @@ Public Class showShadowSets
                         For Each shad_set_disk_name As String In shad_set_disk_name_candidates
                             Dim locallyMountedKeyName As String = nde & "|" & shad_Set_name & "|"
                             Dim newString As String = ""
-                            ' The key holds only node and set name, so every member of a set gets
-                            ' the same tag on a node.
-                            If shadowDirectAttachedDisks.ContainsKey(locallyMountedKeyName) Then
+                            ' The key holds node and set name; its value lists the set's directly
+                            ' attached disks, so each member of a set gets its own tag on a node.
+                            If shadowDirectAttachedDisks.ContainsKey(locallyMountedKeyName) AndAlso shadowDirectAttachedDisks(locallyMountedKeyName).ToString.Split(","c).Contains(shad_set_disk_name) Then
                                 newString = shad_set_disk_name & ": Local"
                             ElseIf shad_set_disk_name <> "" Then
 

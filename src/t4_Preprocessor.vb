@@ -1467,7 +1467,7 @@ Public Class T4_Preprocessor
                         For Each singleShadowMember As String In shadowMembers
                             Dim itemToCheck As String = nodeName & "|" & shadowSetKey & "|"
                             Dim shadowSetMemberName As String = ""
-                            If shadowDirectAttachedDisks.ContainsKey(itemToCheck) Then
+                            If shadowDirectAttachedDisks.ContainsKey(itemToCheck) AndAlso shadowDirectAttachedDisks(itemToCheck).ToString.Split(","c).Contains(singleShadowMember) Then
                                 shadowSetMemberName = singleShadowMember & ": Local"
                             Else
                                 If singleShadowMember <> "" Then
