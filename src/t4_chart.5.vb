@@ -322,11 +322,11 @@ Partial Public Class T4_Chart
                 Next
                 shadowMemberListBoxes(categoryIndex).SelectedIndex = -1
                 If shadowMemberListBoxes(categoryIndex).Items.Count > 0 Then 'normally this should be true ...
+                    shadowMemberListBoxes(categoryIndex).SelectedItems.Clear()
                     'for each shadow set selected
                     For Each shadowSetName In shadowSetListBoxes(categoryIndex).SelectedItems
                         'if this shadow set has an entry/key in the hash of previously chosen shadow set members then ..
                         If selectedShadowMembersHash.ContainsKey(shadowSetName) And rememberSelections Then
-                            shadowMemberListBoxes(categoryIndex).SelectedItems.Clear()
                             Dim savedSetNames As String() = selectedShadowMembersHash(shadowSetName).ToString.Split(","c)
                             For Each memberName As String In savedSetNames
                                 If shadowMemberListBoxes(categoryIndex).Items.Contains(memberName) Then shadowMemberListBoxes(categoryIndex).SelectedItems.Add(memberName)
@@ -390,7 +390,6 @@ Partial Public Class T4_Chart
                         Next
                     Next
                 End If
-                shadowSetListBoxes(categoryIndex).Sorted = True
                 If selectedShadowItemMemory <> "" And rememberSelections Then
                     'select items previously selected
                     shadowSetFieldsListBoxes(categoryIndex).SelectedItems.Clear()

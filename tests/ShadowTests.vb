@@ -2,6 +2,33 @@ Imports T4_Viewer
 ' Shadow sets: building the sets from the disk columns, shadow processing on load, the mount
 ' details and the long-processing warning, on the small sample in data/shadow.
 Public Class ShadowTests
+    <Fact>
+    Public Sub MembersRememberedForEachSetStaySelectedWhenBothSetsAreChosen()
+        Dim main = LoadShadowSample(shadowReadPolicies.ReadOne)
+        main.classesListBox.SelectedItems.Clear()
+        main.classesListBox.SelectedItem = "Shadow Sets"
+        main.componentDisksToolStripMenuItem.PerformClick()
+        Dim chosen = main.shadowSetListBox.SelectedItems.Cast(Of String).ToList()
+        Try
+            Dim pick = Sub(setName As String, member As String)
+                           main.shadowSetListBox.SelectedItems.Clear()
+                           main.shadowSetListBox.SelectedItem = setName
+                           main.shadowMemberListBox.SelectedItems.Clear()
+                           main.shadowMemberListBox.SelectedItem = member
+                       End Sub
+            pick("DSA1", "DGA201")
+            pick("DSA2", "DGA202")
+            main.shadowSetListBox.SelectedItems.Clear()
+            main.shadowSetListBox.SelectedItems.Add("DSA1")
+            main.shadowSetListBox.SelectedItems.Add("DSA2")
+            Assert.Equal({"DGA201", "DGA202"}, main.shadowMemberListBox.SelectedItems.Cast(Of String).OrderBy(Function(m) m))
+        Finally
+            main.shadowSetListBox.SelectedItems.Clear()
+            chosen.ForEach(Sub(setName) main.shadowSetListBox.SelectedItems.Add(setName))
+            main.componentDisksToolStripMenuItem.PerformClick()
+        End Try
+    End Sub
+
     Private Shared Function ShadowFiles() As List(Of String)
         Return Directory.GetFiles(Path.Combine(DataFolder, "shadow"), "*.csv").OrderBy(Function(f) f).ToList()
     End Function
