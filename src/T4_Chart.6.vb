@@ -220,9 +220,9 @@ Partial Public Class T4_Chart
                     .BackColor = Color.FromArgb(25, annotationsColours(Math.Min(legendMultiplier, annotationsColours.Length - 1)))
                     .LineColor = annotationsColours(Math.Min(legendMultiplier, annotationsColours.Length - 1))
                     ' Blocks are capped at 290000000 units high. Above that the Y offset is half
-                    ' the excess, e.g. a range of 300000000 gives Y = 5000000.
+                    ' the excess above the axis minimum, e.g. a range of 300000000 gives Y = 5000000.
                     If chartHeight > 290000000 Then
-                        .Y = (chartHeight - 290000000) / 2
+                        .Y = pChart.ChartAreas(targetChartIdent).AxisY.Minimum + (chartHeight - 290000000) / 2
                         .Height = 290000000
                     Else
                         .Y = pChart.ChartAreas(targetChartIdent).AxisY.Minimum
@@ -252,7 +252,7 @@ Partial Public Class T4_Chart
                     .BackColor = Color.FromArgb(25, annotationsColours(Math.Min(legendMultiplier, annotationsColours.Length - 1)))
                     .LineColor = annotationsColours(Math.Min(legendMultiplier, annotationsColours.Length - 1))
                     If chartHeight > 290000000 Then
-                        .Y = (chartHeight - 290000000) / 2
+                        .Y = pChart.ChartAreas(targetChartIdent).AxisY.Minimum + (chartHeight - 290000000) / 2
                         .Height = 290000000
                     Else
                         .Y = pChart.ChartAreas(targetChartIdent).AxisY.Minimum

@@ -65,9 +65,9 @@ Partial Public Class T4_Chart
                         .BackColor = Color.FromArgb(32, Color.Gray)
                         .LineColor = Color.Red
                         ' Tall areas get a fixed-height box. For a range of 300,000,000, Y is set
-                        ' to 5,000,000 and Height to 290,000,000.
+                        ' to 5,000,000 above the axis minimum and Height to 290,000,000.
                         If areaHeight > 290000000.0 Then
-                            .Y = (area.AxisY.Maximum - area.AxisY.Minimum - 290000000.0) / 2
+                            .Y = area.AxisY.Minimum + (area.AxisY.Maximum - area.AxisY.Minimum - 290000000.0) / 2
                             .Height = 290000000.0
                         Else
                             .Y = area.AxisY.Minimum
