@@ -2,10 +2,10 @@ Public Class timeListComparer
     Implements IComparer(Of String)
     Public Function Compare(ByVal x As String, ByVal y As String) As Integer Implements IComparer(Of String).Compare
         If x = Nothing Then
-            Return 0
+            Return If(y = Nothing, 0, -1)
         End If
         If y = Nothing Then
-            Return 0
+            Return 1
         End If
 
         Dim fin_Date_Sep_X As String() 'This is the array to handle the date at left
@@ -21,7 +21,7 @@ Public Class timeListComparer
 
             ' A value without the separator is taken as time only and gets a zero date.
             fin_Date_Sep_X = {"00", "00", "00"}
-            XTime = x.Trim
+            XTime = normalizeTime(x.Trim)
 
         Else
             ' A dated value must be "date time" with a space, or Split(" ")(1) throws.
@@ -33,11 +33,11 @@ Public Class timeListComparer
             If fin_Date_Sep_X(1).Length = 1 Then
                 fin_Date_Sep_X(1) = "0" + fin_Date_Sep_X(1)
             End If
-            XTime = x.ToString().Split(" ")(1)
+            XTime = normalizeTime(x.ToString().Split(New Char() {" "c}, 2)(1))
         End If
         If Not y.Contains(TARGETDB_DATE_SEP) Then
             fin_Date_Sep_Y = {"00", "00", "00"}
-            YTime = y.Trim
+            YTime = normalizeTime(y.Trim)
         Else
             fin_Date_Sep_Y = y.ToString().Split(" ")(0).Split(TARGETDB_DATE_SEP)
             If fin_Date_Sep_Y(0).Length = 1 Then
@@ -46,7 +46,7 @@ Public Class timeListComparer
             If fin_Date_Sep_Y(1).Length = 1 Then
                 fin_Date_Sep_Y(1) = "0" + fin_Date_Sep_Y(1)
             End If
-            YTime = y.ToString().Split(" ")(1)
+            YTime = normalizeTime(y.ToString().Split(New Char() {" "c}, 2)(1))
         End If
 
         Dim X_formattedTime As String
@@ -57,6 +57,10 @@ Public Class timeListComparer
         If common_data.systemDateFormat.StartsWith("d") Then
             X_formattedTime = fin_Date_Sep_X(2) + "/" + fin_Date_Sep_X(1) + "/" + fin_Date_Sep_X(0) + " " + XTime
             Y_formattedTime = fin_Date_Sep_Y(2) + "/" + fin_Date_Sep_Y(1) + "/" + fin_Date_Sep_Y(0) + " " + YTime
+
+        ElseIf common_data.systemDateFormat.StartsWith("y") Then
+            X_formattedTime = fin_Date_Sep_X(0) + "/" + fin_Date_Sep_X(1) + "/" + fin_Date_Sep_X(2).PadLeft(2, "0"c) + " " + XTime
+            Y_formattedTime = fin_Date_Sep_Y(0) + "/" + fin_Date_Sep_Y(1) + "/" + fin_Date_Sep_Y(2).PadLeft(2, "0"c) + " " + YTime
 
         Else
             X_formattedTime = fin_Date_Sep_X(2) + "/" + fin_Date_Sep_X(0) + "/" + fin_Date_Sep_X(1) + " " + XTime

@@ -17,4 +17,21 @@ Public Class RulesTests
         Assert.Equal({"DSA3", "DSA20", "DSA3000000000"}, names)
     End Sub
 
+    <Fact>
+    Public Sub ChartTimesUnderAYearFirstDateFormatSortByDate()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Dim dateFormat = systemDateFormat, dateSeparator = systemDateSeparator, decimalFormat = systemDecimalFormat
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("sv-SE")
+            setDateFormats()
+            Dim times = {timeAsString(#8/1/2015 1:00:00 AM#), timeAsString(#7/31/2015 11:00:00 PM#)}
+            Dim values = {2.0, 1.0}
+            Array.Sort(times, values, New timeListComparer)
+            Assert.Equal({"2015-07-31 23:00:00", "2015-08-01 01:00:00"}, times)
+            Assert.Equal({1.0, 2.0}, values)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            systemDateFormat = dateFormat : systemDateSeparator = dateSeparator : systemDecimalFormat = decimalFormat
+        End Try
+    End Sub
 End Class
