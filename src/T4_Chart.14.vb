@@ -184,19 +184,19 @@ Partial Public Class T4_Chart
             ' Written as the literal text True/False, because recall compares against "True".
             writer.WriteLine("...systemMaxMemory = " + CStr(If(systemMaxMemory = True, "True", "False")))
 
-            Dim timeElect1, timeElect2, startTime, sTime, eTime As String
+            Dim rangeStart, rangeEnd, startTime, sTime, eTime As String
             If timeListDGV.Rows.Count = 1 Then
                 ' Only the text after the first space is kept, so a cell holding a day and a time
                 ' saves just its time part.
-                timeElect1 = timeListDGV.Rows(0).Cells(0).Value.ToString().Trim()
-                timeElect2 = timeListDGV.Rows(0).Cells(1).Value.ToString().Trim()
-                If timeElect1.Contains(" ") Then
-                    timeElect1 = timeElect1.Split(" ")(1)
+                rangeStart = timeListDGV.Rows(0).Cells(0).Value.ToString().Trim()
+                rangeEnd = timeListDGV.Rows(0).Cells(1).Value.ToString().Trim()
+                If rangeStart.Contains(" ") Then
+                    rangeStart = rangeStart.Split(" ")(1)
                 End If
-                If timeElect2.Contains(" ") Then
-                    timeElect2 = timeElect2.Split(" ")(1)
+                If rangeEnd.Contains(" ") Then
+                    rangeEnd = rangeEnd.Split(" ")(1)
                 End If
-                writer.WriteLine("...TimeRange = " + timeElect1 + "^" + timeElect2)
+                writer.WriteLine("...TimeRange = " + rangeStart + "^" + rangeEnd)
             Else
                 startTime = "00:00:00"
                 Dim timeFrames As New List(Of String)

@@ -9,7 +9,7 @@ Partial Public Class T4_Chart
     ''' item, without duplicates. targetArea 0 or 1 selects the first or second pair of list boxes.
     ''' </summary>
     Private Function prepareSelectedItemsGraphData(targetArea As Integer) As List(Of String)
-        Dim cFiledScientificName As String
+        Dim classCode As String
         Dim seriesData As List(Of String) = New List(Of String)
         Dim fieldBroken() As String
         Dim finalFieldCode As String
@@ -28,7 +28,7 @@ Partial Public Class T4_Chart
         If availableItemsLists(targetArea).SelectedItems.Count > 0 And fieldLists(targetArea).SelectedItems.Count > 0 Then
             ' Uses the class selected at position targetArea, so at least targetArea + 1 classes
             ' must be selected.
-            cFiledScientificName = classNameReverseHash(classesListBox.SelectedItems(targetArea).ToString).ToString
+            classCode = classNameReverseHash(classesListBox.SelectedItems(targetArea).ToString).ToString
             Try
                 fieldEnumerator = fieldLists(targetArea).SelectedItems.GetEnumerator
                 While fieldEnumerator.MoveNext
@@ -48,7 +48,7 @@ Partial Public Class T4_Chart
                                 For Each selectedID In listOfSelectedNodes
                                     ' Lookup key is "node\class\field\item". Only keys present in
                                     ' availableItemsHash produce a series.
-                                    finalFieldCode = selectedID & "\" & cFiledScientificName & "\" & fieldItem & "\" & selectedItem
+                                    finalFieldCode = selectedID & "\" & classCode & "\" & fieldItem & "\" & selectedItem
                                     If availableItemsHash.ContainsKey(finalFieldCode) Then
                                         If Not seriesData.Contains(availableItemsHash(finalFieldCode).ToString & "|" & targetArea) Then
                                             seriesData.Add(availableItemsHash(finalFieldCode).ToString & "|" & targetArea)
@@ -57,7 +57,7 @@ Partial Public Class T4_Chart
                                 Next
                             Else
                                 For Each selectedID In listOfSelectedNodes
-                                    finalFieldCode = selectedID & "\" & cFiledScientificName & "\" & fieldItem & "\" & selectedItem
+                                    finalFieldCode = selectedID & "\" & classCode & "\" & fieldItem & "\" & selectedItem
                                     If availableItemsHash.ContainsKey(finalFieldCode) Then
                                         If Not seriesData.Contains(availableItemsHash(finalFieldCode).ToString & "|" & targetArea) Then
                                             seriesData.Add(availableItemsHash(finalFieldCode).ToString & "|" & targetArea)

@@ -13,7 +13,7 @@ Partial Public Class T4_Chart
 
         ' Progress values 1, 2, 2005, 2010, 3, 300, 3000+area, 3010+area, 301, 4, 5, 6, 7, 8 and 9
         ' mark how far drawing got. The exception handler reports the last one.
-        Dim fieldIndex As Integer = 0   ' Checkpoint marker reported if the chart drawing fails
+        Dim debugCheckPoint As Integer = 0   ' Checkpoint marker reported if the chart drawing fails
 
         ' Perform cursory checks of the chart dataset, fields selected and maximum series to draw.
         ' Return if elements can not be drawn based on above conditions
@@ -102,10 +102,10 @@ Partial Public Class T4_Chart
         ' indexes appear.
         ReDim maxSeriesValue(0)                         ' List of maximum values in each series
         ReDim aveSeriesValue(0)                         ' list of average values for the series
-        Dim seriesChartAreaPtrs() As Double
+        Dim seriesValueTotals() As Double
         Dim seriesRowCounts(0) As Double                ' rows averaged so far in each series (a series can span several days' tables)
         Dim preChartHighestAveSeries() As Double
-        ReDim seriesChartAreaPtrs(0)                    ' merge the actual graph number with the (array) number of charts displayed
+        ReDim seriesValueTotals(0)                      ' sum of the values in each series, for its average
         ReDim preChartHighestAveSeries(0)
         ReDim maxAveChartSeriesValue(0)                 ' Array of average values for series with the highest average in each chart area
         ReDim minChartSeriesValue(0)                    ' List of minimum values in each chart area
@@ -113,7 +113,7 @@ Partial Public Class T4_Chart
         maxSeriesValue.SetValue(0, 0)
         preChartHighestAveSeries.SetValue(0, 0)
         minChartSeriesValue.SetValue(0, 0)
-        seriesChartAreaPtrs.SetValue(0, 0)
+        seriesValueTotals.SetValue(0, 0)
         maxMaxSeriesValue = 0
         maxAveChartSeriesValue.SetValue(0, 0)
 
@@ -153,7 +153,7 @@ Partial Public Class T4_Chart
                 ' Setup the chart areas based on class selected from listOfFieldsToGraph.Item(0)
                 Dim chartClassList As New List(Of String)
 
-                fieldIndex = 1
+                debugCheckPoint = 1
                 For Each singleClass In listOfFieldsToGraph
 
                     ' Class identifier will always be the syntax Class|attribute|attribute... (can be just Class| if no attributes are selected)
@@ -185,7 +185,7 @@ Partial Public Class T4_Chart
 
                 maxSeriesPoints = 0
 
-                fieldIndex = 2
+                debugCheckPoint = 2
 
                 For Each singleClass In chartClassList
 
@@ -214,7 +214,7 @@ Partial Public Class T4_Chart
 
                     End If
 
-                    fieldIndex = 2005
+                    debugCheckPoint = 2005
 
                     Dim chartIndex As Integer = seriesID(0)
                     Dim returnChartSeriesIndex As Integer = seriesID(1)
@@ -235,7 +235,7 @@ Partial Public Class T4_Chart
                         plotGranularity = actualGranularity
                     End If
 
-                    fieldIndex = 2010
+                    debugCheckPoint = 2010
                     ' Add the points for the series to the chart area and update the plotData list
                     Dim pointData() As Double = plotSeriesSection(chartIndex, targetTable, targetField, stackedRollingAveragePlot, chartTypeCB.Text.Contains("Rolling Average"), plotGranularity, plottedTimeList, seriesData(returnChartSeriesIndex), maxSeriesValue(chartIndex), returnChartSeriesIndex)
 
@@ -243,8 +243,8 @@ Partial Public Class T4_Chart
                     chartIndex = CInt(pointData(0))
 
                     ' Reallocate the chart dimension array as required
-                    If chartIndex > seriesChartAreaPtrs.Length - 1 Then
-                        ReDim Preserve seriesChartAreaPtrs(chartIndex)
+                    If chartIndex > seriesValueTotals.Length - 1 Then
+                        ReDim Preserve seriesValueTotals(chartIndex)
                         ReDim Preserve seriesRowCounts(chartIndex)
                     End If
 
@@ -268,9 +268,9 @@ Partial Public Class T4_Chart
                     maxMaxSeriesValue = Math.Max(maxSeriesValue(chartIndex), maxMaxSeriesValue)
 
                     ' Log the series total and average value, over every table plotted into the series
-                    seriesChartAreaPtrs(chartIndex) += pointData(2)
+                    seriesValueTotals(chartIndex) += pointData(2)
                     seriesRowCounts(chartIndex) += pointData(4)
-                    aveSeriesValue(chartIndex) = If(seriesRowCounts(chartIndex) = 0, 0, seriesChartAreaPtrs(chartIndex) / seriesRowCounts(chartIndex))
+                    aveSeriesValue(chartIndex) = If(seriesRowCounts(chartIndex) = 0, 0, seriesValueTotals(chartIndex) / seriesRowCounts(chartIndex))
 
                     ' Keep the highest average value for the series
                     maxAveChartSeriesValue(returnChartSeriesIndex) = Math.Max(pointData(3), maxAveChartSeriesValue(returnChartSeriesIndex))
@@ -280,7 +280,7 @@ Partial Public Class T4_Chart
 
                 Next
 
-                fieldIndex = 3
+                debugCheckPoint = 3
 
                 If maxSeriesPoints > 0 Then ' Ignore empty chart
 
@@ -295,7 +295,7 @@ Partial Public Class T4_Chart
                     ReDim maxValuesInChartAreas(0)
                     ReDim minValuesInChartAreas(0)
 
-                    fieldIndex = 300
+                    debugCheckPoint = 300
 
                     ' Resolve the maximum selected chart area for the series in the chart area
                     For loopA = 0 To pChart.ChartAreas.Count - 1
@@ -306,7 +306,7 @@ Partial Public Class T4_Chart
                         chartAreaCounterMax = 0
                         chartAreaCounterMin = 0
 
-                        fieldIndex = 3000 + loopA
+                        debugCheckPoint = 3000 + loopA
 
                         For loopC = 0 To pChart.Series.Count - 1
                             ' In day modes the legend text ends with " " and the day (getSeriesID), which is
@@ -348,7 +348,7 @@ Partial Public Class T4_Chart
                             End If
                         Next
 
-                        fieldIndex = 3010 + loopA
+                        debugCheckPoint = 3010 + loopA
                         ' Log the maximum values to the chart array object
                         maxValuesInChartAreas(loopA) = chartAreaCounterMax
                         minValuesInChartAreas(loopA) = chartAreaCounterMin
@@ -404,7 +404,7 @@ Partial Public Class T4_Chart
 
                     Next
 
-                    fieldIndex = 301
+                    debugCheckPoint = 301
                     ' Resolve the time row markers if required
                     If plottedTimeList.Item(0).Contains(" ") Then
 
@@ -485,7 +485,7 @@ Partial Public Class T4_Chart
                             Next
                         End If
 
-                        fieldIndex = 4
+                        debugCheckPoint = 4
                         ' Precise Y axis follows actual point data
                         If maxValuesInChartAreas(loopA) > 0 Then
                             Dim yAxis As Axis = pChart.ChartAreas(loopA).AxisY
@@ -688,7 +688,7 @@ Partial Public Class T4_Chart
 
                     Next
 
-                    fieldIndex = 5
+                    debugCheckPoint = 5
 
                     ' The movable min/max selector lines exist only when there is a single chart
                     ' area. They start at that area's current axis limits.
@@ -720,7 +720,7 @@ Partial Public Class T4_Chart
 
                     End If
 
-                    fieldIndex = 6
+                    debugCheckPoint = 6
 
                     If timeListDGV.Rows.Count > 0 Then
                         Dim timeMarkerCount As Integer
@@ -859,7 +859,7 @@ Partial Public Class T4_Chart
 
                         End With
 
-                        fieldIndex = 7
+                        debugCheckPoint = 7
                         If multiTimesPanel.Visible = False Then
 
                             fullPeriodChart = True
@@ -881,7 +881,7 @@ Partial Public Class T4_Chart
                     AddHandler pChart.AnnotationPositionChanging, AddressOf timeOrYAxisAnnotationsMoving
                     AddHandler pChart.AnnotationPositionChanged, AddressOf timeOrYAxisAnnotationsMoved
 
-                    fieldIndex = 8
+                    debugCheckPoint = 8
 
                     ' Title(0) was added before this, so this heading is always Titles(1), which
                     ' the block below formats.
@@ -1065,7 +1065,7 @@ Partial Public Class T4_Chart
 
                     Next
 
-                    fieldIndex = 9
+                    debugCheckPoint = 9
                     ' Setup the chart subtitles (legend sub-headings) and the legends
                     setChartLegends(baseLineChartData)
 
@@ -1121,7 +1121,7 @@ Partial Public Class T4_Chart
             Catch ex As System.Exception
 
                 ' Resolve exception - eg divide by zero caused by  single value Max
-                errorReporter("Chart Drawing Error " & " - Checkpoint " & fieldIndex, "")
+                errorReporter("Chart Drawing Error " & " - Checkpoint " & debugCheckPoint, "")
 
                 If debugLevel >= 2 Then errorReporter("Chart plotted " & pChart.Titles(0).Text, "")
 

@@ -596,7 +596,7 @@ Module common_code
         t4Dataset.Tables("Control_Data").Rows.Add()
         t4Dataset.Tables("Control_Data").Rows(0)("Node") = "FullPeriod"
         t4Dataset.Tables("Control_Data").Rows(0)("Start") = infiniteFuture
-        t4Dataset.Tables("Control_Data").Rows(0)("End") = dimdistantPast
+        t4Dataset.Tables("Control_Data").Rows(0)("End") = distantPast
         t4Dataset.Tables("Control_Data").Rows(0)("Days") = 0
         t4Dataset.Tables("Control_Data").Rows(0)("Samples") = 0
         t4Dataset.Tables("Control_Data").Rows(0)("ShadowProgress") = 0

@@ -296,7 +296,7 @@ Module common_data
 
     ' set up infinite future value
     Public infiniteFuture As New DateTime(3999, 12, 31, 23, 59, 0)
-    Public dimdistantPast As New DateTime(1999, 1, 1, 0, 0, 0)
+    Public distantPast As New DateTime(1999, 1, 1, 0, 0, 0)
 
 
     ''' <summary>

@@ -328,12 +328,12 @@ Module inifileHandler
             End Try
 
             'load any custom class definitions
-            Dim ff2Descriptor As Hashtable = getCustomClassDefinitions("*")
-            For Each k As String In ff2Descriptor.Keys
-                Dim adesc As t4ClassDescriptor = CType(ff2Descriptor.Item(k), t4ClassDescriptor)
+            Dim customClassDefinitions As Hashtable = getCustomClassDefinitions("*")
+            For Each k As String In customClassDefinitions.Keys
+                Dim classDescriptor As t4ClassDescriptor = CType(customClassDefinitions.Item(k), t4ClassDescriptor)
                 If Not customClassDescriptions.Contains(k) Then
-                    customClassDescriptions.Add(k, adesc)
-                    categoriesList.Add(k.ToUpper & "|" & adesc.t4Classname & "|" & adesc.itemTitle)
+                    customClassDescriptions.Add(k, classDescriptor)
+                    categoriesList.Add(k.ToUpper & "|" & classDescriptor.t4Classname & "|" & classDescriptor.itemTitle)
                 End If
                 If Not listOfCustomClasses.Contains(k.ToUpper) Then listOfCustomClasses.Add(k.ToUpper)
             Next

@@ -24,7 +24,7 @@ Public Class T4_Preprocessor
     ''' Start from the extremes so the first table's times always replace them.
     ''' </summary>
     Private startTime As Date = infiniteFuture
-    Private endTime As Date = dimdistantPast
+    Private endTime As Date = distantPast
     Public readFolder As Boolean
     Public parallelProcessing As Boolean = True
     Public shadowsToProcess As Boolean = False
@@ -155,7 +155,7 @@ Public Class T4_Preprocessor
             listOfFilesForNodeAndType.Clear()
             nodeConfigurationData.Clear()
             startTime = infiniteFuture
-            endTime = dimdistantPast
+            endTime = distantPast
         End If
     End Sub
     Private Function getFilesToOpen() As List(Of String)
@@ -1365,7 +1365,7 @@ Public Class T4_Preprocessor
         Try
             If dataSource.Rows.Count > 0 Then
                 Dim dataTableStartTime As Date = infiniteFuture
-                Dim dataTableEndTime As Date = dimdistantPast
+                Dim dataTableEndTime As Date = distantPast
                 Dim fieldCount As Integer = dataSource.Columns.Count
                 ' Assumes that each successive sample set has the same fields as the previous one.
                 If dataSource.Rows.Count > CType(sampleCountLab.Text, Integer) Then sampleCountLab.Text = dataSource.Rows.Count
