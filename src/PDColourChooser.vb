@@ -24,7 +24,7 @@ Public Class PDColourChooser
         Custom = Grays + 1
     End Enum
     ''' <summary>
-    ''' initialRangeSet is compared against these values, so its default of 256 selects Reds.
+    ''' initialRangeSet is compared against these values; its default is Reds.
     ''' </summary>
     Public Enum RangeSet
         Reds = 256
@@ -39,7 +39,7 @@ Public Class PDColourChooser
     Public ColourSpace As String
     Public ColourChooserClass As Integer = ChooserClass.Standard
     Public ColourColour As New List(Of Color)
-    Public initialRangeSet As Integer = 256
+    Public initialRangeSet As Integer = RangeSet.Reds
     Public initialColourColour As Color = Color.Empty
     Public multiColourSelect As Boolean = False
     ''' <summary>

@@ -423,20 +423,20 @@ Public Class Shadow_Sets_and_Config_Data
         T4_Viewer.multiLineInputBox.invalidCharacters.Add("|")
 
         T4_Viewer.multiLineInputBox.promptString.Add("Shadow Set Name")
-        T4_Viewer.multiLineInputBox.requiredInputType.Add(516)
+        T4_Viewer.multiLineInputBox.requiredInputType.Add(multiLineInputBox.inputValueType.Upper)
 
         T4_Viewer.multiLineInputBox.promptString.Add("1st Device Name")
-        T4_Viewer.multiLineInputBox.requiredInputType.Add(516)
+        T4_Viewer.multiLineInputBox.requiredInputType.Add(multiLineInputBox.inputValueType.Upper)
         T4_Viewer.multiLineInputBox.promptString.Add("2nd Device Name")
-        T4_Viewer.multiLineInputBox.requiredInputType.Add(516)
+        T4_Viewer.multiLineInputBox.requiredInputType.Add(multiLineInputBox.inputValueType.Upper)
         T4_Viewer.multiLineInputBox.promptString.Add("3rd Device Name")
-        T4_Viewer.multiLineInputBox.requiredInputType.Add(516)
+        T4_Viewer.multiLineInputBox.requiredInputType.Add(multiLineInputBox.inputValueType.Upper)
         T4_Viewer.multiLineInputBox.promptString.Add("4th Device Name")
-        T4_Viewer.multiLineInputBox.requiredInputType.Add(516)
+        T4_Viewer.multiLineInputBox.requiredInputType.Add(multiLineInputBox.inputValueType.Upper)
         T4_Viewer.multiLineInputBox.promptString.Add("5th Device Name")
-        T4_Viewer.multiLineInputBox.requiredInputType.Add(516)
+        T4_Viewer.multiLineInputBox.requiredInputType.Add(multiLineInputBox.inputValueType.Upper)
         T4_Viewer.multiLineInputBox.promptString.Add("6th Device Name")
-        T4_Viewer.multiLineInputBox.requiredInputType.Add(516)
+        T4_Viewer.multiLineInputBox.requiredInputType.Add(multiLineInputBox.inputValueType.Upper)
 
         ' Set names must have S as the second letter and members must not, so a set name cannot be
         ' entered as a member. "$1$DSA12" passes as a set and "DGA7" as a member.
@@ -483,8 +483,8 @@ Public Class Shadow_Sets_and_Config_Data
                 End If
             End If
         Next
-        T4_Viewer.multiLineInputBox.requiredValues = 259
-        T4_Viewer.multiLineInputBox.uniqueTest = 1025
+        T4_Viewer.multiLineInputBox.requiredValues = multiLineInputBox.requiredInputOptions.FirstAndSecond
+        T4_Viewer.multiLineInputBox.uniqueTest = multiLineInputBox.uniqueness.Combined
 
         If T4_Viewer.multiLineInputBox.ShowDialog() = DialogResult.OK Then
             If dgv_Line = -1 Then

@@ -242,19 +242,19 @@ Public Class custom_Shadow_Sets_Config
         My.Forms.multiLineInputBox.multiLineTitle = "Define Shadow Set Mapping"
         My.Forms.multiLineInputBox.invalidCharacters.Add("|")
         My.Forms.multiLineInputBox.promptString.Add("Shadow Set Name")
-        My.Forms.multiLineInputBox.requiredInputType.Add(516)
+        My.Forms.multiLineInputBox.requiredInputType.Add(multiLineInputBox.inputValueType.Upper)
         My.Forms.multiLineInputBox.promptString.Add("1st Device Name")
-        My.Forms.multiLineInputBox.requiredInputType.Add(516)
+        My.Forms.multiLineInputBox.requiredInputType.Add(multiLineInputBox.inputValueType.Upper)
         My.Forms.multiLineInputBox.promptString.Add("2nd Device Name")
-        My.Forms.multiLineInputBox.requiredInputType.Add(516)
+        My.Forms.multiLineInputBox.requiredInputType.Add(multiLineInputBox.inputValueType.Upper)
         My.Forms.multiLineInputBox.promptString.Add("3rd Device Name")
-        My.Forms.multiLineInputBox.requiredInputType.Add(516)
+        My.Forms.multiLineInputBox.requiredInputType.Add(multiLineInputBox.inputValueType.Upper)
         My.Forms.multiLineInputBox.promptString.Add("4th Device Name")
-        My.Forms.multiLineInputBox.requiredInputType.Add(516)
+        My.Forms.multiLineInputBox.requiredInputType.Add(multiLineInputBox.inputValueType.Upper)
         My.Forms.multiLineInputBox.promptString.Add("5th Device Name")
-        My.Forms.multiLineInputBox.requiredInputType.Add(516)
+        My.Forms.multiLineInputBox.requiredInputType.Add(multiLineInputBox.inputValueType.Upper)
         My.Forms.multiLineInputBox.promptString.Add("6th Device Name")
-        My.Forms.multiLineInputBox.requiredInputType.Add(516)
+        My.Forms.multiLineInputBox.requiredInputType.Add(multiLineInputBox.inputValueType.Upper)
         ' The set name must be D, S, a letter and 1 to 4 digits, with an optional $n$ prefix, e.g.
         ' "DSA12" or "$1$DSA12".
         My.Forms.multiLineInputBox.validationRegex.Add("^(\$\d\$)?[D][S][A-Z]\d{1,4}$") 'minimum match is DSAnnnn
@@ -299,8 +299,8 @@ Public Class custom_Shadow_Sets_Config
                 End If
             End If
         Next
-        My.Forms.multiLineInputBox.requiredValues = 1 + 2 + 256
-        My.Forms.multiLineInputBox.uniqueTest = 1025
+        My.Forms.multiLineInputBox.requiredValues = multiLineInputBox.requiredInputOptions.FirstAndSecond
+        My.Forms.multiLineInputBox.uniqueTest = multiLineInputBox.uniqueness.Combined
 
         If My.Forms.multiLineInputBox.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If dgv_Line = -1 Then

@@ -200,7 +200,7 @@ Partial Public Class preferencesForm
 
         PDColourChooser.initialColourSpace = PDColourChooser.ColourSet.User.ToString
         PDColourChooser.initialColourColour = defaultBGcolP.BackColor
-        PDColourChooser.ColourChooserClass = 1
+        PDColourChooser.ColourChooserClass = PDColourChooser.ChooserClass.Standard
         PDColourChooser.multiColourSelect = False
         PDColourChooser.ShowDialog()
         ' Only the first chosen colour is used. If none is returned, the panel keeps its colour.
@@ -387,8 +387,8 @@ Partial Public Class preferencesForm
         'Add colour
         RemoveHandler addChartColButton.Click, AddressOf addChartColButton_Click
         PDColourChooser.initialColourSpace = PDColourChooser.ColourSet.All.ToString
-        PDColourChooser.ColourChooserClass = 2
-        PDColourChooser.initialRangeSet = 256
+        PDColourChooser.ColourChooserClass = PDColourChooser.ChooserClass.Extended
+        PDColourChooser.initialRangeSet = PDColourChooser.RangeSet.Reds
         PDColourChooser.multiColourSelect = True
         PDColourChooser.ShowDialog()
         If PDColourChooser.ColourColour.Count > 0 Then

@@ -10,8 +10,8 @@ Partial Public Class preferencesForm
                 ' compare it with Name. The lookup is therefore by key.
                 Dim selectedPanel As Panel = customColoursPanel.Controls.Item(customChartColoursContextMenuStrip.Tag)
                 PDColourChooser.initialColourSpace = PDColourChooser.ColourSet.All.ToString
-                PDColourChooser.ColourChooserClass = 2
-                PDColourChooser.initialRangeSet = 256
+                PDColourChooser.ColourChooserClass = PDColourChooser.ChooserClass.Extended
+                PDColourChooser.initialRangeSet = PDColourChooser.RangeSet.Reds
                 PDColourChooser.initialColourColour = selectedPanel.BackColor
                 ' The chooser is set up through shared members before ShowDialog. Single select is
                 ' asked for, and only ColourColour(0) is used.
@@ -155,7 +155,7 @@ Partial Public Class preferencesForm
         multiLineInputBox.multiLineTitle = "Define category name"
         ' The pipe character is rejected in every field of this dialog.
         multiLineInputBox.invalidCharacters.Add("|")
-        multiLineInputBox.requiredValues = 259 'itemstring, text, title
+        multiLineInputBox.requiredValues = multiLineInputBox.requiredInputOptions.FirstAndSecond 'itemstring, text, title
         ' Prompts and defaults are added in pairs, so index 0, 1 and 2 here lines up with
         ' returnValue(0), returnValue(1) and returnValue(2) below.
         multiLineInputBox.promptString.Add("Category name from CSV file")
@@ -273,7 +273,7 @@ Partial Public Class preferencesForm
 
         multiLineInputBox.multiLineTitle = "Define Unit Search"
         multiLineInputBox.invalidCharacters.Add("|")
-        multiLineInputBox.requiredValues = 257
+        multiLineInputBox.requiredValues = multiLineInputBox.requiredInputOptions.All
         multiLineInputBox.promptString.Add("Text to search in input field (include wild card *)")
         multiLineInputBox.defaultValue.Add(inName)
         multiLineInputBox.promptString.Add("Unit to display in chart")

@@ -23,8 +23,8 @@ Partial Public Class preferencesForm
         ' The prompt, default, exclusion and regex lists are filled in the same order, one entry
         ' per input field, so entry n of each list belongs to the same field.
         multiLineInputBox.multiLineTitle = "Define Intelligent Maximum Fields"
-        multiLineInputBox.requiredValues = 257
-        multiLineInputBox.uniqueTest = 1040
+        multiLineInputBox.requiredValues = multiLineInputBox.requiredInputOptions.All
+        multiLineInputBox.uniqueTest = multiLineInputBox.uniqueness.IndependentButSeparate
         multiLineInputBox.promptString.Add("Category name from CSV file")
         multiLineInputBox.defaultValue.Add(catTemp)
         multiLineInputBox.promptString.Add("Field name from CSV file")
