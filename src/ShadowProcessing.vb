@@ -32,8 +32,7 @@ Public Class ShadowProcessing
 
     Public Async Function processShadowVolumes() As Task
         shadowProgressData.Clear()
-        Dim s = Now()
-        shadowProcessingStartTime = s.ToString
+        shadowProcessingStartTime = Now().ToString
         shadowProcessingEndTime = ""
 
         '   Add per-volume shadow set values to the t4dataset
@@ -120,8 +119,7 @@ Public Class ShadowProcessing
         ' The in-progress flag and end time are set before closing so other forms see the finished
         ' state.
         shadowProcessingInProgress = False
-        Dim sN = Now()
-        shadowProcessingEndTime = sN.ToString
+        shadowProcessingEndTime = Now().ToString
         Me.Close()
 
     End Function

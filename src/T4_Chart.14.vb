@@ -182,7 +182,7 @@ Partial Public Class T4_Chart
                 writer.WriteLine("...SelectedShadowMember = " + shadowClass + ":" + selectedShadowMembersHash(shadowClass).ToString())
             Next
             ' Written as the literal text True/False, because recall compares against "True".
-            writer.WriteLine("...systemMaxMemory = " + CStr(If(systemMaxMemory = True, "True", "False")))
+            writer.WriteLine("...systemMaxMemory = " + If(systemMaxMemory = True, "True", "False"))
 
             Dim rangeStart, rangeEnd, startTime, sTime, eTime As String
             If timeListDGV.Rows.Count = 1 Then

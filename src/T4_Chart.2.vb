@@ -51,8 +51,7 @@ Partial Public Class T4_Chart
         ' test is True; plottedTimeList must then hold at least two entries, or this throws.
         ' Any of the listed conditions alone is enough to return
         ' True.
-        Dim result As Boolean = separateDaysToolStripMenuItem.Checked OrElse singleDayRB.Checked OrElse overlayDaysRB.Checked OrElse common_data.listOfDays.Count = 0 OrElse multiTimesMode And ignoreDateChkB.Checked OrElse Not plottedTimeList(1).ToString().Contains(" ")
-        Return result
+        Return separateDaysToolStripMenuItem.Checked OrElse singleDayRB.Checked OrElse overlayDaysRB.Checked OrElse common_data.listOfDays.Count = 0 OrElse multiTimesMode And ignoreDateChkB.Checked OrElse Not plottedTimeList(1).ToString().Contains(" ")
     End Function
 
     Private Function resetTimesIfNeeded(ByVal newDayView As String) As Boolean

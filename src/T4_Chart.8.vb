@@ -6,10 +6,8 @@ Partial Public Class T4_Chart
     Private Function drawChart(Optional targetChartArea As Integer = 0) As Boolean
         ' Reconfigures the chart area based on user selection and plots data
 
-        Dim returnCode As Boolean = False
-
         ' Allow for situations where the chart redraw needs to be postponed (eg when selecting day values)
-        If catChangeMasterLock Then Return returnCode
+        If catChangeMasterLock Then Return False
 
         ' Progress values 1, 2, 2005, 2010, 3, 300, 3000+area, 3010+area, 301, 4, 5, 6, 7, 8 and 9
         ' mark how far drawing got. The exception handler reports the last one.

@@ -238,9 +238,9 @@ Partial Public Class T4_Chart
 
                         ' Lookup key is the category key, a backslash, and the field name. The
                         ' stored value is a comma-separated list of sub-items.
-                        If availableFieldItemsHash.Contains(classNameReverseHash(CStr(classesListBox.SelectedItems(yAxisIndex).ToString)).ToString + "\" + optionItem) Then
+                        If availableFieldItemsHash.Contains(classNameReverseHash(classesListBox.SelectedItems(yAxisIndex).ToString).ToString + "\" + optionItem) Then
 
-                            For Each optionItemItem As String In availableFieldItemsHash(classNameReverseHash(CStr(classesListBox.SelectedItems(yAxisIndex).ToString)).ToString + "\" + optionItem).ToString.Split(",")
+                            For Each optionItemItem As String In availableFieldItemsHash(classNameReverseHash(classesListBox.SelectedItems(yAxisIndex).ToString).ToString + "\" + optionItem).ToString.Split(",")
                                 selectedTelemetry &= "," & optionItemItem
                             Next
                         End If
@@ -536,7 +536,7 @@ Partial Public Class T4_Chart
                             ' The label is set before switchShadowView(False), which only writes
                             ' the label when entering shadow view. This replaces any earlier
                             ' "Shadowing Fields" text.
-                            fieldBoxLabels(yAxisIndex).Text = CStr(classesListBox.SelectedItems(yAxisIndex).ToString)
+                            fieldBoxLabels(yAxisIndex).Text = classesListBox.SelectedItems(yAxisIndex).ToString
                             switchShadowView(False, yAxisIndex)
                             '************************************************************
                             ' check is this is a class thta demands a sub class for selection (like SIDE 1 or 2 for Messagw PRM)
@@ -565,7 +565,7 @@ Partial Public Class T4_Chart
                                 '################################################
                             Else
                                 'switch to showing the items directly
-                                fieldBoxLabels(yAxisIndex).Text = CStr(classesListBox.SelectedItems(yAxisIndex).ToString)
+                                fieldBoxLabels(yAxisIndex).Text = classesListBox.SelectedItems(yAxisIndex).ToString
                                 switchSubFieldView(False, yAxisIndex, "")
 
                                 fieldsBoxes(yAxisIndex).Items.Clear()
