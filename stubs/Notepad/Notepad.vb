@@ -1,5 +1,5 @@
 ' Stand-in for Windows Notepad (notepad.exe), which the log-file manager starts to view a log file
-' (manageLogFiles.2.vb). It shows the file named on its command line, read-only, in a window.
+' (manageLogFiles.vb). It shows the file named on its command line, read-only, in a window.
 Imports System.Windows.Forms
 
 Public Class Notepad

@@ -1,4 +1,0 @@
-Partial Class PDColourChooser
-    Inherits System.Windows.Forms.Form
-
-End Class

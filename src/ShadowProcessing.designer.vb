@@ -1,4 +1,0 @@
-Partial Class ShadowProcessing
-    Inherits System.Windows.Forms.Form
-
-End Class

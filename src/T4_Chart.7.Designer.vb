@@ -1,4 +1,0 @@
-Partial Class T4_Chart
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class customClassControl
-    Inherits System.Windows.Forms.Form
-
-End Class

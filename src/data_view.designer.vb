@@ -1,4 +1,0 @@
-Partial Class data_view
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class debugLevelForm
-    Inherits System.Windows.Forms.Form
-
-End Class

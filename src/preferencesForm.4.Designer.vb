@@ -1,4 +1,0 @@
-Partial Class preferencesForm
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class shadowwarning
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class showConfig
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,5 +1,0 @@
-Partial Class showShadowSets
-    Inherits System.Windows.Forms.Form
-
-
-End Class
