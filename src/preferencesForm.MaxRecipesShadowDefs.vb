@@ -194,9 +194,9 @@ Partial Public Class preferencesForm
 
     Private Sub rootFolderTB_Validating(sender As Object, e As CancelEventArgs) Handles rootFolderTB.Validating
         If Directory.Exists(rootFolderTB.Text) Then
-            rootFolder = rootFolderTB.Text
-            ' Nothing is reloaded unless the user confirms with OK.
-            If MsgBox("Use " & rootFolder & " as the base folder for T4 viewer?", MsgBoxStyle.OkCancel, "Use this?") = MsgBoxResult.Ok Then
+            ' Nothing is set or reloaded unless the user confirms with OK; Cancel puts the box back.
+            If MsgBox("Use " & rootFolderTB.Text & " as the base folder for T4 viewer?", MsgBoxStyle.OkCancel, "Use this?") = MsgBoxResult.Ok Then
+                rootFolder = rootFolderTB.Text
                 checkFolders()
                 If rootFolderTB.Text <> "" Then
                     loadColourEntries()
@@ -204,6 +204,8 @@ Partial Public Class preferencesForm
                     loadShadowSetDefs()
                     loadCustomClassDefs()
                 End If
+            Else
+                rootFolderTB.Text = rootFolder
             End If
 
         Else

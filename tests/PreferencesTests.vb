@@ -182,6 +182,19 @@ Public Class PreferencesTests
     End Sub
 
     <Fact>
+    Public Sub TypedBaseFolderAnsweredCancelLeavesTheRootFolder()
+        Dim typed = Path.Combine(root, "typed")
+        Directory.CreateDirectory(typed)
+        Using prefs As New preferencesForm
+            prefs.Show()
+            prefs.rootFolderTB.Text = typed
+            Answering(Sub() Invoke(prefs, "rootFolderTB_Validating", prefs.rootFolderTB, New System.ComponentModel.CancelEventArgs), DialogResult.Cancel)
+            Assert.Equal(root, prefs.rootFolderTB.Text)
+        End Using
+        Assert.Equal(root, rootFolder)
+    End Sub
+
+    <Fact>
     Public Sub ColourPanelOpensTheChooserOnUserColoursAndChangeColourTakesTheFirstCell()
         customChartColours.Add(Color.FromArgb(255, 200, 100, 50))
         Dim chooser = T4_Viewer.My.MyProject.Forms.PDColourChooser
