@@ -31,7 +31,7 @@ Module common_code
             ' Fractional seconds are truncated, not rounded: "10:00:05.9" adds 5.
             timeOfDayInSec = CInt(tod(0)) * 3600 + CInt(tod(1)) * 60 + CInt(tod(2).Split(".")(0))
         End If
-        If inTimeOfDay.ToUpper.Contains("PM") Then timeOfDayInSec += 43200 'add 12 hours worth of seconds any time over 12 O'Clock
+        If inTimeOfDay.ToUpper.Contains("PM") And tod(0) <> "12" Then timeOfDayInSec += 43200 'add 12 hours worth of seconds any PM time from 1 O'Clock
     End Function
     ''' <summary>
     ''' Reverse of timeOfDayInSec with no day wrap: 3725 gives "01:02:05", 90000 gives "25:00:00".

@@ -34,4 +34,18 @@ Public Class RulesTests
             systemDateFormat = dateFormat : systemDateSeparator = dateSeparator : systemDecimalFormat = decimalFormat
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SampleTimesFromNoonUnderATwelveHourClockCountFromMidnight()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+            smoothSampleTimes = True
+            Assert.Equal(45000, timeOfDayInSec(roundTimeDown("19-JUL-2015 12:30:40", 60)))
+            Assert.Equal(48600, timeOfDayInSec(roundTimeDown("19-JUL-2015 13:30:00", 60)))
+            Assert.Equal(1800, timeOfDayInSec(roundTimeDown("19-JUL-2015 00:30:00", 60)))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
 End Class
