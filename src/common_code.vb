@@ -120,7 +120,7 @@ Module common_code
         If inputDay.Contains(" ") Then
             orderedTime = inputDay.Split(" ")(1)
             indDates = getDateElements(inputDay.Split(" ")(0))
-            orderedDay = indDates.year & "/" & indDates.month & "/" & indDates.day & orderedTime
+            orderedDay = indDates.year & "/" & indDates.month & "/" & indDates.day & " " & orderedTime
         Else
             orderedTime = inputDay
             orderedDay = inputDay

@@ -48,4 +48,12 @@ Public Class RulesTests
             Threading.Thread.CurrentThread.CurrentCulture = culture
         End Try
     End Sub
+
+    <Fact>
+    Public Sub OrderedDayKeepsTheTimeApartFromTheDate()
+        setDateFormats()
+        Dim ordered = orderedDay(timeAsString(#7/19/2015 10:05:00 AM#))
+        Assert.Equal("2015/07/19 10:05:00", ordered)
+        Assert.Equal(#7/19/2015 10:05:00 AM#, CDate(ordered))
+    End Sub
 End Class
