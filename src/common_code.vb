@@ -196,7 +196,7 @@ Module common_code
     Public Function getTimeInSeconds(time_string As String) As Integer
         'take a MM:SS or a bare time string from a graph, and convert to seconds.
         'Strip off date part (if any)
-        If time_string.Contains(" ") Then time_string = time_string.Split(" ")(1)
+        If time_string.Contains(" ") And time_string.Contains(":") Then time_string = time_string.Split(" ")(1)
 
         If time_string <> "" Then
 

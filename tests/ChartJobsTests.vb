@@ -347,4 +347,12 @@ Public Class ChartJobsTests
             maximumSeriesToPlot = old
         End Try
     End Sub
+
+    ' Graph offsets as displayTime writes them read back as the seconds they show.
+    <Fact>
+    Public Sub GraphOffsetsInMinutesAndSecondsReadBackAsSeconds()
+        Assert.Equal(135, getTimeInSeconds("+2m 15s"))
+        Assert.Equal(125, getTimeInSeconds(displayTime(125)))
+        Assert.Equal(725, getTimeInSeconds(displayTime(725)))
+    End Sub
 End Class
