@@ -355,4 +355,10 @@ Public Class ChartJobsTests
         Assert.Equal(125, getTimeInSeconds(displayTime(125)))
         Assert.Equal(725, getTimeInSeconds(displayTime(725)))
     End Sub
+
+    <Fact>
+    Public Sub GraphOffsetOfSecondsAloneReadsBackAsSeconds()
+        Assert.Equal(45, getTimeInSeconds("45s"))
+        Assert.Equal(45, getTimeInSeconds("+45s"))
+    End Sub
 End Class
