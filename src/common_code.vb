@@ -359,8 +359,8 @@ Module common_code
                 Dim ShadowSetIndex As Integer = 0
                 Dim ruleSetList As New List(Of String)
                 ' shadowRules chooses how many digits tie a disk to its set. A positive slashNum
-                ' counts from the end of the field name, a negative one from its start. An unknown
-                ' value behaves as MatchLast2.
+                ' counts from the end of the field name, a negative one from the start of the disk
+                ' number. An unknown value behaves as MatchLast2.
                 Select Case shadowRules
                     Case "MatchLast2"
                         Dim patternMatch As New Regex("\d{2}\z")
@@ -509,13 +509,13 @@ Module common_code
                                                     ShadowsetRule = "DSA" & fieldname.Substring(fieldname.Length - slashNum, slashNum)
                                                 End If
                                             Else
-                                                Dim diskNumber As String = diskNumberPattern.Match(fieldname).Value
-                                                If fieldname.Substring(0, -slashNum).StartsWith("00") Then
-                                                    ShadowsetRule = "DSA" & fieldname.Substring(2, 1)
-                                                ElseIf fieldname.Substring(0, -slashNum).StartsWith("0") Then
-                                                    ShadowsetRule = "DSA" & fieldname.Substring(1, 1)
+                                                Dim diskNumber As String = diskNumberPattern.Match(diskname).Value
+                                                If Left(diskNumber, -slashNum).StartsWith("00") Then
+                                                    ShadowsetRule = "DSA" & Mid(diskNumber, -slashNum, 1)
+                                                ElseIf Left(diskNumber, -slashNum).StartsWith("0") Then
+                                                    ShadowsetRule = "DSA" & Mid(diskNumber, 2, -slashNum - 1)
                                                 Else
-                                                    ShadowsetRule = "DSA" & fieldname.Substring(0, -slashNum)
+                                                    ShadowsetRule = "DSA" & Left(diskNumber, -slashNum)
                                                 End If
                                             End If
                                             ' A disk only joins a set found in the first pass;

@@ -229,4 +229,24 @@ Public Class ShadowTests
                             Assert.Equal("DSA1", grid.Rows.Cast(Of DataGridViewRow).Single.Cells(0).Value)
                         End Sub)
     End Sub
+
+    ' First 2 Digits ties DGA1201 to DSA12; First 3 Digits ties DGA0123 to DSA12, its leading zero
+    ' dropped.
+    <Fact>
+    Public Sub FirstDigitsRulesTieDisksToTheSetOfTheirNumber()
+        Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        File.WriteAllLines(Path.Combine(folder, "SH_NODEA_19jul2015_1000_1002_disk.csv"), {"Sampling interval: 60 seconds", "$$$ START", "Sample Time,[MON.DSK]OpRt $DSA12", "$$$ END", "19-JUL-2015 10:00:00,10.5"})
+        File.WriteAllLines(Path.Combine(folder, "SH_NODEA_19jul2015_1000_1002_fcm.csv"), {"Sampling interval: 60 seconds", "$$$ START", "Sample Time,[T4FcMon]Read I/O rate DGA1201,[T4FcMon]Read I/O rate DGA0123", "$$$ END", "19-JUL-2015 10:00:00,100,60"})
+        shadowRules = "MatchFirst2"
+        processShadowSetsOnLoading = True
+        Try
+            LoadCsv(Directory.GetFiles(folder))
+            Assert.Equal("DGA1201", shadowSetListA("DSA12"))
+            shadowRules = "MatchFirst3"
+            buildBasicShadowSetLists()
+            Assert.Equal("DGA0123", shadowSetListA("DSA12"))
+        Finally
+            shadowRules = "MatchLast2"
+        End Try
+    End Sub
 End Class
