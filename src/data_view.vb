@@ -355,6 +355,7 @@ Public Class data_view
                 End If
             Next
             dataset.Sort()
+            If dataset.Count = 0 Then Exit Sub
 
 
             Dim currentId As String
@@ -602,10 +603,11 @@ Public Class data_view
 
                     If existingElements <> newSet Then
                         fieldElementListBox.Items.Clear()
-                        ' Drops the leading comma left by the concatenation.
-                        newSet = newSet.Substring(1, newSet.Length - 1)
+                        ' Drops the leading comma left by the concatenation. No field selected leaves
+                        ' no element.
+                        If newSet <> "" Then newSet = newSet.Substring(1, newSet.Length - 1)
                         For Each sets As String In newSet.Split(",")
-                            If Not fieldElementListBox.Items.Contains(sets) Then fieldElementListBox.Items.Add(sets)
+                            If sets <> "" And Not fieldElementListBox.Items.Contains(sets) Then fieldElementListBox.Items.Add(sets)
                         Next
                         selectorLock = True
                         For I As Integer = 0 To fieldElementListBox.Items.Count - 1

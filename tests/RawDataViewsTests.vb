@@ -34,6 +34,29 @@ Public Class RawDataViewsTests
     End Sub
 
     <Fact>
+    Public Sub RawDataTablesShowOnlyTheTimeColumnWhenNoFieldOrDeviceIsSelected()
+        LoadSamples()
+        Dim dv = T4_Viewer.My.MyProject.Forms.data_view
+        ShowModeless(dv)
+        Dim boxes = Answering(Sub()
+                                  dv.classesListBox.SelectedItem = "MON.DSK"
+                                  dv.fieldElementListBox.ClearSelected()
+                                  Assert.Equal(1, dv.dataListerDGV.ColumnCount)
+                                  dv.fieldsListBox.ClearSelected()
+                                  Assert.Empty(dv.fieldElementListBox.Items)
+                                  Assert.Equal(1, dv.dataListerDGV.ColumnCount)
+                                  dv.classesListBox.SelectedItem = "MON.SYST"
+                                  dv.fieldsListBox.ClearSelected()
+                              End Sub, DialogResult.OK, DialogResult.OK)
+        Dim rows = GridRows(dv.dataListerDGV)
+        Dim columns = dv.dataListerDGV.ColumnCount
+        dv.Close()
+        Assert.Equal(0, boxes)
+        Assert.Equal(1, columns)
+        Assert.Empty(rows)
+    End Sub
+
+    <Fact>
     Public Sub SampleSummaryShowsEachNodesPeriodAndSampleCount()
         LoadSamples()
         Dim dv = T4_Viewer.My.MyProject.Forms.data_view
