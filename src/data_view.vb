@@ -360,7 +360,6 @@ Public Class data_view
 
             Dim currentId As String
 
-            currentColumn = 1
             currentId = dataset(0).Split("^")(0).Split("_")(0) ' Begin with the first event name
             Dim itemRowNumber As Integer = 0
             Dim currentRow As Integer = 0
@@ -368,11 +367,11 @@ Public Class data_view
             For Each str As String In dataset
                 Dim itemName As String = str.Split("^")(1)
                 Dim eventId As String = str.Split("^")(0)
-                ' Tables whose IDs share the prefix before "_" fill columns side by side from the
-                ' same start row. A new prefix restarts at column 1.
+                ' Each key fills the column under its own header. Tables whose IDs share the prefix
+                ' before "_" fill their columns side by side from the same start row.
+                currentColumn = listOfFieldsToPresent.IndexOf(itemName)
                 If currentId <> eventId.Split("_")(0) Then
                     currentId = eventId.Split("_")(0)
-                    currentColumn = 1
                     currentRow = itemRowNumber - 1
                 End If
                 itemRowNumber = currentRow
@@ -387,7 +386,6 @@ Public Class data_view
                     dataListerDGV.Rows(itemRowNumber).Cells(currentColumn).Value = smp(itemName).ToString
                     itemRowNumber = itemRowNumber + 1
                 Next
-                currentColumn = currentColumn + 1
             Next
         End If
 

@@ -57,6 +57,20 @@ Public Class RawDataViewsTests
     End Sub
 
     <Fact>
+    Public Sub RawDataTablesShowEachDevicesSamplesUnderItsOwnHeader()
+        LoadSamples()
+        Dim dv = T4_Viewer.My.MyProject.Forms.data_view
+        ShowModeless(dv)
+        dv.classesListBox.SelectedItem = "MON.DSK"
+        Dim headers = dv.dataListerDGV.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText).ToArray()
+        Dim rows = GridRows(dv.dataListerDGV)
+        dv.Close()
+        Assert.Equal({"Sample Time", "[NODEA][MON.DSK]OpRt DKA100", "[NODEB][MON.DSK]OpRt DKA100",
+                      "[NODEA][MON.DSK]OpRt DKA200", "[NODEB][MON.DSK]OpRt DKA200"}, headers)
+        Assert.Matches("10:00:00\|259.65\|12.27\|164.29\|147.2$", rows(0))
+    End Sub
+
+    <Fact>
     Public Sub SampleSummaryShowsEachNodesPeriodAndSampleCount()
         LoadSamples()
         Dim dv = T4_Viewer.My.MyProject.Forms.data_view
