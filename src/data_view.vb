@@ -368,11 +368,12 @@ Public Class data_view
                 Dim itemName As String = str.Split("^")(1)
                 Dim eventId As String = str.Split("^")(0)
                 ' Each key fills the column under its own header. Tables whose IDs share the prefix
-                ' before "_" fill their columns side by side from the same start row.
+                ' before "_" fill their columns side by side from the same start row. A new prefix
+                ' starts below the rows already filled.
                 currentColumn = listOfFieldsToPresent.IndexOf(itemName)
                 If currentId <> eventId.Split("_")(0) Then
                     currentId = eventId.Split("_")(0)
-                    currentRow = itemRowNumber - 1
+                    currentRow = dataListerDGV.Rows.Count
                 End If
                 itemRowNumber = currentRow
                 For Each smp As DataRow In t4Dataset.Tables(eventId).Rows

@@ -71,6 +71,20 @@ Public Class RawDataViewsTests
     End Sub
 
     <Fact>
+    Public Sub RawDataTablesListSamplesPastMidnightOnePerRow()
+        LoadCsv({MidnightCsv()})
+        Dim dv = T4_Viewer.My.MyProject.Forms.data_view
+        ShowModeless(dv)
+        dv.classesListBox.SelectedItem = "MON.SYST"
+        Dim rows = GridRows(dv.dataListerDGV)
+        dv.Close()
+        Assert.Equal(25, rows.Count)
+        Assert.Matches("23:50:00\|11$", rows(11))
+        Assert.Matches("00:00:00\|12$", rows(12))
+        Assert.Matches("02:00:00\|24$", rows(24))
+    End Sub
+
+    <Fact>
     Public Sub SampleSummaryShowsEachNodesPeriodAndSampleCount()
         LoadSamples()
         Dim dv = T4_Viewer.My.MyProject.Forms.data_view
