@@ -651,7 +651,6 @@ Public Class data_view
 
     Private Sub shadowMemberListBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles shadowMemberListBox.SelectedIndexChanged
         If selectorLock Then Exit Sub
-        rebuildShadowDataSelectors("shadow_set_members")
         listOfFieldsToPresent = prepareDataToShow()
         showData()
         selectorLock = False

@@ -84,6 +84,37 @@ Public Class RawDataViewsTests
         Assert.Matches("02:00:00\|24$", rows(24))
     End Sub
 
+    ' Loads the shadow sample and runs its shadow processing on the test's thread, as ShadowTests does.
+    Private Shared Sub LoadShadowSample()
+        shadowRules = "MatchLast2"
+        shadowReadPolicy = shadowReadPolicies.ReadOne
+        processShadowSetsOnLoading = True
+        LoadCsv(Directory.GetFiles(Path.Combine(DataFolder, "shadow"), "*.csv").OrderBy(Function(f) f).ToList())
+        T4_Viewer.My.MyProject.Forms.ShadowProcessing = Nothing
+        Dim processing = T4_Viewer.My.MyProject.Forms.ShadowProcessing.processShadowVolumes()
+        Dim until = Now.AddSeconds(20)
+        While Not processing.IsCompleted AndAlso Now < until
+            Application.DoEvents()
+        End While
+    End Sub
+
+    <Fact>
+    Public Sub RawDataTablesKeepTheShadowSetMemberThatIsClicked()
+        LoadShadowSample()
+        Dim dv = T4_Viewer.My.MyProject.Forms.data_view
+        ShowModeless(dv)
+        dv.classesListBox.SelectedItem = "SHADOW SETS"
+        dv.shadowSetFieldsListBox.SelectedItems.Clear()
+        dv.shadowSetFieldsListBox.SelectedItem = "Read I/O rate"
+        dv.shadowMemberListBox.SelectedItems.Clear()
+        dv.shadowMemberListBox.SelectedItem = "DGA101"
+        Dim members = dv.shadowMemberListBox.SelectedItems.Cast(Of String).ToArray()
+        Dim headers = dv.dataListerDGV.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText).ToArray()
+        dv.Close()
+        Assert.Equal({"DGA101"}, members)
+        Assert.All(headers.Skip(1), Sub(h) Assert.Contains("DGA101", h))
+    End Sub
+
     <Fact>
     Public Sub SampleSummaryShowsEachNodesPeriodAndSampleCount()
         LoadSamples()
