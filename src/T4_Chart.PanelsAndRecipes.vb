@@ -244,10 +244,10 @@ Partial Public Class T4_Chart
         Dim valuePair() As String
         Dim fileHeaderItem, fileHeaderValue As String
         Dim recipeFileInfo As New FileInfo(recipeFileFullName)
-        ' Held True while the state is rebuilt, and cleared just before the last SetSelected call
-        ' below.
-        selectorLock = True
         If recipeFileInfo.Exists Then
+            ' Held True while the state is rebuilt, and cleared just before the last SetSelected
+            ' call below.
+            selectorLock = True
             Dim reader As StreamReader = New StreamReader(recipeFileInfo.FullName)
             ' All selections are emptied before reading, so a recipe lacking a line leaves that
             ' setting empty or at -1.

@@ -102,4 +102,24 @@ Public Class PrintImageRecipeTests
         Assert.True(main.systemMaxChkB.Checked)
         main.systemMaxChkB.Checked = False
     End Sub
+
+    <Fact>
+    Public Sub RecallingARecipeWhoseFileIsGoneLeavesTheClassListWorking()
+        Dim main = Charted()
+        checkINIFile()
+        Dim box = T4_Viewer.My.MyProject.Forms.multiLineInputBox
+        WhenShown(box, Sub()
+                           box.Controls("inputBox0").Text = "Gone"
+                           box.ValidateChildren()
+                           box.multiInputOKButton.Focus()
+                           box.multiInputOKButton.PerformClick()
+                       End Sub)
+        main.saveRecipeToolStripMenuItem.PerformClick()
+        File.Delete(Path.Combine(checkRootFolder(), "T4_Recipes", "Gone.t4r"))
+        main.recallRecipeToolStripMenuItem.DropDownItems("Gone").PerformClick()
+        main.classesListBox.SelectedItems.Clear()
+        main.classesListBox.SelectedItem = main.classesListBox.Items.Cast(Of String).Single(Function(c) c = "Disk Detail" OrElse c = "MON.DSK")
+        Application.DoEvents()
+        Assert.Contains("Queue", main.fieldsListBox.Items.Cast(Of String))
+    End Sub
 End Class
