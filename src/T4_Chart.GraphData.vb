@@ -45,7 +45,7 @@ Partial Public Class T4_Chart
                         While itemEnumerator.MoveNext
                             selectedItem = CStr(itemEnumerator.Current)
                             If listOfSelectedNodes.Count = 0 Or allNodesToolStripMenuItem.Checked Then
-                                For Each selectedID In listOfSelectedNodes
+                                For Each selectedID In nodesListBox.Items
                                     ' Lookup key is "node\class\field\item". Only keys present in
                                     ' availableItemsHash produce a series.
                                     finalFieldCode = selectedID & "\" & classCode & "\" & fieldItem & "\" & selectedItem

@@ -361,4 +361,14 @@ Public Class ChartJobsTests
         Assert.Equal(45, getTimeInSeconds("45s"))
         Assert.Equal(45, getTimeInSeconds("+45s"))
     End Sub
+
+    <Fact>
+    Public Sub ItemsOfEveryNodeAreChartedWhenNoNodeIsSelected()
+        Dim main = Chart()
+        main.classesListBox.SelectedItem = main.classesListBox.Items.Cast(Of String).Single(Function(c) c = "Disk Detail" OrElse c = "MON.DSK")
+        Dim all = main.pChart.Series.Count
+        main.nodesListBox.ClearSelected() ' Nodes > Selected Nodes: every node deselected
+        Assert.Equal(all, main.pChart.Series.Count)
+        main.allNodesToolStripMenuItem.PerformClick()
+    End Sub
 End Class
