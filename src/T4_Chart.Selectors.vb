@@ -546,7 +546,7 @@ Partial Public Class T4_Chart
 
         ' Node filtering is a substring match of the node name within the series name. Entries
         ' containing "[MON.DISK]" are left out in both branches.
-        If Not allNodesToolStripMenuItem.Checked Then
+        If Not allNodesToolStripMenuItem.Checked And listOfSelectedNodes.Count <> 0 Then
             For Each xnode As String In listOfSelectedNodes
                 For Each smember As String In selectedShadowItems
                     If smember.Contains(xnode) And Not smember.Contains("[MON.DISK]") Then

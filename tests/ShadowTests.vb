@@ -249,4 +249,17 @@ Public Class ShadowTests
             shadowRules = "MatchLast2"
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ShadowSeriesOfEveryNodeAreChartedWhenNoNodeIsSelected()
+        Dim main = LoadShadowSample(shadowReadPolicies.ReadOne)
+        main.classesListBox.SelectedItems.Clear()
+        main.classesListBox.SelectedItem = "Shadow Sets"
+        main.shadowSetFieldsListBox.SelectedItems.Clear()
+        main.shadowSetFieldsListBox.SelectedItem = "Read I/O rate"
+        Dim all = main.pChart.Series.Count
+        main.nodesListBox.ClearSelected() ' Nodes > Selected Nodes: every node deselected
+        Assert.Equal(all, main.pChart.Series.Count)
+        main.allNodesToolStripMenuItem.PerformClick()
+    End Sub
 End Class
