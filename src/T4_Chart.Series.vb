@@ -369,6 +369,7 @@ Partial Public Class T4_Chart
                                 If overlayDaysRB.Checked Or separateDaysToolStripMenuItem.Checked Then
                                     ' In overlay or separate-day mode the filler covers the time
                                     ' from the range start to the first row's time of day.
+                                    fillerStartTime = CDate(firstTime)
                                     fillerInSecs = common_code.timeOfDayInSec(common_data.t4Dataset.Tables(tableWithField).Rows(0).Item(0)) - common_code.timeOfDayInSec(firstTime)
                                 ElseIf singleDayRB.Checked And currentDayIndex > 0 Then
                                     'only insert it in the first section of the first day

@@ -371,4 +371,15 @@ Public Class ChartJobsTests
         Assert.Equal(all, main.pChart.Series.Count)
         main.allNodesToolStripMenuItem.PerformClick()
     End Sub
+
+    <Fact>
+    Public Sub OverlaidDaysFillFromTheFrameStartUpToTheFirstSample()
+        Dim main = Chart(Files(#7/19/2015 10:00:00 AM#).Concat(Files(#7/20/2015 10:00:00 AM#)))
+        main.overlayDaysRB.Checked = True
+        Handler(main, "multiTimeFramesButton_Click", main.multiTimeFramesButton, EventArgs.Empty)
+        Handler(main, "acceptTimesButton_Click", main.acceptTimesButton, EventArgs.Empty)
+        Assert.Equal(CStr(main.timeListDGV.Rows(0).Cells(0).Value), main.plottedTimeList(0))
+        Handler(main, "clearMultiButton_Click", main.clearMultiButton, EventArgs.Empty)
+        main.allDaysRB.Checked = True
+    End Sub
 End Class
