@@ -419,8 +419,8 @@ Partial Public Class T4_Chart
                 Case "Right"
                     legendPanel.Visible = True
                     legendPanel.Left = Me.Width - legendPanel.Width - 16
-                    availableHeight = Me.Height - legendPanel.Top - t4ChartMenuStrip.Height - bottomControlsPanel.Height - 14
                     legendPanel.Top = t4ChartMenuStrip.Height + t4ChartMenuStrip.Top + 2
+                    availableHeight = Me.Height - legendPanel.Top - t4ChartMenuStrip.Height - bottomControlsPanel.Height - 14
                 Case "Bottom"
                     legendPanel.Visible = True
                     legendPanel.Left = SplitContainer.Panel1.Width

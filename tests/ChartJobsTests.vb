@@ -382,4 +382,23 @@ Public Class ChartJobsTests
         Handler(main, "clearMultiButton_Click", main.clearMultiButton, EventArgs.Empty)
         main.allDaysRB.Checked = True
     End Sub
+
+    <Fact>
+    Public Sub LegendMovedFromTheBottomToTheRightHasRoomForEveryRow()
+        Dim main = Chart(), grid = main.legendDataGridView, limits = main.totalMaxSeriesToPlotMetricsItemsNodesToolStripMenuItem, old = maximumSeriesToPlot
+        main.classesListBox.SelectedItem = main.classesListBox.Items.Cast(Of String).Single(Function(c) c = "Disk Detail" OrElse c = "MON.DSK")
+        For i = 0 To main.fieldsListBox.Items.Count - 1
+            main.fieldsListBox.SetSelected(i, True)
+        Next
+        Handler(main, "legendPositionToolStripMenuItemPositionItems_Click", main.legendBottomToolStripMenuItem, EventArgs.Empty)
+        ' A limit below the series shown stops the redraw that follows the move.
+        Handler(main, "totalMaxSeriesToPlotMetricsItemsNodesToolStripMenuItem_dropdownSelected", limits, New ToolStripItemClickedEventArgs(limits.DropDownItems("graphMax-4")))
+        Try
+            Assert.Equal(1, Answering(Sub() Handler(main, "legendPositionToolStripMenuItemPositionItems_Click", main.legendRightToolStripMenuItem, EventArgs.Empty), DialogResult.OK))
+            Assert.True(grid.Rows.Count > 4)
+            Assert.Equal(grid.Rows.GetRowsHeight(DataGridViewElementStates.Visible), grid.Height)
+        Finally
+            maximumSeriesToPlot = old
+        End Try
+    End Sub
 End Class
