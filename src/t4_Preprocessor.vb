@@ -1331,7 +1331,7 @@ Public Class T4_Preprocessor
                                 endTime = timeAsLocalTimeString(CType(t4Dataset.Tables(newTableName).Rows(t4Dataset.Tables(newTableName).Rows.Count - 1)(
                                         0), Date))
                             End If
-                            rowIndex = t4Dataset.Tables(newTableName).Rows.Count
+                            rowIndex = If(newTableName <> "", t4Dataset.Tables(newTableName).Rows.Count, 0)
                         End If
                     End If
                 Else

@@ -39,6 +39,12 @@ Public Class LoadTests
     End Sub
 
     <Fact>
+    Public Sub FileWithOnlyAMidnightSampleLoads()
+        Dim midnightOnly = WriteCsv("T4_NODEA_20jul2015_0000_0000_comp.csv", "Sampling interval: 60 seconds", "[MON.SYST]Sample Time,[MON.SYST]Cpu Busy", "20-JUL-2015 00:00:00,5")
+        Assert.Equal(DialogResult.OK, LoadCsv(SampleFiles().Concat({midnightOnly})))
+    End Sub
+
+    <Fact>
     Public Sub PreprocessorHeaderShowsThisLoadOnly()
         LoadCsv({MidnightCsv()})
         LoadCsv()
