@@ -1253,15 +1253,17 @@ Public Class T4_Preprocessor
                                         Dim fixedTableName As String = newDayDate & "_" & fileNameElements(1) & "_" & fileNameElements(5)
                                         fileAndTable = getNewDataTable(fixedTableName)
 
-                                        ' Add columns with existing names from a different table.
+                                        ' Add columns with existing names from a different table: the time column
+                                        ' as text, as the header makes it for every table after the first (the
+                                        ' charts read a midnight time as text), and the data columns as numbers.
                                         For Each singleColumn As DataColumn In t4Dataset.Tables(newTableName).Columns
                                             Dim colName As String = singleColumn.ColumnName
-                                            If colName = "Sample Time" Then
-                                                t4Dataset.Tables(fixedTableName).Columns.Add(colName, System.Type.GetType("System.DateTime"))
+                                            If colName.ToLower.Contains("sample time") AndAlso Not t4Dataset.Tables(fixedTableName).Columns.Contains(colName) Then
+                                                t4Dataset.Tables(fixedTableName).Columns.Add(colName)
                                                 t4Dataset.Tables(fixedTableName).Columns.Add("SampleTimeAsAString", System.Type.GetType("System.String"))
                                             Else
                                                 If Not t4Dataset.Tables(fixedTableName).Columns.Contains(colName) Then
-                                                    t4Dataset.Tables(fixedTableName).Columns.Add(colName)
+                                                    t4Dataset.Tables(fixedTableName).Columns.Add(colName, System.Type.GetType("System.Double"))
                                                 End If
                                                 If Not t4Dataset.Tables(fixedTableName).Columns.Contains("SampleTimeAsAString") Then
                                                     t4Dataset.Tables(fixedTableName).Columns.Add("SampleTimeAsAString", System.Type.GetType("System.String"))
@@ -1288,8 +1290,10 @@ Public Class T4_Preprocessor
                                                 Else
                                                     newDataTableRow(index + 1) = CType(dataRowFields(index), Double)
                                                 End If
-                                            Else
+                                            ElseIf dataRowFields(index) <> "" Then
                                                 newDataTableRow(index + 1) = dataRowFields(index)
+                                            Else
+                                                newDataTableRow(index + 1) = CType(0, Double)
                                             End If
 
                                         Next
