@@ -243,11 +243,11 @@ Public Class T4_Preprocessor
                     Dim currentDescription As dayDescription = listOfDays(LodKey)
                     Dim currentStartTime As String = currentDescription.startTime
                     Dim currentEndTime As String = currentDescription.endTime
-                    If startHoursAndMinutes > currentStartTime Then
-                        currentDescription.startTime = currentStartTime
+                    If startHoursAndMinutes < currentStartTime Then
+                        currentDescription.startTime = startHoursAndMinutes
                     End If
-                    If endHoursAndMinutes < currentEndTime Then
-                        currentDescription.endTime = currentEndTime
+                    If endHoursAndMinutes > currentEndTime Then
+                        currentDescription.endTime = endHoursAndMinutes
                     End If
                     listOfDays(LodKey) = currentDescription
                 Else

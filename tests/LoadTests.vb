@@ -6,6 +6,12 @@ Public Class LoadTests
         Return csv
     End Function
 
+    ' Writes a file of node NODEC's Cpu Busy, one sample a minute from first, named by its day, start and end.
+    Private Shared Function MinuteCsv(dayStartEnd As String, first As String, count As Integer) As String
+        Return WriteCsv("T4_NODEC_" & dayStartEnd & "_comp.csv", {"Sampling interval: 60 seconds", "[MON.SYST]Sample Time,[MON.SYST]Cpu Busy"}.Concat(
+            Enumerable.Range(0, count).Select(Function(i) CDate(first).AddMinutes(i).ToString("dd-MMM-yyyy HH:mm:ss").ToUpper() & "," & i)).ToArray())
+    End Function
+
     <Fact>
     Public Sub SampleFilesGiveTheirNodesClassesFieldsAndItems()
         Assert.Equal(DialogResult.OK, LoadCsv())
@@ -53,6 +59,13 @@ Public Class LoadTests
     Public Sub FileWithOnlyAMidnightSampleLoads()
         Dim midnightOnly = WriteCsv("T4_NODEA_20jul2015_0000_0000_comp.csv", "Sampling interval: 60 seconds", "[MON.SYST]Sample Time,[MON.SYST]Cpu Busy", "20-JUL-2015 00:00:00,5")
         Assert.Equal(DialogResult.OK, LoadCsv(SampleFiles().Concat({midnightOnly})))
+    End Sub
+
+    <Fact>
+    Public Sub DayWindowCoversAllItsFiles()
+        ' The second file ends the day at 10:30, so the table lacks the samples from 10:11 to 10:19.
+        LoadCsv({MinuteCsv("19jul2015_1000_1010", "2015-07-19 10:00", 11), MinuteCsv("19jul2015_1020_1030", "2015-07-19 10:20", 11)})
+        Assert.Equal("Missing", T4_Viewer.My.MyProject.Forms.T4_Preprocessor.fieldListDGV(10, 0).Value)
     End Sub
 
     <Fact>
