@@ -340,7 +340,7 @@ Public Class T4_Preprocessor
             Dim dataStartTime As Date = CType(lastRow(0), Date)
             Dim dataEndTime As Date = CType(lastRow(0), Date)
 
-            For index As Integer = 0 To DateDiff(DateInterval.Second, dataStartTime, endTimeFromCmdLine) - 1 Step commonSampleInterval
+            For index As Integer = commonSampleInterval To DateDiff(DateInterval.Second, dataStartTime, endTimeFromCmdLine) Step commonSampleInterval
                 Dim addedRow As DataRow = dataTableName.NewRow
                 addedRow(0) = dataEndTime.AddSeconds(index)
                 For fieldIndex As Integer = 1 To dataTableName.Columns.Count - 1

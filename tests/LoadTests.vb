@@ -69,6 +69,14 @@ Public Class LoadTests
     End Sub
 
     <Fact>
+    Public Sub TableEndingBeforeTheDayEndIsFilledUpToIt()
+        LoadCsv({MinuteCsv("19jul2015_1000_1010", "2015-07-19 10:00", 6)})
+        Dim times = t4Dataset.Tables("19jul2015_NODEC_comp").Rows.Cast(Of DataRow).Select(Function(r) CDate(r(0))).ToList()
+        Assert.Equal(CDate("2015-07-19 10:10"), times.Last())
+        Assert.Equal(times.Count, times.Distinct().Count())
+    End Sub
+
+    <Fact>
     Public Sub PreprocessorHeaderShowsThisLoadOnly()
         LoadCsv({MidnightCsv()})
         LoadCsv()
