@@ -368,9 +368,10 @@ Partial Public Class T4_Chart
                                 'plot the data between the start of day and the first data entry
                                 If overlayDaysRB.Checked Or separateDaysToolStripMenuItem.Checked Then
                                     ' In overlay or separate-day mode the filler covers the time
-                                    ' from the range start to the first row's time of day.
+                                    ' from the range start to the first row's time of day (written
+                                    ' out, since a midnight date converts to text without its time).
                                     fillerStartTime = CDate(firstTime)
-                                    fillerInSecs = common_code.timeOfDayInSec(common_data.t4Dataset.Tables(tableWithField).Rows(0).Item(0)) - common_code.timeOfDayInSec(firstTime)
+                                    fillerInSecs = common_code.timeOfDayInSec(CDate(common_data.t4Dataset.Tables(tableWithField).Rows(0).Item(0)).ToString("HH:mm:ss")) - common_code.timeOfDayInSec(firstTime)
                                 ElseIf singleDayRB.Checked And currentDayIndex > 0 Then
                                     'only insert it in the first section of the first day
                                     fillerInSecs = 0

@@ -401,4 +401,13 @@ Public Class ChartJobsTests
             maximumSeriesToPlot = old
         End Try
     End Sub
+
+    ' Separate days draws each day whole: 144 ten-minute points, as for a day starting later.
+    <Fact>
+    Public Sub SeparateDaysChartsADayWhoseFirstSampleIsAtMidnight()
+        Dim main = Chart(Files(#7/19/2015#))
+        Handler(main, "separateDaysToolStripMenuItem_Click", main.separateDaysToolStripMenuItem, EventArgs.Empty)
+        Assert.Equal(144, main.pChart.Series(0).Points.Count)
+        Handler(main, "separateDaysToolStripMenuItem_Click", main.separateDaysToolStripMenuItem, EventArgs.Empty)
+    End Sub
 End Class
