@@ -1254,12 +1254,11 @@ Public Class T4_Preprocessor
                                         fileAndTable = getNewDataTable(fixedTableName)
 
                                         ' Add columns with existing names from a different table: the time column
-                                        ' as text, as the header makes it for every table after the first (the
-                                        ' charts read a midnight time as text), and the data columns as numbers.
+                                        ' as a date and the data columns as numbers.
                                         For Each singleColumn As DataColumn In t4Dataset.Tables(newTableName).Columns
                                             Dim colName As String = singleColumn.ColumnName
                                             If colName.ToLower.Contains("sample time") AndAlso Not t4Dataset.Tables(fixedTableName).Columns.Contains(colName) Then
-                                                t4Dataset.Tables(fixedTableName).Columns.Add(colName)
+                                                t4Dataset.Tables(fixedTableName).Columns.Add(colName, System.Type.GetType("System.DateTime"))
                                                 t4Dataset.Tables(fixedTableName).Columns.Add("SampleTimeAsAString", System.Type.GetType("System.String"))
                                             Else
                                                 If Not t4Dataset.Tables(fixedTableName).Columns.Contains(colName) Then

@@ -45,11 +45,12 @@ Public Class LoadTests
     End Sub
 
     <Fact>
-    Public Sub NewDayTableKeepsTheDataColumnsNumeric()
+    Public Sub NewDayTableKeepsItsTimesAsDatesAndItsDataAsNumbers()
         Dim csv = WriteCsv("T4_NODEC_19jul2015_2358_0005_comp.csv", "Sampling interval: 60 seconds", "[MON.SYST]Sample Time,[MON.SYST]Cpu Busy", "19-JUL-2015 23:58:00,1",
                            "19-JUL-2015 23:59:00,2", "20-JUL-2015 00:00:00,", "20-JUL-2015 00:01:00,4", "20-JUL-2015 00:02:00,5", "20-JUL-2015 00:03:00,6", "20-JUL-2015 00:04:00,7")
         Assert.Equal(DialogResult.OK, LoadCsv({csv}))
         Dim newDay = t4Dataset.Tables("20jul2015_NODEC_comp")
+        Assert.Equal(GetType(Date), newDay.Columns(0).DataType)
         Assert.Equal(GetType(Double), newDay.Columns(2).DataType)
         ' A blank sample reads as 0, as it does before midnight.
         Assert.Equal(0.0, newDay.Rows(0)(2))
