@@ -1,6 +1,7 @@
 Imports System.Globalization
 Imports System.IO
 Imports System.IO.Compression
+Imports System.Runtime.Serialization
 Imports System.Runtime.Serialization.Formatters.Binary
 
 Module binary_file_handling
@@ -8,6 +9,19 @@ Module binary_file_handling
     Dim archiveFileName As String = ""
     Dim extractToDirectoryFirst As Boolean = False
     Dim binarySaveFailed As Boolean = False
+
+    ''' <summary>
+    ''' A saved table file holds a DataTable and the Version it is stamped with. The formatter may
+    ''' build nothing else from a file, so a file carrying another type is refused.
+    ''' </summary>
+    Private Class savedTableBinder
+        Inherits SerializationBinder
+        Public Overrides Function BindToType(assemblyName As String, typeName As String) As Type
+            If typeName = GetType(DataTable).FullName Then Return GetType(DataTable)
+            If typeName = GetType(Version).FullName Then Return GetType(Version)
+            Throw New SerializationException("Not a T4 table type: " & typeName)
+        End Function
+    End Class
 
     Public Function initiateReadBinaryDataSet(ByVal binaryFileName As String) As Boolean
         If extractToDirectoryFirst Then
@@ -353,7 +367,7 @@ Module binary_file_handling
 
             Dim tabFileParts() As String = tabFile.Split("_")
 
-            Dim iFormatter As BinaryFormatter = New BinaryFormatter()
+            Dim iFormatter As BinaryFormatter = New BinaryFormatter() With {.Binder = New savedTableBinder}
             debugCheckPoint = 1
 
             If tabFileParts(tabFileParts.Length - 1).Contains(".t4b") = False Then
@@ -453,7 +467,7 @@ Module binary_file_handling
 
             Dim tabFileParts() As String = tabFile.Split("_")
 
-            Dim iFormatter As BinaryFormatter = New BinaryFormatter()
+            Dim iFormatter As BinaryFormatter = New BinaryFormatter() With {.Binder = New savedTableBinder}
             debugCheckPoint = 1
 
             If tabFileParts(tabFileParts.Length - 1).Contains(".t4b") = False Then

@@ -127,6 +127,28 @@ Public Class BinaryFileTests
         End Try
     End Sub
 
+    ' Not a table: it notes when a formatter has built it.
+    <Serializable>
+    Public Class NotATable
+        Public Shared Built As Boolean
+        <Runtime.Serialization.OnDeserialized>
+        Private Sub Done(context As Runtime.Serialization.StreamingContext)
+            Built = True
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub FileCarryingAnotherTypeIsRefused()
+        Dim file = Path.Combine(folder, "other.t4z")
+        Using archive = IO.Compression.ZipFile.Open(file, IO.Compression.ZipArchiveMode.Create), entry = archive.CreateEntry("other/other_19jul2015_NODEA_disk.t4b").Open()
+            Call New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Serialize(entry, New NotATable)
+        End Using
+        NotATable.Built = False
+        OpenBinary(file)
+        Assert.False(NotATable.Built)
+        Assert.Equal("Nothing Loaded", OpenMainWindow().pChart.Titles(0).Text)
+    End Sub
+
     ' Mono's zip writer compresses at every level, so the level is checked as saved and read back from t4viewer.ini.
     <Fact>
     Public Sub EachCompressionLevelIsKeptAndWritesAFileThatOpens()
