@@ -11,14 +11,22 @@ Public Class ShadowProcessing
     Dim spCT As New CancellationTokenSource
     Dim shadParallelOptions As New ParallelOptions
     ''' <summary>
-    ''' DoEvents lets the form finish showing before it is hidden. The call below is not awaited.
+    ''' DoEvents lets the form finish showing before it is hidden. The call below is awaited, so a
+    ''' run that fails (a cancel inside Parallel.ForEach throws) is reported and still clears the
+    ''' in-progress flag and closes the form.
     ''' </summary>
-    Private Sub shadowProcessing_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+    Private Async Sub shadowProcessing_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         Application.DoEvents()
         shadowProcessingInProgress = True
         Me.Hide()
         Application.DoEvents()
-        processShadowVolumes()
+        Try
+            Await processShadowVolumes()
+        Catch ex As Exception
+            errorReporter("Shadow processing error - " & ex.ToString)
+            shadowProcessingInProgress = False
+            Me.Close()
+        End Try
     End Sub
 
     ''' <summary>

@@ -50,6 +50,29 @@ Public Class ShadowTests
         Return OpenMainWindow()
     End Function
 
+    ' A cancel that reaches the run makes Parallel.ForEach throw; the run still ends as one does.
+    <Fact>
+    Public Sub CancelledRunClearsTheFlagAndClosesTheHiddenForm()
+        shadowRules = "MatchLast2"
+        processShadowSetsOnLoading = True
+        LoadCsv(ShadowFiles())
+        T4_Viewer.My.MyProject.Forms.ShadowProcessing = Nothing
+        Dim processing = T4_Viewer.My.MyProject.Forms.ShadowProcessing
+        Try
+            processing.cancelShadowProcessing()
+            processing.Show()
+            Dim until = Now.AddSeconds(10)
+            While Not processing.IsDisposed AndAlso Now < until
+                Application.DoEvents()
+            End While
+            Assert.False(shadowProcessingInProgress)
+            Assert.True(processing.IsDisposed)
+        Finally
+            shadowProcessingInProgress = False
+            processing.Dispose()
+        End Try
+    End Sub
+
     ' The cells of the mount details grid, by set name then node name.
     Private Shared Function MountDetails() As Dictionary(Of String, String)
         Dim cells As New Dictionary(Of String, String)
