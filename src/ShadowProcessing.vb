@@ -134,7 +134,7 @@ Public Class ShadowProcessing
 
     ''' <summary>
     ''' This runs concurrently for different tables. Each call writes only its own table's rows and
-    ''' its own Control_Data row.
+    ''' its node's Control_Data row; Control_Data is shared, so that write holds its lock.
     ''' </summary>
     Private Async Sub processShadowSetValues(ByVal tableName As String)
         Dim currentStage = 0
@@ -325,7 +325,9 @@ Public Class ShadowProcessing
                 ' Progress counts shadow sets, not rows, and starts at 1. After n sets the value
                 ' is n + 1.
                 controlProcessed += 1
-                t4Dataset.Tables("Control_Data").Rows(controlRowNo).Item("ShadowProgress") = controlProcessed
+                SyncLock t4Dataset.Tables("Control_Data")
+                    t4Dataset.Tables("Control_Data").Rows(controlRowNo).Item("ShadowProgress") = controlProcessed
+                End SyncLock
                 '   Throw an error if a cancellation request is pending.
                 shadParallelOptions.CancellationToken.ThrowIfCancellationRequested()
                 ' TryUpdate succeeds only if the stored value still equals shadowsProcessed, so
