@@ -1701,6 +1701,8 @@ Public Class T4_Preprocessor
     End Sub
     Public Sub shadowBackgroundWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles shadPreBackgroundWorker.DoWork
         ShadowProcessing.ShowDialog()
+        ' The form is made for one run, so the next load on this thread gets a fresh one.
+        ShadowProcessing.Dispose()
         ' Set once the ShadowProcessing dialog has closed.
         e.Result = "Done"
     End Sub

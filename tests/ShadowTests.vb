@@ -73,6 +73,27 @@ Public Class ShadowTests
         End Try
     End Sub
 
+    ' Each load's run shows the form on the background worker's thread; a later load that gets the
+    ' same thread runs too. A run that never starts is closed after ten seconds.
+    <Fact>
+    Public Sub LaterLoadOnTheSameThreadRunsAgain()
+        T4_Viewer.My.MyProject.Forms.ShadowProcessing = Nothing
+        For Each load In {1, 2}
+            shadowRules = "MatchLast2"
+            processShadowSetsOnLoading = True
+            LoadCsv(ShadowFiles())
+            shadowProcessingEndTime = ""
+            Dim t As New Timer With {.Interval = 10000, .Enabled = True}
+            AddHandler t.Tick, Sub()
+                                   t.Stop()
+                                   T4_Viewer.My.MyProject.Forms.ShadowProcessing.Close()
+                               End Sub
+            T4_Viewer.My.MyProject.Forms.T4_Preprocessor.shadowBackgroundWorker_DoWork(Nothing, New ComponentModel.DoWorkEventArgs(Nothing))
+            t.Dispose()
+            Assert.NotEqual("", shadowProcessingEndTime)
+        Next
+    End Sub
+
     ' The cells of the mount details grid, by set name then node name.
     Private Shared Function MountDetails() As Dictionary(Of String, String)
         Dim cells As New Dictionary(Of String, String)
