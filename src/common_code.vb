@@ -210,7 +210,7 @@ Module common_code
                 graphMinutes = 0
             End If
             If time_string.Contains("s") Then
-                graphSeconds = CInt(time_string.Split(discriminantM)(time_string.Split(discriminantM).Length - 1).Split(discriminantS)(0).Trim)
+                graphSeconds = CInt(time_string.Split(discriminantM).Last.Split(discriminantS)(0).Trim)
             Else
                 graphSeconds = 0
             End If
