@@ -167,6 +167,7 @@ Public Class PreferencesTests
         Assert.True(File.Exists(recipe))
     End Sub
 
+    ' Answered Cancel, the typed folder is not taken and the box shows the root folder again.
     <Fact>
     Public Sub TypedBaseFolderIsTakenWithTheFoldersTheProgramReads()
         Dim typed = Path.Combine(root, "typed")
@@ -174,24 +175,15 @@ Public Class PreferencesTests
         Using prefs As New preferencesForm
             prefs.Show()
             prefs.rootFolderTB.Text = typed
+            Answering(Sub() Invoke(prefs, "rootFolderTB_Validating", prefs.rootFolderTB, New System.ComponentModel.CancelEventArgs), DialogResult.Cancel)
+            Assert.Equal(root, prefs.rootFolderTB.Text)
+            Assert.Equal(root, rootFolder)
+            prefs.rootFolderTB.Text = typed
             Answering(Sub() Invoke(prefs, "rootFolderTB_Validating", prefs.rootFolderTB, New System.ComponentModel.CancelEventArgs), DialogResult.OK)
         End Using
         Assert.Equal(typed, rootFolder)
         Assert.True(Directory.Exists(Path.Combine(typed, "T4_ShadowSetRules")))
         Assert.True(Directory.Exists(Path.Combine(typed, "T4_Recipes")))
-    End Sub
-
-    <Fact>
-    Public Sub TypedBaseFolderAnsweredCancelLeavesTheRootFolder()
-        Dim typed = Path.Combine(root, "typed")
-        Directory.CreateDirectory(typed)
-        Using prefs As New preferencesForm
-            prefs.Show()
-            prefs.rootFolderTB.Text = typed
-            Answering(Sub() Invoke(prefs, "rootFolderTB_Validating", prefs.rootFolderTB, New System.ComponentModel.CancelEventArgs), DialogResult.Cancel)
-            Assert.Equal(root, prefs.rootFolderTB.Text)
-        End Using
-        Assert.Equal(root, rootFolder)
     End Sub
 
     <Fact>

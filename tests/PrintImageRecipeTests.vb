@@ -19,6 +19,18 @@ Public Class PrintImageRecipeTests
         Application.DoEvents()
         Return main
     End Function
+
+    ' Recipes > Save Recipe, answering the name box with name.
+    Private Shared Sub SaveRecipe(main As T4_Viewer.T4_Chart, name As String)
+        Dim box = T4_Viewer.My.MyProject.Forms.multiLineInputBox
+        WhenShown(box, Sub()
+                           box.Controls("inputBox0").Text = name
+                           box.ValidateChildren()
+                           box.multiInputOKButton.Focus()
+                           box.multiInputOKButton.PerformClick()
+                       End Sub)
+        main.saveRecipeToolStripMenuItem.PerformClick()
+    End Sub
     ' More than one colour inside the chart's area: the chart is drawn.
     Private Shared Function Colours(bm As Bitmap) As Integer
         Dim seen As New HashSet(Of Integer)
@@ -77,14 +89,7 @@ Public Class PrintImageRecipeTests
         main.nodesListBox.ClearSelected()
         main.nodesListBox.SetSelected(1, True) ' Nodes > Selected Nodes: NODEB
         main.systemMaxChkB.Checked = True
-        Dim box = T4_Viewer.My.MyProject.Forms.multiLineInputBox
-        WhenShown(box, Sub()
-                           box.Controls("inputBox0").Text = "Sys"
-                           box.ValidateChildren()
-                           box.multiInputOKButton.Focus()
-                           box.multiInputOKButton.PerformClick()
-                       End Sub)
-        main.saveRecipeToolStripMenuItem.PerformClick()
+        SaveRecipe(main, "Sys")
         Using started As New T4_Viewer.T4_Chart
             started.Show()
             Application.DoEvents()
@@ -107,14 +112,7 @@ Public Class PrintImageRecipeTests
     Public Sub RecallingARecipeWhoseFileIsGoneLeavesTheClassListWorking()
         Dim main = Charted()
         checkINIFile()
-        Dim box = T4_Viewer.My.MyProject.Forms.multiLineInputBox
-        WhenShown(box, Sub()
-                           box.Controls("inputBox0").Text = "Gone"
-                           box.ValidateChildren()
-                           box.multiInputOKButton.Focus()
-                           box.multiInputOKButton.PerformClick()
-                       End Sub)
-        main.saveRecipeToolStripMenuItem.PerformClick()
+        SaveRecipe(main, "Gone")
         File.Delete(Path.Combine(checkRootFolder(), "T4_Recipes", "Gone.t4r"))
         main.recallRecipeToolStripMenuItem.DropDownItems("Gone").PerformClick()
         main.classesListBox.SelectedItems.Clear()

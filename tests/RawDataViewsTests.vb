@@ -84,23 +84,9 @@ Public Class RawDataViewsTests
         Assert.Matches("02:00:00\|24$", rows(24))
     End Sub
 
-    ' Loads the shadow sample and runs its shadow processing on the test's thread, as ShadowTests does.
-    Private Shared Sub LoadShadowSample()
-        shadowRules = "MatchLast2"
-        shadowReadPolicy = shadowReadPolicies.ReadOne
-        processShadowSetsOnLoading = True
-        LoadCsv(Directory.GetFiles(Path.Combine(DataFolder, "shadow"), "*.csv").OrderBy(Function(f) f).ToList())
-        T4_Viewer.My.MyProject.Forms.ShadowProcessing = Nothing
-        Dim processing = T4_Viewer.My.MyProject.Forms.ShadowProcessing.processShadowVolumes()
-        Dim until = Now.AddSeconds(20)
-        While Not processing.IsCompleted AndAlso Now < until
-            Application.DoEvents()
-        End While
-    End Sub
-
     <Fact>
     Public Sub RawDataTablesKeepTheShadowSetMemberThatIsClicked()
-        LoadShadowSample()
+        ShadowTests.LoadShadowSample(shadowReadPolicies.ReadOne)
         Dim dv = T4_Viewer.My.MyProject.Forms.data_view
         ShowModeless(dv)
         dv.classesListBox.SelectedItem = "SHADOW SETS"

@@ -36,7 +36,7 @@ Public Class ShadowTests
     ' Loads the shadow sample (the sets are built from its disk columns), then runs the shadow processing
     ' that the load starts in the background, here on the test's thread: Mono's forms are not safe on
     ' a worker thread.
-    Private Shared Function LoadShadowSample(policy As Integer, Optional rules As String = "MatchLast2") As T4_Chart
+    Friend Shared Function LoadShadowSample(policy As Integer, Optional rules As String = "MatchLast2") As T4_Chart
         shadowRules = rules
         shadowReadPolicy = policy
         processShadowSetsOnLoading = True
