@@ -619,6 +619,7 @@ Module common_code
                     End If
                 End If
             Loop Until recipeFileLine Is Nothing Or getRecipeName <> ""
+            recipeReader.Close()
         End If
     End Function
     ''' <summary>

@@ -95,6 +95,7 @@ Public Class PrintImageRecipeTests
             Application.DoEvents()
             Assert.Contains("Sys", started.recallRecipeToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
         End Using
+        File.Open(Path.Combine(checkRootFolder(), "T4_Recipes", "Sys.t4r"), FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose() ' not left locked by the listing
         main.allNodesToolStripMenuItem.PerformClick()
         main.systemMaxChkB.Checked = False
         main.classesListBox.SelectedIndex = If(main.classesListBox.SelectedIndex = 0, 1, 0)
